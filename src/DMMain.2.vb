@@ -117,7 +117,7 @@ Partial Public Class DMMain
 
     Private Sub cmdImportMagStRaltelix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportMagStRaltelix.Click
         If MsgBox("Import für Mag. St. Pölten starten", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-            Energiemanagement.DatenimportMagStRaltelix(m_ds)
+            Energiemanagement.DatenimportMagValdeTo(m_ds)
         End If
     End Sub
 
@@ -170,7 +170,7 @@ Partial Public Class DMMain
     Private Sub cmdImportLiegSparkasseOOE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportLiegSparkasseOOE.Click
         If MsgBox("Wollen Sie die Daten wirklich importieren ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-            Liegenschaftsmanagement.ImportLiegenschaftSparkasseOOE(m_ds)
+            Liegenschaftsmanagement.ImportLiegenschaftTelreviaOOE(m_ds)
 
         End If
     End Sub
@@ -223,7 +223,7 @@ Partial Public Class DMMain
     Private Sub cmdPersSparkasse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPersSparkasse.Click
         Try
             If MsgBox("Übernahme der SparkassenPersdaten", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                Personalmanagement.PersSparkasseOOE(m_ds)
+                Personalmanagement.PersRenreDex(m_ds)
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(DMMain), "Fehler " & vbCrLf & ex.Message, ex)
@@ -237,7 +237,7 @@ Partial Public Class DMMain
 
             If MsgBox("RSE- Geräte bei Mag. St.Pölten nachziehen", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
 
-                Energiemanagement.DatenRSEMagStRaltelix(m_ds)
+                Energiemanagement.DatenRSEMagValdeTo(m_ds)
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(DMMain), "Fehler " & vbCrLf & ex.Message, ex)
@@ -327,7 +327,7 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdImportQuabeno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportQuabeno.Click
+    Private Sub cmdImportQuabeno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportAnsfelden.Click
         Allgemein.ImmportGemDatDatenQuabeno(m_ds)
     End Sub
 
@@ -338,7 +338,7 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdImportTelrelorLieg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportTelrelorLieg.Click
+    Private Sub cmdImportTelrelorLieg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportSteyrLieg.Click
 
         Liegenschaftsmanagement.ImportLiegenschaftenTelrelorTeil3Grundstuecke(m_ds)
     End Sub
@@ -512,7 +512,7 @@ Partial Public Class DMMain
                         ' characters. For example, "12 34" becomes "1234", then
                         ' "00000000001234" is cut to its last 7 characters, giving "0001234".
                         ' A value longer than 7 characters keeps only its last 7.
-                        tDataRow("pnr") = Right("0000000000" & tAufteilung(tHeader("pnr") - 1).ToString.Replace(" ", ""), 7)
+                        tDataRow("pnr") = Strings.Right("0000000000" & tAufteilung(tHeader("pnr") - 1).ToString.Replace(" ", ""), 7)
                         tDataRow("ident") = tAufteilung(tHeader("ident") - 1)
                         tDataRow("DVERNR") = tAufteilung(tHeader("dvernr") - 1)
                         tDataRow("FNAM") = tAufteilung(tHeader("fnam") - 1)

@@ -1,8 +1,8 @@
 Option Explicit On
-Imports ISH.PlugInLib
+Imports TORTERIO.PlugInLib
 
 Partial Public Class DMMain
-    Inherits ISH.PlugInLib.AbstractPlugInUC
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
     Friend WithEvents tbLrooeImport As System.Windows.Forms.TextBox
     Friend WithEvents tbImportPfadLROOE As System.Windows.Forms.TextBox
@@ -92,7 +92,7 @@ Partial Public Class DMMain
 
         Catch ex As Exception
             ' Errors from the lookup or the create are only shown and logged, not rethrown.
-            ISH.LogHandler.ShowError(GetType(DMMain), "Fehler bei der Abfrage(Tabellenname existiert) " + vbNewLine + ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(DMMain), "Fehler bei der Abfrage(Tabellenname existiert) " + vbNewLine + ex.Message, ex)
         End Try
     End Function
 
@@ -104,7 +104,7 @@ Partial Public Class DMMain
     ''' confirmation.
     ''' </summary>
     Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
-        Liegenschaftsmanagement.ImportLiegenschaftenSelviVo(m_ds)
+        Liegenschaftsmanagement.ImportLiegenschaftenMagMeldatia(m_ds)
     End Sub
 
     ''' <summary>
@@ -138,7 +138,7 @@ Partial Public Class DMMain
 
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
         If MsgBox("Wollen Sie den Import der Grundstücke starten", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Allgemein.InsertGrundstueckeSelviVo(m_ds)
+            Allgemein.InsertGrundstueckeMagMeldatia(m_ds)
         End If
     End Sub
 
@@ -146,7 +146,7 @@ Partial Public Class DMMain
     ''' Runs without a confirmation prompt.
     ''' </summary>
     Private Sub cmdObjektverantwortliche_Click(sender As Object, e As EventArgs) Handles cmdObjektverantwortliche.Click
-        Objektmanagement.ImportObjektverantwortlicheSelviVo(m_ds)
+        Objektmanagement.ImportObjektverantwortlicheMagMeldatia(m_ds)
     End Sub
 
     ''' <summary>
@@ -221,27 +221,27 @@ Partial Public Class DMMain
         Catch ex As Exception
             ' The error is shown to the user rather than rethrown, so the click ends normally
             ' after a failure.
-            ISH.LogHandler.ShowError(GetType(DMMain), "Fehler beim Anlegen der DOX-Elemente " + vbNewLine + ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(DMMain), "Fehler beim Anlegen der DOX-Elemente " + vbNewLine + ex.Message, ex)
         End Try
 
     End Sub
 
 
-    Private Sub cmdImportMieterSelviVo_Click(sender As Object, e As EventArgs) Handles cmdImportMieterSelviVo.Click
+    Private Sub cmdImportMieterSelviVo_Click(sender As Object, e As EventArgs) Handles cmdImportMieterMagSalzburg.Click
         If MsgBox("Wollen Sie die Mieter importieren", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Mietflaechenmanagement.MieterImportSelviVo(m_ds)
+            Mietflaechenmanagement.MieterImportMagMeldatia(m_ds)
         End If
     End Sub
 
     Private Sub cmdBrunnenImport_Click(sender As Object, e As EventArgs) Handles cmdBrunnenImport.Click
         If MsgBox("Wollen Sie die Brunnen importieren", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Liegenschaftsmanagement.BrunnenImportSelviVo(m_ds)
+            Liegenschaftsmanagement.BrunnenImportMagMeldatia(m_ds)
         End If
     End Sub
 
     Private Sub cmdImportBrunnenObjekt_Click(sender As Object, e As EventArgs) Handles cmdImportBrunnenObjekt.Click
         If MsgBox("Wollen Sie die Brunnen importieren(Objekt)", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Objektmanagement.BrunnenImportSelviVoObjekte(m_ds)
+            Objektmanagement.BrunnenImportMagMeldatiaObjekte(m_ds)
         End If
     End Sub
     Private Sub cmdPersImportOBSARIA_Click(sender As Object, e As EventArgs) Handles cmdPersImportOBSARIA.Click
@@ -320,7 +320,7 @@ Partial Public Class DMMain
 
     Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
         If MsgBox("Wollen Sie das DatumBeginn automatisch setzen", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Energiemanagement.LROOE_UpdateZaehlerBeginndatum(m_ds)
+            Energiemanagement.DRARALIO_UpdateZaehlerBeginndatum(m_ds)
         End If
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class DMMain
 
     Private Sub Button29_Click(sender As Object, e As EventArgs) Handles Button29.Click
         If MsgBox("Wollen Sie den IKG import starten", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Prozessdokumente.ImportIKG_Rechnungen(m_ds)
+            Prozessdokumente.ImportLANSAFEN_Rechnungen(m_ds)
         End If
     End Sub
 
@@ -382,7 +382,7 @@ Partial Public Class DMMain
     ''' Runs without a confirmation prompt.
     ''' </summary>
     Private Sub Button31_Click(sender As Object, e As EventArgs) Handles Button31.Click
-        Umweltmanagement.UpdateUmweltdatenLROOE(m_ds)
+        Umweltmanagement.UpdateUmweltdatenDRARALIO(m_ds)
     End Sub
 
     Private Sub Button32_Click(sender As Object, e As EventArgs) Handles Button32.Click
@@ -391,9 +391,9 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdFSWDokumente_Click(sender As Object, e As EventArgs) Handles cmdFSWDokumente.Click
+    Private Sub cmdFSWDokumente_Click(sender As Object, e As EventArgs) Handles cmdJALLERIXDokumente.Click
         If MsgBox("Wollen Sie das Update FSW  starten", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Allgemein.UpdateFSWDokumente(m_ds)
+            Allgemein.UpdateJALLERIXDokumente(m_ds)
         End If
     End Sub
 
@@ -417,7 +417,7 @@ Partial Public Class DMMain
         If result = MsgBoxResult.Yes Then
             ' Both text box values are passed exactly as typed. Nothing here checks whether they
             ' are empty.
-            Prozessdokumente.LROOE_ImportDokumente(m_ds, tbLrooeImport.Text, tbImportPfadLROOE.Text)
+            Prozessdokumente.DRARALIO_ImportDokumente(m_ds, tbDraralioImport.Text, tbImportPfadDRARALIO.Text)
         End If
     End Sub
     Private Sub Button36_Click(sender As Object, e As EventArgs) Handles Button36.Click
@@ -426,14 +426,14 @@ Partial Public Class DMMain
         If result = MsgBoxResult.Yes Then
             ' Reads the same two text boxes as the import above, so the check runs against the
             ' same inputs.
-            Prozessdokumente.LROOE_ImportDokumenteUeberpruefung(m_ds, tbLrooeImport.Text, tbImportPfadLROOE.Text)
+            Prozessdokumente.DRARALIO_ImportDokumenteUeberpruefung(m_ds, tbDraralioImport.Text, tbImportPfadDRARALIO.Text)
         End If
     End Sub
     Private Sub Button37_Click(sender As Object, e As EventArgs) Handles Button37.Click
         Dim result As MsgBoxResult = MsgBox("Wollen Sie die Schlagwörter aktualisieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
 
         If result = MsgBoxResult.Yes Then
-            Prozessdokumente.LROOE_Schlagwoerter(m_ds)
+            Prozessdokumente.DRARALIO_Schlagwoerter(m_ds)
         End If
     End Sub
 
@@ -449,13 +449,13 @@ Partial Public Class DMMain
 
     Private Sub Button39_Click(sender As Object, e As EventArgs) Handles Button39.Click
         If MsgBox("Wollen Sie die hgts automatisch ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Energiemanagement.LROOE_UpdateInsertHGTs(m_ds)
+            Energiemanagement.DRARALIO_UpdateInsertHGTs(m_ds)
         End If
     End Sub
 
     Private Sub Button40_Click(sender As Object, e As EventArgs) Handles Button40.Click
         If MsgBox("Wollen Sie die Wohnungszuweisungen importieren", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Prozessdokumente.ImportLROOEWohnugszuweisungen(m_ds)
+            Prozessdokumente.ImportDRARALIOWohnugszuweisungen(m_ds)
         End If
     End Sub
 
@@ -463,7 +463,7 @@ Partial Public Class DMMain
         Dim result As MsgBoxResult = MsgBox("Wollen Sie die Vertragsdaten importieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
 
         If result = MsgBoxResult.Yes Then
-            Prozessdokumente.RBI_ImportDokumente(m_ds)
+            Prozessdokumente.VELDALIX_ImportDokumente(m_ds)
         End If
     End Sub
 

@@ -1,5 +1,5 @@
 Partial Class DMMain
-    Inherits ISH.PlugInLib.AbstractPlugInUC
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
     Friend WithEvents cmdImportFirmenSparkasse As Button
     Friend WithEvents TextBox25 As TextBox

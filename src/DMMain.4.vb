@@ -1,17 +1,17 @@
-Imports ISH.XMLStructure
+Imports TORTERIO.XMLStructure
 Imports CommonUIControls
 Imports RKVView.BLL
 Imports System.Windows.Forms
 
 Partial Public Class DMMain
-    Inherits ISH.PlugInLib.AbstractPlugInUC
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
     Friend WithEvents tbimportBuchLrooe As System.Windows.Forms.TextBox
 
     Private Sub Button43_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button43.Click
 
         If MsgBox("Wollen Sie die Büchermanagementdaten importieren, LROOE", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Buechermanagement.BuechermanagmentImportLROOE(m_ds, tbimportBuchLrooe.Text)
+            Buechermanagement.BuechermanagmentImportDRARALIO(m_ds, tbimportBuchDraralio.Text)
         End If
 
     End Sub
@@ -29,18 +29,18 @@ Partial Public Class DMMain
             ' during this run. A category listed twice in the template would therefore be
             ' inserted twice per object.
             Dim tblDestinaton As DataTable = m_ds.RunQuery("SELECT RKVID, Kategorie, Beschreibung, PNR FROM T_OBJEKT_VERANTWORTLICHE")
-            Dim InsertUpateManager As ISH.BLL.InsertUpateManager
+            Dim InsertUpateManager As TORTERIO.BLL.InsertUpateManager
             For Each rowObject As DataRow In tblObjekte.Rows
                 For Each rowSource As DataRow In tblSource.Rows
                     ' An object is skipped for a category it already has, so the template
                     ' object itself and earlier runs cause no duplicates. The key is built as
                     ' LIEGID-OBJID.
                     If tblDestinaton.Select("RKVID='" & rowObject("LIEGID") & "-" & rowObject("OBJID") & "' AND Kategorie='" & rowSource("Kategorie") & "'").Length < 1 Then
-                        InsertUpateManager = New ISH.BLL.InsertUpateManager(m_ds, "T_OBJEKT_VERANTWORTLICHE")
+                        InsertUpateManager = New TORTERIO.BLL.InsertUpateManager(m_ds, "T_OBJEKT_VERANTWORTLICHE")
                         InsertUpateManager.AddDataParameter("RKVID", rowObject("LIEGID") & "-" & rowObject("OBJID"))
                         InsertUpateManager.AddDataParameter("Kategorie", rowSource("Kategorie"))
                         InsertUpateManager.AddDataParameter("Beschreibung", rowSource("Beschreibung"))
-                        InsertUpateManager.AddDataParameter("CRUID", LROOESecurityProvider.CurrentUser.ID)
+                        InsertUpateManager.AddDataParameter("CRUID", DRARALIOSecurityProvider.CurrentUser.ID)
                         InsertUpateManager.AddDataParameter("CRDAT", Now)
                         InsertUpateManager.PerformInsert()
                     End If
@@ -56,7 +56,7 @@ Partial Public Class DMMain
 
     Private Sub Button44_Click(sender As Object, e As EventArgs) Handles Button44.Click
         If MsgBox("Wollen Sie die Energidaten anpassen?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Energiemanagement.LROOE_UpddateHGTBezeichnung(m_ds)
+            Energiemanagement.DRARALIO_UpddateHGTBezeichnung(m_ds)
         End If
     End Sub
 

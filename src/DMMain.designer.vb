@@ -1,5 +1,5 @@
 Partial Class DMMain
-    Inherits ISH.PlugInLib.AbstractPlugInUC
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
     'Hinweis: Für die folgende Prozedur ist der Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.
@@ -120,9 +120,9 @@ Partial Class DMMain
         Me.cmdKombiWeist = New System.Windows.Forms.Button()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.Button1 = New System.Windows.Forms.Button()
-        Me.cmdImportMagStPoelten = New System.Windows.Forms.Button()
+        Me.cmdImportMagStRaltelix = New System.Windows.Forms.Button()
         Me.TextBox8 = New System.Windows.Forms.TextBox()
-        Me.cmdEnergiePoelten = New System.Windows.Forms.Button()
+        Me.cmdEnergieRaltelix = New System.Windows.Forms.Button()
         Me.TextBox22 = New System.Windows.Forms.TextBox()
         Me.Button21 = New System.Windows.Forms.Button()
         Me.TextBox55 = New System.Windows.Forms.TextBox()
@@ -659,7 +659,7 @@ Partial Class DMMain
         '
         'TextBox17
         '
-        Me.TextBox17.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox17.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox17.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox17.Location = New System.Drawing.Point(114, 3)
         Me.TextBox17.Multiline = True
@@ -680,7 +680,7 @@ Partial Class DMMain
         '
         'TextBox18
         '
-        Me.TextBox18.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox18.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox18.Location = New System.Drawing.Point(114, 135)
         Me.TextBox18.Multiline = True
         Me.TextBox18.Name = "TextBox18"
@@ -699,7 +699,7 @@ Partial Class DMMain
         '
         'TextBox36
         '
-        Me.TextBox36.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox36.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox36.Location = New System.Drawing.Point(114, 81)
         Me.TextBox36.Multiline = True
         Me.TextBox36.Name = "TextBox36"
@@ -709,7 +709,7 @@ Partial Class DMMain
         '
         'TextBox44
         '
-        Me.TextBox44.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox44.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox44.Location = New System.Drawing.Point(114, 359)
         Me.TextBox44.Multiline = True
         Me.TextBox44.Name = "TextBox44"
@@ -810,7 +810,7 @@ Partial Class DMMain
         '
         'TextBox65
         '
-        Me.TextBox65.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox65.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox65.Location = New System.Drawing.Point(106, 3)
         Me.TextBox65.Multiline = True
         Me.TextBox65.Name = "TextBox65"
@@ -847,7 +847,7 @@ Partial Class DMMain
         '
         'TextBox2
         '
-        Me.TextBox2.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox2.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox2.Location = New System.Drawing.Point(244, 3)
         Me.TextBox2.Multiline = True
@@ -894,7 +894,7 @@ Partial Class DMMain
         '
         'TextBox16
         '
-        Me.TextBox16.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox16.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox16.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox16.Location = New System.Drawing.Point(172, 3)
         Me.TextBox16.Multiline = True
@@ -955,7 +955,7 @@ Partial Class DMMain
         '
         'TextBox50
         '
-        Me.TextBox50.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox50.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox50.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox50.Location = New System.Drawing.Point(135, 3)
         Me.TextBox50.Multiline = True
@@ -975,7 +975,7 @@ Partial Class DMMain
         '
         'TextBox53
         '
-        Me.TextBox53.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox53.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox53.Location = New System.Drawing.Point(135, 104)
         Me.TextBox53.Multiline = True
         Me.TextBox53.Name = "TextBox53"
@@ -994,7 +994,7 @@ Partial Class DMMain
         '
         'TextBox54
         '
-        Me.TextBox54.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox54.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox54.Location = New System.Drawing.Point(135, 222)
         Me.TextBox54.Multiline = True
         Me.TextBox54.Name = "TextBox54"
@@ -1043,7 +1043,7 @@ Partial Class DMMain
         '
         'TextBox59
         '
-        Me.TextBox59.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox59.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox59.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox59.Location = New System.Drawing.Point(140, 3)
         Me.TextBox59.Multiline = True
@@ -1106,7 +1106,7 @@ Partial Class DMMain
         '
         'TextBox20
         '
-        Me.TextBox20.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox20.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox20.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox20.Location = New System.Drawing.Point(173, 3)
         Me.TextBox20.Multiline = True
@@ -1143,7 +1143,7 @@ Partial Class DMMain
         '
         'TextBox31
         '
-        Me.TextBox31.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox31.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox31.Location = New System.Drawing.Point(173, 83)
         Me.TextBox31.Multiline = True
         Me.TextBox31.Name = "TextBox31"
@@ -1181,7 +1181,7 @@ Partial Class DMMain
         '
         'TextBox6
         '
-        Me.TextBox6.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox6.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox6.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox6.Location = New System.Drawing.Point(130, 3)
         Me.TextBox6.Multiline = True
@@ -1201,7 +1201,7 @@ Partial Class DMMain
         '
         'TextBox57
         '
-        Me.TextBox57.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox57.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox57.Location = New System.Drawing.Point(130, 258)
         Me.TextBox57.Multiline = True
         Me.TextBox57.Name = "TextBox57"
@@ -1259,7 +1259,7 @@ Partial Class DMMain
         '
         'TextBox11
         '
-        Me.TextBox11.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox11.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox11.Location = New System.Drawing.Point(160, 163)
         Me.TextBox11.Multiline = True
         Me.TextBox11.Name = "TextBox11"
@@ -1278,7 +1278,7 @@ Partial Class DMMain
         '
         'TextBox9
         '
-        Me.TextBox9.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox9.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox9.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox9.Location = New System.Drawing.Point(160, 3)
         Me.TextBox9.Multiline = True
@@ -1299,7 +1299,7 @@ Partial Class DMMain
         '
         'TextBox10
         '
-        Me.TextBox10.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox10.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox10.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox10.Location = New System.Drawing.Point(160, 83)
         Me.TextBox10.Multiline = True
@@ -1328,7 +1328,7 @@ Partial Class DMMain
         '
         'TextBox12
         '
-        Me.TextBox12.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox12.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox12.Location = New System.Drawing.Point(160, 243)
         Me.TextBox12.Multiline = True
         Me.TextBox12.Name = "TextBox12"
@@ -1347,7 +1347,7 @@ Partial Class DMMain
         '
         'TextBox69
         '
-        Me.TextBox69.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox69.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox69.Location = New System.Drawing.Point(160, 287)
         Me.TextBox69.Multiline = True
         Me.TextBox69.Name = "TextBox69"
@@ -1377,9 +1377,9 @@ Partial Class DMMain
         Me.TableLayoutPanel1.Controls.Add(Me.cmdKombiWeist, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.TextBox1, 1, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.Button1, 0, 1)
-        Me.TableLayoutPanel1.Controls.Add(Me.cmdImportMagStPoelten, 0, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.cmdImportMagStRaltelix, 0, 2)
         Me.TableLayoutPanel1.Controls.Add(Me.TextBox8, 1, 2)
-        Me.TableLayoutPanel1.Controls.Add(Me.cmdEnergiePoelten, 0, 3)
+        Me.TableLayoutPanel1.Controls.Add(Me.cmdEnergieRaltelix, 0, 3)
         Me.TableLayoutPanel1.Controls.Add(Me.TextBox22, 1, 3)
         Me.TableLayoutPanel1.Controls.Add(Me.Button21, 0, 4)
         Me.TableLayoutPanel1.Controls.Add(Me.TextBox55, 1, 4)
@@ -1407,7 +1407,7 @@ Partial Class DMMain
         '
         'TextBox4
         '
-        Me.TextBox4.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox4.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox4.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox4.Location = New System.Drawing.Point(178, 114)
         Me.TextBox4.Multiline = True
@@ -1427,7 +1427,7 @@ Partial Class DMMain
         '
         'TextBox1
         '
-        Me.TextBox1.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox1.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox1.Location = New System.Drawing.Point(178, 3)
         Me.TextBox1.Multiline = True
@@ -1447,16 +1447,16 @@ Partial Class DMMain
         '
         'cmdImportMagStPoelten
         '
-        Me.cmdImportMagStPoelten.Location = New System.Drawing.Point(3, 147)
-        Me.cmdImportMagStPoelten.Name = "cmdImportMagStPoelten"
-        Me.cmdImportMagStPoelten.Size = New System.Drawing.Size(133, 23)
-        Me.cmdImportMagStPoelten.TabIndex = 4
-        Me.cmdImportMagStPoelten.Text = "Import Mag. St.Pölten"
-        Me.cmdImportMagStPoelten.UseVisualStyleBackColor = True
+        Me.cmdImportMagStRaltelix.Location = New System.Drawing.Point(3, 147)
+        Me.cmdImportMagStRaltelix.Name = "cmdImportMagStPoelten"
+        Me.cmdImportMagStRaltelix.Size = New System.Drawing.Size(133, 23)
+        Me.cmdImportMagStRaltelix.TabIndex = 4
+        Me.cmdImportMagStRaltelix.Text = "Import Mag. St.Pölten"
+        Me.cmdImportMagStRaltelix.UseVisualStyleBackColor = True
         '
         'TextBox8
         '
-        Me.TextBox8.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox8.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox8.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox8.Location = New System.Drawing.Point(178, 147)
         Me.TextBox8.Multiline = True
@@ -1467,16 +1467,16 @@ Partial Class DMMain
         '
         'cmdEnergiePoelten
         '
-        Me.cmdEnergiePoelten.Location = New System.Drawing.Point(3, 255)
-        Me.cmdEnergiePoelten.Name = "cmdEnergiePoelten"
-        Me.cmdEnergiePoelten.Size = New System.Drawing.Size(133, 40)
-        Me.cmdEnergiePoelten.TabIndex = 6
-        Me.cmdEnergiePoelten.Text = "Mag. St.Pölten Import Rundsteuergeräte"
-        Me.cmdEnergiePoelten.UseVisualStyleBackColor = True
+        Me.cmdEnergieRaltelix.Location = New System.Drawing.Point(3, 255)
+        Me.cmdEnergieRaltelix.Name = "cmdEnergiePoelten"
+        Me.cmdEnergieRaltelix.Size = New System.Drawing.Size(133, 40)
+        Me.cmdEnergieRaltelix.TabIndex = 6
+        Me.cmdEnergieRaltelix.Text = "Mag. St.Pölten Import Rundsteuergeräte"
+        Me.cmdEnergieRaltelix.UseVisualStyleBackColor = True
         '
         'TextBox22
         '
-        Me.TextBox22.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox22.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox22.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox22.Location = New System.Drawing.Point(178, 255)
         Me.TextBox22.Multiline = True
@@ -1498,7 +1498,7 @@ Partial Class DMMain
         '
         'TextBox55
         '
-        Me.TextBox55.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox55.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox55.Location = New System.Drawing.Point(178, 340)
         Me.TextBox55.Multiline = True
         Me.TextBox55.Name = "TextBox55"
@@ -1517,7 +1517,7 @@ Partial Class DMMain
         '
         'TextBox70
         '
-        Me.TextBox70.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox70.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox70.Location = New System.Drawing.Point(178, 406)
         Me.TextBox70.Multiline = True
         Me.TextBox70.Name = "TextBox70"
@@ -1537,7 +1537,7 @@ Partial Class DMMain
         '
         'TextBox73
         '
-        Me.TextBox73.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox73.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox73.Location = New System.Drawing.Point(178, 510)
         Me.TextBox73.Multiline = True
         Me.TextBox73.Name = "TextBox73"
@@ -1557,7 +1557,7 @@ Partial Class DMMain
         '
         'TextBox75
         '
-        Me.TextBox75.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox75.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox75.Location = New System.Drawing.Point(178, 458)
         Me.TextBox75.Multiline = True
         Me.TextBox75.Name = "TextBox75"
@@ -1607,7 +1607,7 @@ Partial Class DMMain
         '
         'TextBox49
         '
-        Me.TextBox49.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox49.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox49.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox49.Location = New System.Drawing.Point(140, 316)
         Me.TextBox49.Multiline = True
@@ -1620,7 +1620,7 @@ Partial Class DMMain
         '
         'TextBox28
         '
-        Me.TextBox28.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox28.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox28.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox28.Location = New System.Drawing.Point(140, 190)
         Me.TextBox28.Multiline = True
@@ -1632,7 +1632,7 @@ Partial Class DMMain
         '
         'TextBox26
         '
-        Me.TextBox26.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox26.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox26.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox26.Location = New System.Drawing.Point(140, 63)
         Me.TextBox26.Multiline = True
@@ -1661,7 +1661,7 @@ Partial Class DMMain
         '
         'TextBox25
         '
-        Me.TextBox25.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox25.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox25.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox25.Location = New System.Drawing.Point(140, 3)
         Me.TextBox25.Multiline = True
@@ -1682,7 +1682,7 @@ Partial Class DMMain
         '
         'TextBox27
         '
-        Me.TextBox27.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox27.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox27.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox27.Location = New System.Drawing.Point(140, 123)
         Me.TextBox27.Multiline = True
@@ -1738,7 +1738,7 @@ Partial Class DMMain
         '
         'TextBox39
         '
-        Me.TextBox39.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox39.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox39.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox39.Location = New System.Drawing.Point(154, 3)
         Me.TextBox39.Multiline = True
@@ -1795,7 +1795,7 @@ Partial Class DMMain
         '
         'TextBox47
         '
-        Me.TextBox47.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox47.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox47.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox47.Location = New System.Drawing.Point(129, 3)
         Me.TextBox47.Multiline = True
@@ -1838,7 +1838,7 @@ Partial Class DMMain
         '
         'TextBox37
         '
-        Me.TextBox37.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox37.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox37.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox37.Location = New System.Drawing.Point(143, 196)
         Me.TextBox37.Multiline = True
@@ -1858,7 +1858,7 @@ Partial Class DMMain
         '
         'TextBox30
         '
-        Me.TextBox30.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox30.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox30.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox30.Location = New System.Drawing.Point(143, 3)
         Me.TextBox30.Multiline = True
@@ -1921,7 +1921,7 @@ Partial Class DMMain
         '
         'TextBox34
         '
-        Me.TextBox34.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox34.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox34.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox34.Location = New System.Drawing.Point(137, 321)
         Me.TextBox34.Multiline = True
@@ -1932,7 +1932,7 @@ Partial Class DMMain
         '
         'TextBox14
         '
-        Me.TextBox14.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox14.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox14.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox14.Location = New System.Drawing.Point(137, 313)
         Me.TextBox14.Multiline = True
@@ -1953,7 +1953,7 @@ Partial Class DMMain
         '
         'TextBox5
         '
-        Me.TextBox5.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox5.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox5.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox5.Location = New System.Drawing.Point(137, 3)
         Me.TextBox5.Multiline = True
@@ -1973,7 +1973,7 @@ Partial Class DMMain
         '
         'TextBox15
         '
-        Me.TextBox15.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox15.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox15.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox15.Location = New System.Drawing.Point(137, 230)
         Me.TextBox15.Multiline = True
@@ -1994,7 +1994,7 @@ Partial Class DMMain
         '
         'TextBox32
         '
-        Me.TextBox32.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox32.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox32.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox32.Location = New System.Drawing.Point(137, 83)
         Me.TextBox32.Multiline = True
@@ -2051,7 +2051,7 @@ Partial Class DMMain
         '
         'TextBox43
         '
-        Me.TextBox43.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox43.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox43.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox43.Location = New System.Drawing.Point(137, 404)
         Me.TextBox43.Multiline = True
@@ -2081,7 +2081,7 @@ Partial Class DMMain
         '
         'TextBox56
         '
-        Me.TextBox56.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox56.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox56.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox56.Location = New System.Drawing.Point(137, 476)
         Me.TextBox56.Multiline = True
@@ -2120,7 +2120,7 @@ Partial Class DMMain
         '
         'TextBox42
         '
-        Me.TextBox42.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox42.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox42.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox42.Location = New System.Drawing.Point(137, 181)
         Me.TextBox42.Multiline = True
@@ -2132,7 +2132,7 @@ Partial Class DMMain
         '
         'TextBox13
         '
-        Me.TextBox13.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox13.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox13.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox13.Location = New System.Drawing.Point(137, 3)
         Me.TextBox13.Multiline = True
@@ -2191,7 +2191,7 @@ Partial Class DMMain
         '
         'TextBox45
         '
-        Me.TextBox45.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox45.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox45.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox45.Location = New System.Drawing.Point(139, 68)
         Me.TextBox45.Multiline = True
@@ -2212,7 +2212,7 @@ Partial Class DMMain
         '
         'TextBox38
         '
-        Me.TextBox38.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox38.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox38.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox38.Location = New System.Drawing.Point(139, 3)
         Me.TextBox38.Multiline = True
@@ -2267,7 +2267,7 @@ Partial Class DMMain
         '
         'TextBox48
         '
-        Me.TextBox48.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox48.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox48.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox48.Location = New System.Drawing.Point(159, 339)
         Me.TextBox48.Multiline = True
@@ -2279,7 +2279,7 @@ Partial Class DMMain
         '
         'TextBox21
         '
-        Me.TextBox21.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox21.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox21.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox21.Location = New System.Drawing.Point(159, 171)
         Me.TextBox21.Multiline = True
@@ -2290,7 +2290,7 @@ Partial Class DMMain
         '
         'TextBox7
         '
-        Me.TextBox7.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox7.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox7.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox7.Location = New System.Drawing.Point(159, 3)
         Me.TextBox7.Multiline = True
@@ -2330,7 +2330,7 @@ Partial Class DMMain
         '
         'TextBox46
         '
-        Me.TextBox46.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox46.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox46.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox46.Location = New System.Drawing.Point(159, 435)
         Me.TextBox46.Multiline = True
@@ -2397,7 +2397,7 @@ Partial Class DMMain
         '
         'TextBox51
         '
-        Me.TextBox51.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox51.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox51.Location = New System.Drawing.Point(156, 266)
         Me.TextBox51.Multiline = True
         Me.TextBox51.Name = "TextBox51"
@@ -2416,7 +2416,7 @@ Partial Class DMMain
         '
         'TextBox19
         '
-        Me.TextBox19.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox19.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox19.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox19.Location = New System.Drawing.Point(156, 3)
         Me.TextBox19.Multiline = True
@@ -2438,7 +2438,7 @@ Partial Class DMMain
         '
         'TextBox23
         '
-        Me.TextBox23.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox23.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox23.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox23.Location = New System.Drawing.Point(156, 65)
         Me.TextBox23.Multiline = True
@@ -2478,7 +2478,7 @@ Partial Class DMMain
         '
         'TextBox24
         '
-        Me.TextBox24.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox24.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox24.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox24.Location = New System.Drawing.Point(156, 111)
         Me.TextBox24.Multiline = True
@@ -2489,7 +2489,7 @@ Partial Class DMMain
         '
         'TextBox40
         '
-        Me.TextBox40.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox40.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox40.Location = New System.Drawing.Point(156, 216)
         Me.TextBox40.Multiline = True
         Me.TextBox40.Name = "TextBox40"
@@ -2528,7 +2528,7 @@ Partial Class DMMain
         '
         'TextBox52
         '
-        Me.TextBox52.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox52.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox52.Location = New System.Drawing.Point(156, 298)
         Me.TextBox52.Multiline = True
         Me.TextBox52.Name = "TextBox52"
@@ -2548,7 +2548,7 @@ Partial Class DMMain
         '
         'TextBox60
         '
-        Me.TextBox60.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox60.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox60.Location = New System.Drawing.Point(156, 365)
         Me.TextBox60.Multiline = True
         Me.TextBox60.Name = "TextBox60"
@@ -2559,7 +2559,7 @@ Partial Class DMMain
         '
         'TextBox61
         '
-        Me.TextBox61.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox61.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox61.Location = New System.Drawing.Point(156, 419)
         Me.TextBox61.Multiline = True
         Me.TextBox61.Name = "TextBox61"
@@ -2630,7 +2630,7 @@ Partial Class DMMain
         '
         'TextBox64
         '
-        Me.TextBox64.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox64.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox64.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox64.Location = New System.Drawing.Point(291, 3)
         Me.TextBox64.Multiline = True
@@ -2642,7 +2642,7 @@ Partial Class DMMain
         '
         'TextBox72
         '
-        Me.TextBox72.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox72.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox72.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox72.Location = New System.Drawing.Point(291, 399)
         Me.TextBox72.Multiline = True
@@ -2665,7 +2665,7 @@ Partial Class DMMain
         '
         'TextBox68
         '
-        Me.TextBox68.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox68.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox68.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox68.Location = New System.Drawing.Point(291, 181)
         Me.TextBox68.Multiline = True
@@ -2757,7 +2757,7 @@ Partial Class DMMain
         '
         'TextBox71
         '
-        Me.TextBox71.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox71.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox71.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox71.Location = New System.Drawing.Point(291, 333)
         Me.TextBox71.Multiline = True
@@ -2836,7 +2836,7 @@ Partial Class DMMain
         '
         'TextBox35
         '
-        Me.TextBox35.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox35.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox35.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox35.Location = New System.Drawing.Point(123, 3)
         Me.TextBox35.Multiline = True
@@ -2866,7 +2866,7 @@ Partial Class DMMain
         '
         'TextBox58
         '
-        Me.TextBox58.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox58.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox58.Location = New System.Drawing.Point(123, 183)
         Me.TextBox58.Multiline = True
         Me.TextBox58.Name = "TextBox58"
@@ -2886,7 +2886,7 @@ Partial Class DMMain
         '
         'TextBox62
         '
-        Me.TextBox62.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox62.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox62.Location = New System.Drawing.Point(123, 333)
         Me.TextBox62.Multiline = True
         Me.TextBox62.Name = "TextBox62"
@@ -2928,7 +2928,7 @@ Partial Class DMMain
         '
         'TextBox74
         '
-        Me.TextBox74.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox74.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox74.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox74.Location = New System.Drawing.Point(272, 42)
         Me.TextBox74.Multiline = True
@@ -2941,7 +2941,7 @@ Partial Class DMMain
         '
         'TextBox3
         '
-        Me.TextBox3.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox3.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox3.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox3.Location = New System.Drawing.Point(272, 3)
         Me.TextBox3.Multiline = True
@@ -3008,7 +3008,7 @@ Partial Class DMMain
         '
         'TextBox33
         '
-        Me.TextBox33.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox33.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox33.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox33.Location = New System.Drawing.Point(123, 179)
         Me.TextBox33.Multiline = True
@@ -3029,7 +3029,7 @@ Partial Class DMMain
         '
         'TextBox29
         '
-        Me.TextBox29.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox29.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox29.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox29.Location = New System.Drawing.Point(123, 3)
         Me.TextBox29.Multiline = True
@@ -3091,7 +3091,7 @@ Partial Class DMMain
         '
         'TextBox41
         '
-        Me.TextBox41.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox41.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox41.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox41.Location = New System.Drawing.Point(161, 3)
         Me.TextBox41.Multiline = True
@@ -3112,7 +3112,7 @@ Partial Class DMMain
         '
         'TextBox66
         '
-        Me.TextBox66.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox66.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox66.Location = New System.Drawing.Point(161, 72)
         Me.TextBox66.Multiline = True
         Me.TextBox66.Name = "TextBox66"
@@ -3131,7 +3131,7 @@ Partial Class DMMain
         '
         'TextBox67
         '
-        Me.TextBox67.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox67.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox67.Location = New System.Drawing.Point(161, 157)
         Me.TextBox67.Multiline = True
         Me.TextBox67.Name = "TextBox67"
@@ -3177,7 +3177,7 @@ Partial Class DMMain
         '
         'TextBox63
         '
-        Me.TextBox63.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox63.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox63.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox63.Location = New System.Drawing.Point(161, 3)
         Me.TextBox63.Multiline = True
@@ -3227,7 +3227,7 @@ Partial Class DMMain
         '
         'TextBox76
         '
-        Me.TextBox76.BackColor = Global.ISH.ISH_Theming.Theming.CurrentTheme.InfoColor
+        Me.TextBox76.BackColor = Global.TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.InfoColor
         Me.TextBox76.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TextBox76.Location = New System.Drawing.Point(161, 3)
         Me.TextBox76.Multiline = True

@@ -2,7 +2,7 @@ Imports System.Drawing.Text
 Imports Microsoft.VisualBasic.FileIO
 Public Class Kostenstellenmanagement
 
-    Public Shared Sub KostenstellenLormetia(ds As ISH.XMLStructure.ISHDataSource)
+    Public Shared Sub KostenstellenLormetia(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Try
             Dim filename1 As String = "D:\Firma\Lormetia\Kostenstellen.xlsx"
             Dim oExcel As Object = CreateObject("Excel.Application")
@@ -42,7 +42,7 @@ Public Class Kostenstellenmanagement
                 If mapping.ContainsKey(f1) AndAlso mapping2.ContainsKey(f2) Then
                     log += Right("0000" + f1, 4) + ";" + f2 + ";" + mapping(f1) + ";" + mapping2(f2) + vbCrLf
 
-                    Dim manager As New ISH.BLL.InsertUpateManager(ds, "T_kosten")
+                    Dim manager As New TORTERIO.BLL.InsertUpateManager(ds, "T_kosten")
 
                     ' The sub-code is zero-padded to four digits, e.g. area "12" and sub-code "7"
                     ' give ID "120007".
@@ -70,13 +70,13 @@ Public Class Kostenstellenmanagement
             oExcel = Nothing
 
         Catch ex As Exception
-            ISH.LogHandler.ShowError(GetType(Kostenstellenmanagement), " " + vbCrLf + ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(Kostenstellenmanagement), " " + vbCrLf + ex.Message, ex)
         End Try
     End Sub
 
 
 
-    Public Shared Sub KostenstellenDruckerTORRETEC(ds As ISH.XMLStructure.ISHDataSource)
+    Public Shared Sub KostenstellenDruckerTORRETEC(ds As TORTERIO.XMLStructure.TORTERIODataSource)
 
         Try
 
@@ -129,7 +129,7 @@ Public Class Kostenstellenmanagement
             f.Show()
             MsgBox("durch")
         Catch ex As Exception
-            ISH.LogHandler.ShowError(GetType(Kostenstellenmanagement), " " + vbCrLf + ex.Message, ex)
+            TORTERIO.LogHandler.ShowError(GetType(Kostenstellenmanagement), " " + vbCrLf + ex.Message, ex)
         End Try
 
 

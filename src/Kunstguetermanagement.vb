@@ -1,11 +1,11 @@
 Imports System.ComponentModel
-Imports ISH.XMLStructure
+Imports TORTERIO.XMLStructure
 Imports Microsoft.WindowsAPICodePack.Dialogs
 Imports System.IO
 Imports System.Windows
-Imports ISH.PlugInLib
-Imports ISH.BLL
-Imports ISH.BLL.Documents
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.Documents
 
 Public Class Kunstguetermanagement
 
@@ -15,9 +15,9 @@ Public Class Kunstguetermanagement
     ''' </summary>
     Dim WithEvents backgroundworker As New BackgroundWorker
     Dim ProgressBar As ProgressBar
-    Dim m_ds As ISHDataSource
+    Dim m_ds As TORTERIODataSource
 
-    Public Sub CheckImportData(ds As ISHDataSource, progbar As ProgressBar)
+    Public Sub CheckImportData(ds As TORTERIODataSource, progbar As ProgressBar)
         Dim cofd As New CommonOpenFileDialog() With {.IsFolderPicker = True}
         ProgressBar = progbar
         m_ds = ds
@@ -222,14 +222,14 @@ Public Class Kunstguetermanagement
             Return html
         End Function
 
-        Public Sub WriteToDB(ds As ISHDataSource)
+        Public Sub WriteToDB(ds As TORTERIODataSource)
             ' The inventory row is inserted before its documents are added.
             WriteKunstData(ds)
             WriteAttachments(ds)
         End Sub
 
-        Public Sub WriteKunstData(ds As ISHDataSource)
-            Dim ium As New ISH.BLL.InsertUpateManager(ds, "T_KU_INVENTAR")
+        Public Sub WriteKunstData(ds As TORTERIODataSource)
+            Dim ium As New TORTERIO.BLL.InsertUpateManager(ds, "T_KU_INVENTAR")
 
             ium.AddDataParameter("serialnr", ID)
             ium.AddDataParameter("bezeichnung", Thema)
@@ -242,7 +242,7 @@ Public Class Kunstguetermanagement
 
             ium.PerformInsert()
         End Sub
-        Public Sub WriteAttachments(ds As ISHDataSource)
+        Public Sub WriteAttachments(ds As TORTERIODataSource)
             For Each file In Attachments
                 Dim extension = Path.GetExtension(file).ToLower
                 ' The extension is lowercased first. Any other type is stored as an ordinary
@@ -255,21 +255,21 @@ Public Class Kunstguetermanagement
             Next
         End Sub
 
-        Public Sub WriteFileToDB(ds As ISHDataSource, path As String)
+        Public Sub WriteFileToDB(ds As TORTERIODataSource, path As String)
             Dim pDoc = New Document()
             pDoc.Word = GarlaRenWord.Standard 'Office Standard
             pDoc.Category = 2075 ' Sonstige Dokumente
             WriteDocumentToDB(ds, pDoc, path)
         End Sub
 
-        Private Sub WritePictureToDB(ds As ISHDataSource, path As String)
+        Private Sub WritePictureToDB(ds As TORTERIODataSource, path As String)
             Dim pDoc = New Document()
             pDoc.Word = GarlaRenWord.Abbildung 'Abbildung
             pDoc.Category = 2075 ' Sonstige Dokumente
             WriteDocumentToDB(ds, pDoc, path)
         End Sub
 
-        Public Sub WriteDocumentToDB(ds As ISHDataSource, tDoc As Document, path As String)
+        Public Sub WriteDocumentToDB(ds As TORTERIODataSource, tDoc As Document, path As String)
             tDoc.SourceFile = path
             tDoc.Bezeichnung = IO.Path.GetFileNameWithoutExtension(path)
             ' Attachments are linked to the artwork through Nummer, so Thema must be parsed before
@@ -281,7 +281,7 @@ Public Class Kunstguetermanagement
 
             ' When database documents are off, DataType keeps the Document default.
             If DocumentHelper.UseDatabaseDocuments Then
-                tDoc.DataType = ISH.BLL.Documents.DocumentHelper.DocumentDataType.Database
+                tDoc.DataType = TORTERIO.BLL.Documents.DocumentHelper.DocumentDataType.Database
             End If
 
             ' Do not forget to add Document to LBS

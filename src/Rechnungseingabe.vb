@@ -1,5 +1,5 @@
-Imports ISH
-Imports ISH.XMLStructure
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
 
 ''' <summary>
 ''' Imports invoice rows from fixed Excel workbooks into T_RV_RECHNUNGEN. Each method handles one
@@ -11,7 +11,7 @@ Public Class Rechnungseingabe
     ''' Reads sheets "2013" and "2014" by name. Every row gets a fixed 31 December date of its
     ''' sheet's year.
     ''' </summary>
-    Public Shared Sub InsertRechnungSparkasse(ByVal ds As ISHDataSource)
+    Public Shared Sub InsertRechnungSparkasse(ByVal ds As TORTERIODataSource)
         Try
             Dim texterr As String = ""
 
@@ -80,7 +80,7 @@ Public Class Rechnungseingabe
 
                 Dim datum As DateTime
                 datum = New DateTime("2013", "12", "31")
-                Dim iau3 As New ISH.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
+                Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
                 ' The stored id is the 6-character value plus "-001". For example, "000042-001".
                 iau3.AddDataParameter("LiegID", liegid & "-001")
@@ -96,7 +96,7 @@ Public Class Rechnungseingabe
                 iau3.AddDataParameter("mwst", 0)
                 iau3.AddDataParameter("bruttobetrag", nettobetrag)
                 iau3.AddDataParameter("vorbuchnrjahr", 2013)
-                iau3.AddDataParameter("cruid", LROOESecurityProvider.CurrentUser.ID)
+                iau3.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
                 iau3.AddDataParameter("crdat", Now())
 
                 iau3.PerformInsert()
@@ -130,7 +130,7 @@ Public Class Rechnungseingabe
 
                 Dim datum2 As DateTime
                 datum2 = New DateTime("2014", "12", "31")
-                Dim iau4 As New ISH.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
+                Dim iau4 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau4.AddDataParameter("Rechnungstyp", 2)
                 iau4.AddDataParameter("LiegID", liegid & "-001")
                 iau4.AddDataParameter("kostenstellenid", Kstnr2)
@@ -145,7 +145,7 @@ Public Class Rechnungseingabe
                 iau4.AddDataParameter("mwst", 0)
                 iau4.AddDataParameter("bruttobetrag", nettobetrag2)
                 iau4.AddDataParameter("vorbuchnrjahr", 2014)
-                iau4.AddDataParameter("cruid", LROOESecurityProvider.CurrentUser.ID)
+                iau4.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
                 iau4.AddDataParameter("crdat", Now())
 
                 iau4.PerformInsert()
@@ -167,7 +167,7 @@ Public Class Rechnungseingabe
     ''' endings to property ids. Unmatched properties and accounts are logged, and the row is still
     ''' inserted.
     ''' </summary>
-    Public Shared Sub InsertRechnungSparkasse2016(ByVal ds As ISHDataSource)
+    Public Shared Sub InsertRechnungSparkasse2016(ByVal ds As TORTERIODataSource)
         Try
             Dim texterr As String = ""
 
@@ -254,7 +254,7 @@ Public Class Rechnungseingabe
                 ' PerformInsert are not undone by this method.
                 Dim datum As DateTime = CDate(dataarr2013(i, 4))
 
-                Dim iau3 As New ISH.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
+                Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
                 iau3.AddDataParameter("LiegID", liegid & "-001")
                 iau3.AddDataParameter("kostenstellenid", Kstnr)
@@ -279,7 +279,7 @@ Public Class Rechnungseingabe
                         texterr = texterr & "Kontonr. nicht vorhanden " & dataarr2013(i, 10) & vbNewLine
                     End If
                 End If
-                iau3.AddDataParameter("cruid", LROOESecurityProvider.CurrentUser.ID)
+                iau3.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
                 iau3.AddDataParameter("crdat", Now())
 
                 iau3.PerformInsert()
@@ -301,7 +301,7 @@ Public Class Rechnungseingabe
     ''' <summary>
     ''' Same layout and rules as the 2016 import, with 2017 as the booking year.
     ''' </summary>
-    Public Shared Sub InsertRechnungSparkasse2017(ByVal ds As ISHDataSource)
+    Public Shared Sub InsertRechnungSparkasse2017(ByVal ds As TORTERIODataSource)
         Try
             Dim texterr As String = ""
 
@@ -384,7 +384,7 @@ Public Class Rechnungseingabe
                 ' The cell value is converted to a date implicitly. A value that cannot be
                 ' converted throws and ends the import.
                 datum = dataarr2013(i, 4)
-                Dim iau3 As New ISH.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
+                Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
                 iau3.AddDataParameter("LiegID", liegid & "-001")
                 iau3.AddDataParameter("kostenstellenid", Kstnr)
@@ -406,7 +406,7 @@ Public Class Rechnungseingabe
                         texterr = texterr & "Kontonr. nicht vorhanden " & dataarr2013(i, 10) & vbNewLine
                     End If
                 End If
-                iau3.AddDataParameter("cruid", LROOESecurityProvider.CurrentUser.ID)
+                iau3.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
                 iau3.AddDataParameter("crdat", Now())
 
                 iau3.PerformInsert()

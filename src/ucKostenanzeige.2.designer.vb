@@ -1,4 +1,4 @@
-Imports ISH
+Imports TORTERIO
 
 Partial Class ucKostenanzeige
     Inherits System.Windows.Forms.UserControl
@@ -17,48 +17,48 @@ Partial Class ucKostenanzeige
     Friend WithEvents tbJahrBIs As NumericUpDown
     Friend WithEvents TabUebersicht As TabPage
     Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
-    Friend WithEvents dgSummeEnergie As ISH_DataGridView
+    Friend WithEvents dgSummeEnergie As TORTERIO_DataGridView
     Friend WithEvents Label10 As Label
     Friend WithEvents Label13 As Label
     Friend WithEvents Label14 As Label
     Friend WithEvents Label15 As Label
     Friend WithEvents Label16 As Label
-    Friend WithEvents dgSummeAbfall As ISH_DataGridView
-    Friend WithEvents dgSummeProzess As ISH_DataGridView
-    Friend WithEvents dgSummeProjekt As ISH_DataGridView
-    Friend WithEvents dgSummeRechnung As ISH_DataGridView
+    Friend WithEvents dgSummeAbfall As TORTERIO_DataGridView
+    Friend WithEvents dgSummeProzess As TORTERIO_DataGridView
+    Friend WithEvents dgSummeProjekt As TORTERIO_DataGridView
+    Friend WithEvents dgSummeRechnung As TORTERIO_DataGridView
     Friend WithEvents TabEnergie As TabPage
     Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
     Friend WithEvents Label3 As Label
     Friend WithEvents Label17 As Label
-    Friend WithEvents dgEnergieanzeige As ISH_DataGridView
+    Friend WithEvents dgEnergieanzeige As TORTERIO_DataGridView
     Friend WithEvents ChartEnergie As System.Windows.Forms.DataVisualization.Charting.Chart
-    Friend WithEvents dgEnergieAnzeigeENART As ISH_DataGridView
+    Friend WithEvents dgEnergieAnzeigeENART As TORTERIO_DataGridView
     Friend WithEvents ChartEnergieArt As System.Windows.Forms.DataVisualization.Charting.Chart
     Friend WithEvents tabAbfall As TabPage
     Friend WithEvents TableLayoutPanel5 As TableLayoutPanel
     Friend WithEvents Label4 As Label
-    Friend WithEvents dgAbfallmanagement As ISH_DataGridView
+    Friend WithEvents dgAbfallmanagement As TORTERIO_DataGridView
     Friend WithEvents Label7 As Label
-    Friend WithEvents dgAbfallmanagementAbnehmer As ISH_DataGridView
+    Friend WithEvents dgAbfallmanagementAbnehmer As TORTERIO_DataGridView
     Friend WithEvents tabProzess As TabPage
     Friend WithEvents TableLayoutPanel6 As TableLayoutPanel
     Friend WithEvents Label8 As Label
     Friend WithEvents Label5 As Label
-    Friend WithEvents dgprozessdokumente As ISH_DataGridView
-    Friend WithEvents dgprozesseLieg As ISH_DataGridView
+    Friend WithEvents dgprozessdokumente As TORTERIO_DataGridView
+    Friend WithEvents dgprozesseLieg As TORTERIO_DataGridView
     Friend WithEvents tabProjektmanagement As TabPage
     Friend WithEvents TableLayoutPanel7 As TableLayoutPanel
-    Friend WithEvents dgProjekt As ISH_DataGridView
+    Friend WithEvents dgProjekt As TORTERIO_DataGridView
     Friend WithEvents Label6 As Label
     Friend WithEvents tabRechnung As TabPage
     Friend WithEvents TableLayoutPanel8 As TableLayoutPanel
-    Friend WithEvents dgRechnungen As ISH_DataGridView
+    Friend WithEvents dgRechnungen As TORTERIO_DataGridView
     Friend WithEvents Label9 As Label
-    Friend WithEvents dgEnerigeKostenProM2 As ISH_DataGridView
+    Friend WithEvents dgEnerigeKostenProM2 As TORTERIO_DataGridView
     Friend WithEvents Label2 As Label
     Friend WithEvents Label18 As Label
-    Friend WithEvents dgEnergiekostenjem2ENart As ISH_DataGridView
+    Friend WithEvents dgEnergiekostenjem2ENart As TORTERIO_DataGridView
     Friend WithEvents Label19 As Label
     Friend WithEvents tbKostenAuftragSumme As Label
     Friend WithEvents TabMiete As TabPage
@@ -73,6 +73,6 @@ Partial Class ucKostenanzeige
     Friend WithEvents lbM2VermietetKosten As Label
     Friend WithEvents lbM2NichtVermietet As Label
     Friend WithEvents lbM2NichtVermietetKosten As Label
-    Friend WithEvents dgMieteAreal As ISH_DataGridView
+    Friend WithEvents dgMieteAreal As TORTERIO_DataGridView
     Friend WithEvents Label25 As Label
 End Class

@@ -1,6 +1,6 @@
-Imports ISH
+Imports TORTERIO
 Imports System.Windows.Forms
-Imports ISH.XMLStructure.DataSource
+Imports TORTERIO.XMLStructure.DataSource
 Imports GarlaRen.ISHKostenanzeige
 Imports System.Drawing.Drawing2D
 
@@ -14,7 +14,7 @@ Partial Public Class ucKostenanzeige
     ''' </summary>
     Private components As System.ComponentModel.IContainer
 
-    Private m_ds As ISH.XMLStructure.ISHDataSource
+    Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
 
     ''' <summary>
     ''' Runs on both paths: disposing is True when Dispose() is called explicitly and False when
