@@ -1,0 +1,28 @@
+-- Database stand-in, part 1: what SQL Server's dialect has and PostgreSQL lacks, for the statements the
+-- plug-in sends (the data source rewrites the syntax that no function can take).
+create extension if not exists pgcrypto;
+create schema if not exists dbo;
+create schema if not exists di;
+create schema if not exists di_gemdat;
+create schema if not exists torterio_dox;
+create schema if not exists ish_dox;
+create schema if not exists sys;
+
+-- string concatenation with +
+create operator + (leftarg = text, rightarg = text, function = textcat);
+
+create function isnull(anycompatible, anycompatible) returns anycompatible language sql immutable as 'select coalesce($1, $2)';
+create function len(text) returns integer language sql immutable as 'select length(rtrim($1))';
+create function getdate() returns timestamp language sql stable as 'select localtimestamp';
+create function newid() returns uuid language sql volatile as 'select gen_random_uuid()';
+create function year(timestamp) returns integer language sql immutable as 'select extract(year from $1)::integer';
+create function month(timestamp) returns integer language sql immutable as 'select extract(month from $1)::integer';
+-- object_id(name, kind): the table's id, NULL when it does not exist
+create function object_id(text, text) returns oid language sql stable as 'select to_regclass(lower($1))::oid';
+
+-- the host's dates as text: yyyyMMddHHmmss
+create function dbo.ToX14Date(timestamp) returns varchar language sql immutable as 'select to_char($1, ''YYYYMMDDHH24MISS'')';
+create function dbo.FromX14Date(text) returns timestamp language sql immutable as 'select to_timestamp(rpad($1, 14, ''0''), ''YYYYMMDDHH24MISS'')::timestamp';
+
+create view sys.tables as select table_name::text as name, table_schema::text as schema_name
+  from information_schema.tables where table_type = 'BASE TABLE';

@@ -1,0 +1,104 @@
+' Shared test helpers: a clean database per test class, the host example's window with DMMain, a click on a
+' DMMain button as a user makes it, and an answer to every modal window the job opens (its text is kept).
+Imports System.Reflection
+Imports Npgsql
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class Fixture
+    Implements IDisposable
+
+    Public Const Server As String = "Host=127.0.0.1;Port=5433;Username=postgres;"
+    Public ReadOnly ConnectionString As String = Server & "Database=garlaren_test"
+    Public ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), "garlaren-tests", Guid.NewGuid().ToString("N"))
+    Public ReadOnly Messages As New List(Of String)
+    Public Property Answer As DialogResult = DialogResult.Yes
+    Public ReadOnly Window As Form
+    Private ReadOnly m_Timer As New Timer With {.Interval = 100}
+
+    ' A fresh database from stubs/db, the host started on it, its window shown, the working directory set.
+    Public Sub New()
+        Using con As New NpgsqlConnection(Server & "Database=postgres")
+            con.Open()
+            Using cmd As New NpgsqlCommand("drop database if exists garlaren_test with (force); create database garlaren_test", con)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        NpgsqlConnection.ClearAllPools()
+        Dim dbDir = Path.Combine(RepoRoot, "stubs", "db")
+        For Each file In Directory.GetFiles(dbDir, "*.sql").OrderBy(Function(f) f)
+            Execute(IO.File.ReadAllText(file))
+        Next
+        Directory.CreateDirectory(WorkDir)
+        Environment.CurrentDirectory = WorkDir
+        Host.HostProgram.Start(New Dictionary(Of String, String) From {{"FMDatenbank", ConnectionString}}, 7777)
+        Window = Host.HostProgram.CreateWindow()
+        Window.Show()
+        AddHandler m_Timer.Tick, AddressOf AnswerModalWindows
+        m_Timer.Start()
+    End Sub
+
+    Public Shared ReadOnly Property RepoRoot As String
+        Get
+            Dim dir = AppDomain.CurrentDomain.BaseDirectory
+            While Not Directory.Exists(Path.Combine(dir, "stubs", "db"))
+                dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
+            End While
+            Return dir
+        End Get
+    End Property
+
+    Public ReadOnly Property Plugin As GarlaRen.DMMain
+        Get
+            Return Window.Controls.OfType(Of GarlaRen.DMMain)().Single()
+        End Get
+    End Property
+
+    Public Sub Execute(sql As String)
+        Using con As New NpgsqlConnection(ConnectionString), cmd As New NpgsqlCommand(sql, con)
+            con.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function Query(sql As String) As DataTable
+        Dim table As New DataTable
+        Using con As New NpgsqlConnection(ConnectionString), adapter As New NpgsqlDataAdapter(sql, con)
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+
+    ' Selects the tab that holds the control, as a user does, and clicks it.
+    Public Sub Click(name As String)
+        Dim button = CType(Plugin.Controls.Find(name, True).Single(), Button)
+        Dim parent As Control = button
+        While parent IsNot Nothing
+            If TypeOf parent Is TabPage Then CType(parent.Parent, TabControl).SelectedTab = CType(parent, TabPage)
+            parent = parent.Parent
+        End While
+        Application.DoEvents()
+        button.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ' Keeps the text of each modal window and closes it: Answer where it asks, OK where it tells.
+    Private Sub AnswerModalWindows(sender As Object, e As EventArgs)
+        For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+            Dim text = TryCast(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(frm), String)
+            If text Is Nothing Then text = String.Join(vbLf, frm.Controls.OfType(Of TextBox)().Select(Function(t) t.Text))
+            Messages.Add(frm.Text & ": " & text)
+            Dim buttons = frm.GetType().GetField("msgbox_buttons", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(frm)
+            Dim asks = buttons IsNot Nothing AndAlso CType(buttons, MessageBoxButtons) <> MessageBoxButtons.OK
+            frm.DialogResult = If(asks, Answer, DialogResult.OK)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_Timer.Stop()
+        For Each frm In Application.OpenForms.Cast(Of Form)().ToList()
+            frm.Close()
+        Next
+        Window.Dispose()
+    End Sub
+End Class
