@@ -102,3 +102,20 @@ Public Class Fixture
         Window.Dispose()
     End Sub
 End Class
+
+Public Module Workbooks
+    ' Writes a workbook under the exact name a job opens, in the working directory: one sheet per name, rows from row 1.
+    Public Sub Write(fileName As String, ParamArray sheets As (Name As String, Rows As Object()())())
+        Using package As New OfficeOpenXml.ExcelPackage()
+            For Each sheet In sheets
+                Dim ws = package.Workbook.Worksheets.Add(sheet.Name)
+                For r = 0 To sheet.Rows.Length - 1
+                    For c = 0 To sheet.Rows(r).Length - 1
+                        ws.Cells(r + 1, c + 1).Value = sheet.Rows(r)(c)
+                    Next
+                Next
+            Next
+            package.SaveAs(New FileInfo(fileName))
+        End Using
+    End Sub
+End Module
