@@ -55,8 +55,12 @@ Namespace TORTERIO.BLL
     End Class
 
     Public Class FMEnergiemanagement
+        ' The sum of the property's reference sizes of that kind (0: area in m2) valid in the year.
         Public Shared Function GetM2ByJahr(ds As TORTERIODataSource, bezgrId As Integer, jahr As String, liegid As String) As Double
-            Throw New NotImplementedException()
+            Dim value = ds.GetValue("select sum(z.wert) from T_EM_ZUW_BEZGR_EBB z join t_em_ebb e on e.ebb_id = z.ebb_id " &
+                                    "where e.liegid = @liegid and z.bezgr_id = @bezgr and left(z.datumvon, 4) <= @jahr and (z.datumbis is null or left(z.datumbis, 4) >= @jahr)",
+                                    ds.GetNewParameter("liegid", liegid), ds.GetNewParameter("bezgr", bezgrId), ds.GetNewParameter("jahr", jahr))
+            Return If(IsDBNull(value), 0, CDbl(value))
         End Function
     End Class
 

@@ -73,8 +73,8 @@ Namespace TORTERIO.XMLStructure
             Return If(table.Rows.Count > 0, table.Rows(0), Nothing)
         End Function
 
-        Public Function GetValue(sql As String) As Object
-            Using cmd = NewCommand(sql)
+        Public Function GetValue(sql As String, ParamArray parameters As DbParameter()) As Object
+            Using cmd = NewCommand(sql, parameters)
                 Return cmd.ExecuteScalar()
             End Using
         End Function

@@ -10,3 +10,84 @@ create table T_ABM_EINZELEINGABE (id serial primary key, rkv_id varchar(20), jah
 -- inventory (Inventarmanagement)
 create table t_um_inventar_sap (id serial primary key, inventarnummer varchar(50), bezeichnung varchar(255),
   "bezeichnung 2" varchar(255), ixfms_rkvid varchar(50));
+
+-- properties and objects
+create table T_LIEGENSCHAFT (liegid varchar(20) primary key, objekttyp varchar(100), wirtschaftskoerper varchar(255), strasse varchar(255),
+  hausnr varchar(50), plz varchar(10), ort varchar(100), liegwidmung varchar(100), eigentuemer varchar(255), besonderes varchar(255),
+  verkehrswert numeric, sachwertschaetzung numeric, grundwert numeric, datum varchar(20), gfz varchar(50), mappen_nr varchar(50), lfnr varchar(50),
+  nummer_kg varchar(20), name_kg varchar(100), eznr varchar(20), gstnr varchar(50), anmerkung text, gstfl numeric, name_bezirk varchar(100),
+  doris_link varchar(255), name_gemeinde varchar(100), strasse_1 varchar(255), hausnr_1 varchar(50), sap_anlagen_nr varchar(50));
+create table T_OBJEKT (id serial primary key, liegid varchar(20), objid varchar(10), bez varchar(255), nutz varchar(100), strasse varchar(255),
+  hausnr varchar(50), errichtungsjahr varchar(10));
+
+-- energy (Energiemanagement)
+create table t_em_ebbtyp (typ_id serial primary key, typbezeichnung varchar(100), typgruppe varchar(100));
+create table t_em_ebb (ebb_id serial primary key, liegid varchar(20), bezeichnung varchar(255), strasse varchar(255), plz varchar(10), ort varchar(100),
+  typ_id integer, abteilung integer, objid varchar(10), adrhg varchar(100));
+create table T_EM_ENERGIE (ent_id serial primary key, name varchar(100), en_art varchar(100));
+create table T_EM_TARIF_GRUPPE (tgru_id serial primary key, tarifgruppe varchar(100));
+create table T_EM_TARIF (tarif_id serial primary key, name varchar(100), gruppe integer);
+create table t_em_zaehler (zaehler_id serial primary key, zaehler_nr varchar(100), zaehler_art integer, zaehler_periode integer, zaehler_name varchar(255),
+  versorger_id integer, vertrags_id integer, energietraeger integer, einheit varchar(20), sub_zaehler_id integer, datum_beginn varchar(14),
+  tarif_id integer, gruppe integer, ebb_id integer, zaehl_ja varchar(1), konstante numeric, zaehl_me_ja varchar(1), netzebene integer,
+  netzverlustebene integer, wetterabhaengig smallint, manuelleendeeingabe smallint, issummenzaehler smallint, autodatumbeginn smallint,
+  anlagen_nr varchar(100));
+create table T_EM_VERBRAUCH (vb_id serial primary key, versorger_id integer, ebb_id integer, zaehler_id integer, tarif_id integer,
+  zeit_von varchar(14), zeit_bis varchar(14), gmko numeric, gmkonetto numeric, gmeh numeric, jahr integer, tage integer, uid integer, anmerkung varchar(255));
+create table T_EM_VERBRAUCH_DETAIL (id serial primary key, vb_id integer, ebb_id integer, posnr integer, artikel_id integer, versorger_id integer,
+  tarif_id integer, zaehler_id integer, zeit_von varchar(14), zeit_bis varchar(14), vmenge numeric, menge_e numeric, menge_a numeric, menge numeric,
+  preis numeric, preis_e numeric, preis_a numeric, uid integer, datum_erfassung timestamp, mefaktor numeric, menge_ve numeric);
+create table T_EM_BEZGR (bezgr_id integer primary key, bezeichnung varchar(100));
+create table T_EM_ZUW_BEZGR_EBB (id serial primary key, ebb_id integer, bezgr_id integer, wert numeric, datumvon varchar(14), datumbis varchar(14));
+
+-- waste (Abfallmanagement): amounts per property and year
+alter table t_abm_zuw add gewicht numeric, add einzelpreis numeric, add erloes numeric, add nebenkosten numeric, add kosten numeric,
+  add AbfallartID integer, add AbnehmerId integer;
+create table T_ABM_Stoffgruppen (id serial primary key, Gruppenname varchar(100), Kurzzeichen varchar(20));
+create table T_ABM_Abfallarten (id serial primary key, name varchar(100), GrpID integer);
+create table T_ABM_Abnehmer (id serial primary key, Name varchar(255));
+
+-- contracts (Prozessdokumente)
+create table t_pm_doc (autoid serial primary key, typ integer, status integer, bezeichnung varchar(500), laufzeitvon timestamp, laufzeitbis timestamp,
+  rkvid varchar(50), bemerkung text, cruid integer, crdat timestamp, bearbeiter varchar(100), auftragnehmerid integer, auftraggeberid integer,
+  nrextern varchar(100));
+create table T_PM_VERTRAG (id serial primary key, vertragsid integer, auftragswert numeric, auftragswertnetto numeric, verfahrensart varchar(100),
+  wiederkehrendezahlung varchar(100), az varchar(100), leistungsempfaenger varchar(255), kuendigungsmoeglichkeit varchar(255), vertragsart varchar(100),
+  vertragbefristet smallint, datumvertrag timestamp, vertraggekuendigt smallint, zustaendigeperson varchar(100), gekuendigtam timestamp);
+
+-- projects
+create table T_BAUP_PROJEKTDATEN (id serial primary key, rkv_id varchar(20), projektnr varchar(50));
+create table T_BAUP_SAP_PROJEKTE (id serial primary key, projektdefinition varchar(100), PSP_Element_Identifikation varchar(50), jahr integer, abg_gesamt numeric);
+
+-- invoices (Rechnungseingabe)
+create table T_RV_RECHNUNGEN (id serial primary key, rechnungstyp integer, liegid varchar(20), kostenstellenid varchar(50), rechnungsnr varchar(100),
+  kostenart varchar(100), rechnungsdatum timestamp, satzartid integer, vorbuchnr varchar(50), rechnungstext text, valutadatum timestamp,
+  nettobetrag numeric, mwst numeric, bruttobetrag numeric, vorbuchnrjahr integer, cruid integer, crdat timestamp, konto_uid integer);
+
+-- work orders (Auftragsmanagement)
+create table ATV_Auftrag (id serial primary key, parentid integer, beginndatum timestamp, auftragsnummer varchar(50), schadensnummer varchar(50),
+  dienststelle varchar(255), standort varchar(255), geschaedigter varchar(255), kurztitel varchar(255), kategorie varchar(100), nummerintern varchar(50),
+  zahlung numeric, reserven numeric, aufwand numeric, statusnum integer, anwaltgegner varchar(255), erstgericht varchar(255), klagsentscheidung varchar(255),
+  berufungsgericht varchar(255), entscheidungsbegruendung text, bemerkung text, bereich varchar(100), cruid integer, chuid integer, crdat timestamp,
+  chdat timestamp, ispos smallint, isprinted smallint, issammelauftrag smallint);
+create table ATV_Aufwand (id serial primary key, AuftragID integer, kosten numeric);
+
+-- people and companies
+create table T_FMS_PERSON (id serial primary key, pnr varchar(20), dvernr varchar(5), perstype integer, pnrextern varchar(50), vondat varchar(20),
+  vnam varchar(100), fnam varchar(100), ident varchar(255), dort varchar(255), plz varchar(10), ort varchar(100), str varchar(255), dstnrz varchar(50),
+  dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1));
+create table T_FIRMENVERWALTUNG (autoid serial primary key, gewerk varchar(100), firma varchar(255), plz varchar(10), ort varchar(100),
+  adresse varchar(255), tel varchar(50), fax varchar(50), email varchar(255), handy varchar(50), liegid varchar(20), chuid integer, chdat timestamp,
+  firmenbuchnr varchar(50), kundennr varchar(50), betreuer varchar(100), aktivebeziehung smallint, bemerkung text);
+
+-- rent (Mietflaechenmanagement); dates as yyyyMMddHHmmss
+create table T_MIET_AREAL (areal_id serial primary key, rkv_id varchar(20), name varchar(255), "desc" varchar(255), miet_typ integer,
+  date_from varchar(14), date_to varchar(14), bemerkung text, ref_areal_id integer, state integer, status integer, crdat timestamp, cruid integer,
+  chdat timestamp, chuid integer);
+create table T_MIET_AREAL_ZUW (id serial primary key, areal_id integer, key varchar(50), FlaecheZuweisung numeric);
+create table T_MIET_MIETER (mieter_id serial primary key, name varchar(255), pnr varchar(50), FirmenID integer);
+create table T_MIET_MIETER_ZUW (id serial primary key, areal_id integer, mieter_id integer, date_from varchar(14), date_to varchar(14), cruid integer,
+  crdat timestamp, chdat timestamp, chuid integer);
+create table T_MIET_PREIS_TYP (id serial primary key, typeid integer, name varchar(100));
+create table t_miet_preise (preis_id serial primary key, name varchar(100), preis numeric, typ integer, date_to varchar(14));
+create table T_MIET_PREIS_ZUW (id serial primary key, areal_id integer, typ integer, preis_id integer, id1 integer);

@@ -13,6 +13,10 @@ Public Class Fixture
     Public ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), "garlaren-tests", Guid.NewGuid().ToString("N"))
     Public ReadOnly Messages As New List(Of String)
     Public Property Answer As DialogResult = DialogResult.Yes
+    ' Called with a job's own modal window (not a message), which the test works in before it is closed.
+    Public Property OnWindow As Action(Of Form)
+    Private ReadOnly m_Inspected As New HashSet(Of Form)
+    Private m_WindowError As Exception
     Public ReadOnly Window As Form
     Private ReadOnly m_Timer As New Timer With {.Interval = 100}
 
@@ -80,11 +84,26 @@ Public Class Fixture
         Application.DoEvents()
         button.PerformClick()
         Application.DoEvents()
+        If m_WindowError IsNot Nothing Then Throw New Exception("in the job's window", m_WindowError)
     End Sub
 
     ' Keeps the text of each modal window and closes it: Answer where it asks, OK where it tells.
     Private Sub AnswerModalWindows(sender As Object, e As EventArgs)
-        For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+        For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not m_Inspected.Contains(f)).ToList()
+            Dim isMessage = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic) IsNot Nothing
+            If Not isMessage AndAlso OnWindow IsNot Nothing Then
+                m_Inspected.Add(frm)
+                Dim inspect = OnWindow
+                frm.BeginInvoke(Sub()
+                                    Try
+                                        inspect.Invoke(frm)
+                                    Catch ex As Exception
+                                        m_WindowError = ex
+                                    End Try
+                                    If frm.Visible Then frm.Close()
+                                End Sub)
+                Continue For
+            End If
             Dim text = TryCast(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(frm), String)
             If text Is Nothing Then text = String.Join(vbLf, frm.Controls.OfType(Of TextBox)().Select(Function(t) t.Text))
             Messages.Add(frm.Text & ": " & text)
