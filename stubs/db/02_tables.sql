@@ -91,3 +91,11 @@ create table T_MIET_MIETER_ZUW (id serial primary key, areal_id integer, mieter_
 create table T_MIET_PREIS_TYP (id serial primary key, typeid integer, name varchar(100));
 create table t_miet_preise (preis_id serial primary key, name varchar(100), preis numeric, typ integer, date_to varchar(14));
 create table T_MIET_PREIS_ZUW (id serial primary key, areal_id integer, typ integer, preis_id integer, id1 integer);
+
+-- fire protection (Brandschutzmanagement)
+create table t_brandschutzbuch_rundgang (autoid serial primary key, rkv_id varchar(20), datum timestamp, bezeichnung varchar(255));
+create table T_Brandschutzbuch_RundgangMangel (autoid serial primary key, refidrundgang integer, bezeichnung varchar(255), behoben smallint);
+create table T_Brandschutzbuch_RundgangMangelUebernahme (autoid serial primary key, vonrundgangid integer, nachrundgangid integer, mangelid integer,
+  cruid integer, crdat timestamp);
+create table t_brandschutz (id serial primary key, liegid varchar(20), objekt_id varchar(10), bs_gebaudeklasse varchar(50), bs_augenmerk integer,
+  bs_sonderbauwerk integer);
