@@ -1,12 +1,17 @@
 -- Database stand-in, part 1: what SQL Server's dialect has and PostgreSQL lacks, for the statements the
 -- plug-in sends (the data source rewrites the syntax that no function can take).
 create extension if not exists pgcrypto;
+create extension if not exists citext;
 create schema if not exists dbo;
 create schema if not exists di;
 create schema if not exists di_gemdat;
 create schema if not exists torterio_dox;
 create schema if not exists ish_dox;
 create schema if not exists sys;
+
+-- a text compared with a number converts the text, as SQL Server does
+create function dbo.text_eq_int(text, integer) returns boolean language sql immutable as 'select $1::numeric = $2';
+create operator = (leftarg = text, rightarg = integer, function = dbo.text_eq_int);
 
 -- string concatenation with +
 create operator + (leftarg = text, rightarg = text, function = textcat);
@@ -24,5 +29,8 @@ create function object_id(text, text) returns oid language sql stable as 'select
 create function dbo.ToX14Date(timestamp) returns varchar language sql immutable as 'select to_char($1, ''YYYYMMDDHH24MISS'')';
 create function dbo.FromX14Date(text) returns timestamp language sql immutable as 'select to_timestamp(rpad($1, 14, ''0''), ''YYYYMMDDHH24MISS'')::timestamp';
 
-create view sys.tables as select table_name::text as name, table_schema::text as schema_name
+-- catalog views; names compare without case, as in SQL Server
+create view sys.tables as select table_name::citext as name, table_schema::citext as schema_name
   from information_schema.tables where table_type = 'BASE TABLE';
+create view sys.information_schema_tables as select table_catalog, table_schema::citext as table_schema, table_name::citext as table_name, table_type
+  from information_schema.tables;

@@ -99,3 +99,8 @@ create table T_Brandschutzbuch_RundgangMangelUebernahme (autoid serial primary k
   cruid integer, crdat timestamp);
 create table t_brandschutz (id serial primary key, liegid varchar(20), objekt_id varchar(10), bs_gebaudeklasse varchar(50), bs_augenmerk integer,
   bs_sonderbauwerk integer);
+
+-- land register (Katastralgemeinden) and object managers
+create table ldb_tblkg (kgnr varchar(10) primary key, kgbez varchar(100));
+create table T_OBJEKT_VERANTWORTLICHE (id serial primary key, rkvid varchar(20), kategorie varchar(100), beschreibung varchar(255), pnr varchar(50),
+  cruid integer, crdat timestamp, chdat timestamp, chuid integer);

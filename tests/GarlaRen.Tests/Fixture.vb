@@ -9,7 +9,9 @@ Public Class Fixture
     Implements IDisposable
 
     Public Const Server As String = "Host=127.0.0.1;Port=5433;Username=postgres;"
-    Public ReadOnly ConnectionString As String = Server & "Database=garlaren_test"
+    ' A database of its own per test class (Npgsql keeps the types it read per connection string).
+    Public ReadOnly Database As String = "garlaren_test_" & Guid.NewGuid().ToString("N")
+    Public ReadOnly ConnectionString As String = Server & "Database=" & Database
     Public ReadOnly WorkDir As String = Path.Combine(Path.GetTempPath(), "garlaren-tests", Guid.NewGuid().ToString("N"))
     Public ReadOnly Messages As New List(Of String)
     Public Property Answer As DialogResult = DialogResult.Yes
@@ -22,17 +24,17 @@ Public Class Fixture
 
     ' A fresh database from stubs/db, the host started on it, its window shown, the working directory set.
     Public Sub New()
-        Using con As New NpgsqlConnection(Server & "Database=postgres")
-            con.Open()
-            Using cmd As New NpgsqlCommand("drop database if exists garlaren_test with (force); create database garlaren_test", con)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-        NpgsqlConnection.ClearAllPools()
+        ServerCommand("create database " & Database)
         Dim dbDir = Path.Combine(RepoRoot, "stubs", "db")
-        For Each file In Directory.GetFiles(dbDir, "*.sql").OrderBy(Function(f) f)
-            Execute(IO.File.ReadAllText(file))
-        Next
+        ' Loaded through a connection string of its own, so that the types it makes are known to the others.
+        Using con As New NpgsqlConnection(ConnectionString & ";Application Name=setup")
+            con.Open()
+            For Each file In Directory.GetFiles(dbDir, "*.sql").OrderBy(Function(f) f)
+                Using cmd As New NpgsqlCommand(IO.File.ReadAllText(file), con)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
         Directory.CreateDirectory(WorkDir)
         Environment.CurrentDirectory = WorkDir
         Host.HostProgram.Start(New Dictionary(Of String, String) From {{"FMDatenbank", ConnectionString}}, 7777)
@@ -58,6 +60,13 @@ Public Class Fixture
         End Get
     End Property
 
+    Private Shared Sub ServerCommand(sql As String)
+        Using con As New NpgsqlConnection(Server & "Database=postgres"), cmd As New NpgsqlCommand(sql, con)
+            con.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
     Public Sub Execute(sql As String)
         Using con As New NpgsqlConnection(ConnectionString), cmd As New NpgsqlCommand(sql, con)
             con.Open()
@@ -72,6 +81,18 @@ Public Class Fixture
         End Using
         Return table
     End Function
+
+    ' The rows of a query, each as its values joined by "|".
+    Public Function Values(sql As String) As String()
+        Return Query(sql).Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
+    End Function
+
+    ' The text of the progress window the job left open.
+    Public ReadOnly Property ProgressText As String
+        Get
+            Return Application.OpenForms.OfType(Of TORTERIO.BLL.FProgressform)().Last().AusgabeText
+        End Get
+    End Property
 
     ' Selects the tab that holds the control, as a user does, and clicks it.
     Public Sub Click(name As String)
@@ -119,6 +140,8 @@ Public Class Fixture
             frm.Close()
         Next
         Window.Dispose()
+        NpgsqlConnection.ClearAllPools()
+        ServerCommand("drop database " & Database & " with (force)")
     End Sub
 End Class
 
