@@ -131,6 +131,12 @@ Namespace TORTERIO.XMLStructure
                        " limit " & top.Groups(2).Value & text.Substring(stopAt)
                 top = Regex.Match(text, "\bselect\s+(distinct\s+)?top\s*\(?\s*(\d+)\s*\)?", RegexOptions.IgnoreCase)
             End While
+            ' column.value('path', 'type') reads an XML column: the text of the path's node.
+            text = Regex.Replace(text, "\b([\w.]+)\.value\s*\(\s*\x01(\d+)\x02\s*,\s*\x01\d+\x02\s*\)", Function(m)
+                                                                                                            Dim i = CInt(m.Groups(2).Value)
+                                                                                                            literals(i) = literals(i).TrimEnd("'"c) & "/text()'"
+                                                                                                            Return "(xpath(" & m.Groups(0).Value.Substring(m.Groups(1).Length + 7).Split(","c)(0).Trim() & ", " & m.Groups(1).Value & "))[1]::text"
+                                                                                                        End Function)
             text = RewriteCall(text, "dateadd", Function(a) "(" & a(2) & " + (" & a(1) & ") * interval '1 " & a(0).Trim() & "')")
             text = RewriteCall(text, "convert", Function(a) "cast(" & a(1) & " as " & a(0) & ")")
             Return Regex.Replace(text, ChrW(1) & "(\d+)" & ChrW(2), Function(m) literals(CInt(m.Groups(1).Value)))

@@ -104,3 +104,30 @@ create table t_brandschutz (id serial primary key, liegid varchar(20), objekt_id
 create table ldb_tblkg (kgnr varchar(10) primary key, kgbez varchar(100));
 create table T_OBJEKT_VERANTWORTLICHE (id serial primary key, rkvid varchar(20), kategorie varchar(100), beschreibung varchar(255), pnr varchar(50),
   cruid integer, crdat timestamp, chdat timestamp, chuid integer);
+
+-- documents, appointments and process events
+create table ixdoc (id serial primary key, rkv varchar(50), rkvid varchar(50), name varchar(255), label varchar(255), tooltip varchar(255),
+  path varchar(500), ext varchar(20), type varchar(50), words integer, categories integer, uid integer, cruid integer, crdat timestamp,
+  hid varchar(100), key_value varchar(100), data bytea, size bigint);
+create table t_doc_ext (id serial primary key, categoryid integer, wid integer, rkv_id varchar(50), docid integer, bezeichnung varchar(500),
+  schlagwoerter text);
+create table t_fm_termine (id serial primary key, zuidtext varchar(100));
+create table T_PM_EVROOT (id serial primary key, params xml);
+
+-- land register (Liegenschaftsdatenbank)
+alter table ldb_tblkg add bdlnr varchar(2), add beznr varchar(2), add gemnr varchar(2);
+create table LDB_TAGEM (id serial primary key, bdlnr varchar(2), beznr varchar(2), gemnr varchar(2), name varchar(100));
+create table LDB_TBLGB (id serial primary key, kgnr varchar(20), gbnr varchar(20), gbbez varchar(100), sysdate timestamp);
+create table LDB_TBLEZ (id serial primary key, gbnr varchar(20), eznr varchar(20), ezbez varchar(100));
+create table LDB_TBLGrundstueck (id serial primary key, kgnr varchar(20), gstnr varchar(50), eznr varchar(20), gstadr varchar(255), anmerkung varchar(500));
+create table LDB_TBLBenuetzArt (benuetzartnr varchar(10) primary key, benuetzartbez varchar(100));
+create table LDB_TBLNutzung (nunr varchar(3) primary key, nubez varchar(100), status varchar(10), anmerkung varchar(255));
+create table LDB_TBLBenuetzAbschn (id serial primary key, kgnr varchar(20), gstnr varchar(50), eznr varchar(20), abschnnr varchar(10), flaeche integer,
+  nunr varchar(10), benuetzartnr varchar(10), g varchar(10), vermessung varchar(10), gbnr varchar(20));
+create table T_LIEG_ZUW_GRST (id serial primary key, kgnr varchar(20), eznr varchar(20), gstnr varchar(50), liegid varchar(20));
+create table __Bezirke (id serial primary key, kgnr varchar(10), PLZGemeinde varchar(10), ortsgemeinde varchar(100));
+create table _Grundstuecke01 (id serial primary key, wirtschaftseinheit varchar(255), kgnummer varchar(20), kgname varchar(100), grstnr varchar(50),
+  name2 varchar(255), hauptwidmung varchar(100), nutzung varchar(100), nutzflaeche varchar(20));
+
+-- GemDat export (ImmportGemDatDatenQuabeno): the column list of the export's tables
+create table DI_GEMDAT.TableColNames (id serial primary key, tablename varchar(100), columnname varchar(100), datatype varchar(100));
