@@ -14,8 +14,10 @@ Public Module HostProgram
         Application.Run(CreateWindow())
     End Sub
 
-    ' The host's session: its data sources by name and the signed-in user.
+    ' The host's session: its data sources by name and the signed-in user, in the host's language (German, Austria).
     Public Sub Start(dataSources As Dictionary(Of String, String), userId As Integer)
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-AT")
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
         XMLProject.ActiveProject = New XMLProject
         For Each source In dataSources
             XMLProject.ActiveProject.DataSources.Add(source.Key, New TORTERIODataSource(source.Value))

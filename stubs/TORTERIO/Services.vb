@@ -5,8 +5,17 @@ Imports TORTERIO.XMLStructure
 Namespace TORTERIO.BLL
 
     Public Class FMPerson
+        ' A person of the host's staff list; fnam is the surname, vnam the first name.
         Public Shared Sub InsertPerson(ds As TORTERIODataSource, pnr As String, fnam As String, vnam As String, dvernr As Integer, aktiv As Boolean, perstype As Integer)
-            Throw New NotImplementedException()
+            Dim person As New InsertUpateManager(ds, "T_FMS_PERSON")
+            person.AddDataParameter("pnr", pnr)
+            person.AddDataParameter("fnam", fnam)
+            person.AddDataParameter("vnam", vnam)
+            person.AddDataParameter("ident", fnam & " " & vnam)
+            person.AddDataParameter("dvernr", dvernr)
+            person.AddDataParameter("aktiv", aktiv)
+            person.AddDataParameter("perstype", perstype)
+            person.PerformInsert()
         End Sub
 
         Public Shared Function PNRs2Names(ds As TORTERIODataSource, pnrs As String, separator As String) As String
@@ -32,7 +41,7 @@ Namespace TORTERIO.BLL
         End Function
 
         Public Shared Function xxFirmaVorhanden__nicht_benutzen__fuer_imports(ds As TORTERIODataSource, firma As String) As Boolean
-            Throw New NotImplementedException()
+            Return CInt(ds.GetValue("select count(*) from t_firmenverwaltung where firma = @firma", ds.GetNewParameter("firma", firma))) > 0
         End Function
 
         Public Shared Function xxSelectFirma__nicht_benutzen__fuer_imports(ds As TORTERIODataSource, firma As String, Optional liegid As String = Nothing) As DataRow
@@ -49,8 +58,17 @@ Namespace TORTERIO.BLL
     End Class
 
     Public Class FMKonto
+        ' One amount of a contract in the host's account table.
         Public Shared Sub InsertKontodaten(ds As TORTERIODataSource, modul As String, bereich As String, kontoart As String, vertragId As Integer, wert As String)
-            Throw New NotImplementedException()
+            Dim konto As New InsertUpateManager(ds, "T_FM_KONTO")
+            konto.AddDataParameter("modul", modul)
+            konto.AddDataParameter("bereich", bereich)
+            konto.AddDataParameter("kontoart", kontoart)
+            konto.AddDataParameter("vertragsid", vertragId)
+            konto.AddDataParameter("wert", wert)
+            konto.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
+            konto.AddDataParameter("crdat", Now)
+            konto.PerformInsert()
         End Sub
     End Class
 

@@ -48,9 +48,9 @@ create table T_ABM_Abfallarten (id serial primary key, name varchar(100), GrpID 
 create table T_ABM_Abnehmer (id serial primary key, Name varchar(255));
 
 -- contracts (Prozessdokumente)
-create table t_pm_doc (autoid serial primary key, typ integer, status integer, bezeichnung varchar(500), laufzeitvon timestamp, laufzeitbis timestamp,
+create table t_pm_doc (autoid serial primary key, typ varchar(100), status varchar(10), bezeichnung varchar(500), laufzeitvon timestamp, laufzeitbis timestamp,
   rkvid varchar(50), bemerkung text, cruid integer, crdat timestamp, bearbeiter varchar(100), auftragnehmerid integer, auftraggeberid integer,
-  nrextern varchar(100));
+  nrextern varchar(100), external_id integer);
 create table T_PM_VERTRAG (id serial primary key, vertragsid integer, auftragswert numeric, auftragswertnetto numeric, verfahrensart varchar(100),
   wiederkehrendezahlung varchar(100), az varchar(100), leistungsempfaenger varchar(255), kuendigungsmoeglichkeit varchar(255), vertragsart varchar(100),
   vertragbefristet smallint, datumvertrag timestamp, vertraggekuendigt smallint, zustaendigeperson varchar(100), gekuendigtam timestamp);
@@ -75,7 +75,7 @@ create table ATV_Aufwand (id serial primary key, AuftragID integer, kosten numer
 -- people and companies
 create table T_FMS_PERSON (id serial primary key, pnr varchar(20), dvernr varchar(5), perstype integer, pnrextern varchar(50), vondat varchar(20),
   vnam varchar(100), fnam varchar(100), ident varchar(255), dort varchar(255), plz varchar(10), ort varchar(100), str varchar(255), dstnrz varchar(50),
-  dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1));
+  dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1), aktiv smallint);
 create table T_FIRMENVERWALTUNG (autoid serial primary key, gewerk varchar(100), firma varchar(255), plz varchar(10), ort varchar(100),
   adresse varchar(255), tel varchar(50), fax varchar(50), email varchar(255), handy varchar(50), liegid varchar(20), chuid integer, chdat timestamp,
   firmenbuchnr varchar(50), kundennr varchar(50), betreuer varchar(100), aktivebeziehung smallint, bemerkung text);
@@ -131,3 +131,29 @@ create table _Grundstuecke01 (id serial primary key, wirtschaftseinheit varchar(
 
 -- GemDat export (ImmportGemDatDatenQuabeno): the column list of the export's tables
 create table DI_GEMDAT.TableColNames (id serial primary key, tablename varchar(100), columnname varchar(100), datatype varchar(100));
+
+-- contracts, their rent, price history, insurance records and accounts (Prozessdokumente)
+create table t_pm_doc_zuw (id serial primary key, vertragsid integer, docid integer, categoryid integer, wid integer);
+create table t_pm_doc_miete (autoid serial primary key, vertragsid integer, aks varchar(50), gs varchar(255), mietflaechemv varchar(50),
+  kuendigungsfristfuer varchar(100), datumkuevvm timestamp, kuendigungsverzichtvm varchar(255), betriebskosten numeric, waehrung varchar(50),
+  ust numeric, parkplaetze varchar(50), zusaetzlichem2 varchar(50), kaution numeric, bauskostenzuschuss numeric, kuendigungsfrist varchar(100),
+  kuendigungsfristzum varchar(100), datumkuevm timestamp, kuendigungsverzichtm varchar(255), bestandsrecht varchar(255), bkakonto numeric);
+create table T_PM_VERTRAG_PREISHISTORIE (id serial primary key, vertragrefid integer, preis numeric, preisvon timestamp, preisbis timestamp,
+  cruid integer, crdat timestamp, typ integer, typwert numeric);
+create table T_PM_DOC_ZUSATZ (id serial primary key, vertragsid integer, anschrift varchar(255), ort varchar(100), plz varchar(10),
+  unterzeichnung varchar(255), kuendigungsverzicht varchar(255), index varchar(50), steigerung varchar(50), schwellenwertplus varchar(50),
+  schwellenwertminus varchar(50), indexueberpruefung varchar(100), faszikelnummer varchar(100), anpassungsjahr varchar(4), anpassungsmonat varchar(2));
+create table T_PM_DOC_INDEX_VALUES (id serial primary key, index_basisjahr varchar(50), index_jahr integer, index_monat integer, index_value numeric);
+create table T_PM_DOC_VERSICHERUNG (id serial primary key, vertragrefid integer, versichertesobjekt varchar(255), praemienzahler varchar(255),
+  verwabteilung varchar(255), versicherungsnehmer varchar(255), markler varchar(255), kennzeichen varchar(50), inventarnummer varchar(50),
+  hubraum varchar(50), kw varchar(50), type varchar(100), erstzulassung varchar(50), fahrgestellnummer varchar(100), bonus varchar(50),
+  fahrzeugart varchar(100), anmeldung varchar(50), abmeldung varchar(50), ummeldung varchar(50), zusatzinformation text, cruid integer, crdat timestamp);
+create table T_PM_DOC_VERSICHERUNG_KATEGORIE (id serial primary key, vertragrefid integer, kategorie varchar(255), cruid integer, crdat timestamp);
+create table T_FM_KONTO (autoid serial primary key, modul varchar(100), bereich varchar(100), kontoart varchar(100), vertragsid integer,
+  wert varchar(50), cruid integer, crdat timestamp);
+create table _akonto (id serial primary key, aks varchar(50), akonto numeric);
+create table T_MIET_VERTRAG (id serial primary key, mieterid integer, flaechemv varchar(50), aufbewahrung varchar(255));
+
+-- the key-management database (lansafen_keylogic), a schema here
+create schema lansafen_keylogic;
+create table lansafen_keylogic.Q_LANSAFENTree (txtid serial primary key, objid integer, tag varchar(100), txt varchar(500));

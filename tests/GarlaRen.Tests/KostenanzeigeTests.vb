@@ -72,7 +72,7 @@ Public Class KostenanzeigeTests
         Assert.Empty(f.Messages)
         Assert.Equal({"Strom 150", "Waerme 250", "Summe 400"}, seen("energie"))
         Assert.Equal({"elektrisch 150 1800", "thermisch 250 5000", " 400 6800"}, seen("art"))
-        Assert.Equal({"Strom 0.375", "Waerme 0.625", "Summe 1"}, seen("m2"))
+        Assert.Equal({"Strom 0,375", "Waerme 0,625", "Summe 1"}, seen("m2"))
         Assert.Equal({"Papier 15 30", "Summe 15 30"}, seen("abfall"))
         Assert.Equal({" 1000"}, seen("prozess"))
         Assert.Equal({"700"}, seen("projekt"))
