@@ -906,7 +906,7 @@ Public Class Prozessdokumente
                     ' logged and create no second person or tenant.
                     If Not personen.Contains(PNR8) Then
                         '' Insert person
-                        FMPerson.InsertPerson(ds, PNR8, Vorname, Name, 1, True, 55)
+                        FMPerson.InsertPerson(ds, PNR8, Name, Vorname, 1, True, 55)
 
                         ResultLog &= "Person erfolgreich angelegt " & PNR8 & vbNewLine
                         If Not xl(Row, 11) Is Nothing AndAlso xl(Row, 11).ToString <> String.Empty Then

@@ -11,5 +11,6 @@ if [ -z "$DISPLAY" ]; then
   sleep 1
 fi
 mkdir -p "$ROOT/run" && cd "$ROOT/run"
+export PATH="$ROOT/stubs/Host/bin/Debug/net48:$PATH"
 nohup mono "$ROOT/stubs/Host/bin/Debug/net48/Host.exe" >host.log 2>&1 &
 echo "host example started on DISPLAY=$DISPLAY in $ROOT/run (log: run/host.log, errors: $(dirname "$(mktemp -u)")/TORTERIO.log)"

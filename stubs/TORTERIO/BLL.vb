@@ -27,8 +27,9 @@ Namespace TORTERIO.BLL
             m_Where.Add(New KeyValuePair(Of String, Object)(columnName, value))
         End Sub
 
+        ' Quoted, so that a column may have any name (desc, a header text); the tables' names are in lower case.
         Private Shared Function Column(name As String) As String
-            Return If(System.Text.RegularExpressions.Regex.IsMatch(name, "^\w+$"), name, """" & name.ToLower().Replace("""", """""") & """")
+            Return """" & name.ToLower().Replace("""", """""") & """"
         End Function
 
         Private Function Parameters(prefix As String, values As List(Of KeyValuePair(Of String, Object))) As List(Of DbParameter)

@@ -20,11 +20,13 @@ Namespace TORTERIO
         Inherits DataGridView
     End Class
 
-    ' The host's settings: keys of the host example's configuration file, else the caller's default.
+    ' The host's properties, which the host sets; a key it does not know gives the caller's default.
     Public Class PropertyService
+        Public Shared ReadOnly Property Values As New Dictionary(Of String, String)
+
         Public Shared Function [Get](Of T)(key As String, defaultValue As T) As T
-            Dim value = System.Configuration.ConfigurationManager.AppSettings(key)
-            If value Is Nothing Then Return defaultValue
+            Dim value As String = Nothing
+            If Not Values.TryGetValue(key, value) Then Return defaultValue
             Return CType(CObj(value), T)
         End Function
     End Class

@@ -35,6 +35,8 @@ Public Class Fixture
                 End Using
             Next
         End Using
+        ' The shell stand-in (explorer.exe) lies beside the tests.
+        Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & ":" & Environment.GetEnvironmentVariable("PATH"))
         Directory.CreateDirectory(WorkDir)
         Environment.CurrentDirectory = WorkDir
         Host.HostProgram.Start(New Dictionary(Of String, String) From {{"FMDatenbank", ConnectionString}}, 7777)
@@ -154,6 +156,7 @@ Public Module Workbooks
                 For r = 0 To sheet.Rows.Length - 1
                     For c = 0 To sheet.Rows(r).Length - 1
                         ws.Cells(r + 1, c + 1).Value = sheet.Rows(r)(c)
+                        If TypeOf sheet.Rows(r)(c) Is Date Then ws.Cells(r + 1, c + 1).Style.Numberformat.Format = "dd.mm.yyyy"
                     Next
                 Next
             Next
