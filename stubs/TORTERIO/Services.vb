@@ -34,10 +34,25 @@ Namespace TORTERIO.BLL
     End Class
 
     Public Class FMFirmen
-        Public Shared Function UpdateInsertFirma(ds As TORTERIODataSource, mandant As Integer, typ As Integer, id As Integer, kurzname As String, firma As String,
+        ' Updates the company with that id, or adds a new one where there is none; gives its id.
+        Public Shared Function UpdateInsertFirma(ds As TORTERIODataSource, mandant As Integer, typ As Integer, id As Integer, gewerk As String, firma As String,
                                                  adresse As String, plz As String, ort As String, tel As String, fax As String, email As String, handy As String,
                                                  bemerkung As String, liegid As String) As Integer
-            Throw New NotImplementedException()
+            Dim exists = id > 0 AndAlso CInt(ds.GetValue("select count(*) from t_firmenverwaltung where autoid = @id", ds.GetNewParameter("id", id))) > 0
+            Dim company As New InsertUpateManager(ds, "t_firmenverwaltung")
+            For Each value In {("gewerk", gewerk), ("firma", firma), ("adresse", adresse), ("plz", plz), ("ort", ort), ("tel", tel), ("fax", fax),
+                               ("email", email), ("handy", handy), ("bemerkung", bemerkung), ("liegid", liegid)}
+                company.AddDataParameter(value.Item1, value.Item2)
+            Next
+            company.AddDataParameter("chuid", DRARALIOSecurityProvider.CurrentUser.ID)
+            company.AddDataParameter("chdat", Now)
+            If exists Then
+                company.AddWhereParameter("autoid", id)
+                company.PerformUpdate()
+                Return id
+            End If
+            company.PerformInsert()
+            Return company.SelectMaxId("autoid")
         End Function
 
         Public Shared Function xxFirmaVorhanden__nicht_benutzen__fuer_imports(ds As TORTERIODataSource, firma As String) As Boolean
@@ -82,13 +97,51 @@ Namespace TORTERIO.BLL
         End Function
     End Class
 
+    ' The host's documents: the index row (ixdoc), its attributes (t_doc_ext) and its content (t_doc_bin).
     Public Class FMDocuments
         Public Shared Function SelectDocument(ds As TORTERIODataSource, docId As Integer) As Documents.Document
-            Throw New NotImplementedException()
+            Dim row = ds.GetFirstRow("select ix.id, ix.rkvid, ix.name, ix.label, ix.path, ix.ext, ix.words, ix.categories, ext.schlagwoerter " &
+                                     "from ixdoc ix left join t_doc_ext ext on ext.docid = ix.id where ix.id = " & docId)
+            If row Is Nothing Then Return Nothing
+            Return New Documents.Document With {.Id = CInt(row("id")), .Key = row("rkvid").ToString(), .Bezeichnung = row("label").ToString(),
+                .Directory = row("path").ToString(), .DestFile = IO.Path.Combine(row("path").ToString(), row("name").ToString() & "." & row("ext").ToString()),
+                .Word = If(IsDBNull(row("words")), 0, CInt(row("words"))), .Category = If(IsDBNull(row("categories")), 0, CInt(row("categories"))),
+                .Schlagwoerter = row("schlagwoerter").ToString()}
         End Function
 
+        ' Adds the document (and its content, where it has one) and sets its id.
         Public Shared Sub InsertDocument(ds As TORTERIODataSource, doc As Documents.Document, userId As Integer, connection As Object)
-            Throw New NotImplementedException()
+            Dim file = If(doc.SourceFile, "")
+            Dim index As New InsertUpateManager(ds, "ixdoc")
+            index.AddDataParameter("rkv", "RKV")
+            index.AddDataParameter("rkvid", doc.Key)
+            index.AddDataParameter("name", IO.Path.GetFileNameWithoutExtension(file))
+            index.AddDataParameter("label", doc.Bezeichnung)
+            index.AddDataParameter("path", doc.Directory)
+            index.AddDataParameter("ext", IO.Path.GetExtension(file).TrimStart("."c))
+            index.AddDataParameter("words", doc.Word)
+            index.AddDataParameter("categories", doc.Category)
+            index.AddDataParameter("uid", userId)
+            index.AddDataParameter("cruid", userId)
+            index.AddDataParameter("crdat", Now)
+            If doc.Data IsNot Nothing Then index.AddDataParameter("size", New IO.FileInfo(file).Length)
+            index.PerformInsert()
+            doc.Id = index.SelectMaxId("id")
+            Dim ext As New InsertUpateManager(ds, "t_doc_ext")
+            For Each value In {("docid", CObj(doc.Id)), ("categoryid", doc.Category), ("wid", doc.Word), ("rkv_id", doc.Key), ("bezeichnung", doc.Bezeichnung),
+                               ("schlagwoerter", doc.Schlagwoerter), ("az", doc.Aktenzeichnung), ("kurzinfo", doc.Kurzinfo),
+                               ("datum_beginn", If(doc.DatumBegin.HasValue, doc.DatumBegin.Value.ToString("yyyyMMdd"), Nothing)),
+                               ("datum_ende", If(doc.DatumEnde.HasValue, doc.DatumEnde.Value.ToString("yyyyMMdd"), Nothing))}
+                ext.AddDataParameter(value.Item1, value.Item2)
+            Next
+            ext.PerformInsert()
+            If doc.Data Is Nothing Then Return
+            Dim bin As New InsertUpateManager(ds, "t_doc_bin")
+            For Each value In {("docid", CObj(doc.Id)), ("documentdata", doc.Data), ("filecreateddate", doc.FileCreateDate), ("filechangeddate", doc.FileChangeDate),
+                               ("binaryformat", doc.BinaryFormat), ("thumbnail", doc.Thumbnail), ("cruid", userId), ("crdat", Now)}
+                bin.AddDataParameter(value.Item1, value.Item2)
+            Next
+            bin.PerformInsert()
         End Sub
     End Class
 
@@ -129,12 +182,25 @@ Namespace TORTERIO.BLL.Documents
         Public Property FileCreateDate As Date?
         Public Property FileChangeDate As Date?
 
+        ' The file's content, compressed with GZip, and its dates.
         Public Sub SetDataAndCompress(fileName As String)
-            Throw New NotImplementedException()
+            Using target As New IO.MemoryStream
+                Using zip As New IO.Compression.GZipStream(target, IO.Compression.CompressionMode.Compress)
+                    Dim content = IO.File.ReadAllBytes(fileName)
+                    zip.Write(content, 0, content.Length)
+                End Using
+                Data = target.ToArray()
+            End Using
+            BinaryFormat = "GZip"
+            FileCreateDate = IO.File.GetCreationTime(fileName)
+            FileChangeDate = IO.File.GetLastWriteTime(fileName)
         End Sub
 
+        ' A new document's file: its content and name.
         Public Sub SetNewDocumentData(fileName As String)
-            Throw New NotImplementedException()
+            SetDataAndCompress(fileName)
+            SourceFile = fileName
+            DestFile = IO.Path.GetFileName(fileName)
         End Sub
     End Class
 
@@ -153,8 +219,10 @@ Namespace TORTERIO.BLL.Documents
 
         Public Shared ReadOnly Property UseDatabaseDocuments As Boolean = True
 
+        ' Stores the document with the content of its source file.
         Public Shared Sub AddDocument(doc As Document, ds As TORTERIODataSource, plugin As PlugInLib.PlugInManager, userId As Integer)
-            Throw New NotImplementedException()
+            doc.SetNewDocumentData(doc.SourceFile)
+            FMDocuments.InsertDocument(ds, doc, userId, Nothing)
         End Sub
     End Class
 

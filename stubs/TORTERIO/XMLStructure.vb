@@ -103,7 +103,7 @@ Namespace TORTERIO.XMLStructure
         End Sub
 
         Public Sub RollbackTransaction()
-            m_Transaction.Rollback()
+            m_Transaction?.Rollback()
             m_Transaction = Nothing
         End Sub
 
@@ -115,6 +115,13 @@ Namespace TORTERIO.XMLStructure
                                                                 Return ChrW(1) & (literals.Count - 1) & ChrW(2)
                                                             End Function)
             text = Regex.Replace(text, "\[([^\]]+)\]", Function(m) If(Regex.IsMatch(m.Groups(1).Value, "^\w+$"), m.Groups(1).Value, """" & m.Groups(1).Value.ToLower().Replace("""", """""") & """"))
+            ' A table variable (declare @t table (...)) is a temporary table, its statements parted by semicolons.
+            Dim tableVariable = Regex.Match(text, "^\s*declare\s+@(\w+)\s+table\s*\(([^)]*)\)", RegexOptions.IgnoreCase)
+            If tableVariable.Success Then
+                text = "create temp table " & tableVariable.Groups(1).Value & " (" & tableVariable.Groups(2).Value & ")" & text.Substring(tableVariable.Length)
+                text = Regex.Replace(text, "@" & tableVariable.Groups(1).Value & "\b", tableVariable.Groups(1).Value)
+                text = Regex.Replace(text, "\n(\s*)(insert|delete|update)\b", ";" & vbLf & "$1$2", RegexOptions.IgnoreCase) & ";" & vbLf & "drop table " & tableVariable.Groups(1).Value
+            End If
             ' A table of another database (db.dbo.table) is a table in a schema of that name; a number runs into no word.
             text = Regex.Replace(text, "\b(\w+)\.dbo\.(\w+)", "$1.$2", RegexOptions.IgnoreCase)
             text = Regex.Replace(text, "(?<![\w.])(\d+)(?=[A-Za-z_])(?![eE]\d)", "$1 ")

@@ -12,6 +12,8 @@ create schema if not exists sys;
 -- a text compared with a number converts the text, as SQL Server does
 create function dbo.text_eq_int(text, integer) returns boolean language sql immutable as 'select $1::numeric = $2';
 create operator = (leftarg = text, rightarg = integer, function = dbo.text_eq_int);
+create function dbo.int_eq_text(integer, text) returns boolean language sql immutable as 'select $1 = $2::numeric';
+create operator = (leftarg = integer, rightarg = text, function = dbo.int_eq_text);
 
 -- string concatenation with +
 create operator + (leftarg = text, rightarg = text, function = textcat);

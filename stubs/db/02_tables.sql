@@ -78,7 +78,8 @@ create table T_FMS_PERSON (id serial primary key, pnr varchar(20), dvernr varcha
   dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1), aktiv smallint);
 create table T_FIRMENVERWALTUNG (autoid serial primary key, gewerk varchar(100), firma varchar(255), plz varchar(10), ort varchar(100),
   adresse varchar(255), tel varchar(50), fax varchar(50), email varchar(255), handy varchar(50), liegid varchar(20), chuid integer, chdat timestamp,
-  firmenbuchnr varchar(50), kundennr varchar(50), betreuer varchar(100), aktivebeziehung smallint, bemerkung text);
+  firmenbuchnr varchar(50), kundennr varchar(50), betreuer varchar(100), aktivebeziehung smallint, bemerkung text, geloescht varchar(1),
+  uidnummer varchar(50));
 
 -- rent (Mietflaechenmanagement); dates as yyyyMMddHHmmss
 create table T_MIET_AREAL (areal_id serial primary key, rkv_id varchar(20), name varchar(255), "desc" varchar(255), miet_typ integer,
@@ -110,7 +111,11 @@ create table ixdoc (id serial primary key, rkv varchar(50), rkvid varchar(50), n
   path varchar(500), ext varchar(20), type varchar(50), words integer, categories integer, uid integer, cruid integer, crdat timestamp,
   hid varchar(100), key_value varchar(100), data bytea, size bigint);
 create table t_doc_ext (id serial primary key, categoryid integer, wid integer, rkv_id varchar(50), docid integer, bezeichnung varchar(500),
-  schlagwoerter text);
+  schlagwoerter text, az varchar(100), kurzinfo varchar(500), datum_vertrag varchar(30), datum_beginn varchar(30), datum_ende varchar(30),
+  categoryid_old integer, wid_old integer, rkv_id_old varchar(50));
+create table t_doc_bin (id serial primary key, docid integer, documentdata bytea, filecreateddate timestamp, filechangeddate timestamp,
+  binaryformat varchar(20), thumbnail bytea, cruid integer, crdat timestamp, chuid integer, chdat timestamp);
+create table t_doc_schlagwort (id serial primary key, schlagwort varchar(255), unterscheidung varchar(50), cruid integer, crdat timestamp);
 create table t_fm_termine (id serial primary key, zuidtext varchar(100));
 create table T_PM_EVROOT (id serial primary key, params xml);
 
@@ -157,3 +162,16 @@ create table T_MIET_VERTRAG (id serial primary key, mieterid integer, flaechemv 
 -- the key-management database (lansafen_keylogic), a schema here
 create schema lansafen_keylogic;
 create table lansafen_keylogic.Q_LANSAFENTree (txtid serial primary key, objid integer, tag varchar(100), txt varchar(500));
+create table t_pm_doc_liegzuw (id serial primary key, vertragrefid integer, liegid varchar(20), chuid integer, chdat timestamp);
+-- staging tables of the contract imports
+create table __VertragVonPlanon (id serial primary key, vertragsdokument varchar(255), vertragsdokument2 varchar(255), auftraggeber varchar(100),
+  auftragnehmer varchar(100), vertragsdatum varchar(8), ablaufdatum varchar(8), kuendigungsdatum varchar(8), vertragstitel varchar(255),
+  vertragsnummer varchar(50), full_name varchar(100), rechnungsempfaenger varchar(255), erstelltvon varchar(100));
+create table __wohndat (id serial primary key, famname varchar(100), vorname varchar(100), amtstitel varchar(50), akad varchar(50), dienstst varchar(100),
+  eigentuem varchar(255), plz varchar(10), ort varchar(100), strasse varchar(255), stock varchar(20), wgnr varchar(20), art varchar(50), kategorie varchar(20),
+  bezeich varchar(100), vomdat varchar(8), bisdat varchar(8), aktenzahl varchar(50),
+  zimmer1 varchar(50), groesse1 numeric, zimmer2 varchar(50), groesse2 numeric, zimmer3 varchar(50), groesse3 numeric, zimmer4 varchar(50), groesse4 numeric,
+  zimmer5 varchar(50), groesse5 numeric, zimmer6 varchar(50), groesse6 numeric, zimmer7 varchar(50), groesse7 numeric, zimmer8 varchar(50), groesse8 numeric,
+  zimmer9 varchar(50), groesse9 numeric, zimmer10 varchar(50), groesse10 numeric, zimmer11 varchar(50), groesse11 numeric, zimmer12 varchar(50),
+  groesse12 numeric, zimmer13 varchar(50), groesse13 numeric, zimmer14 varchar(50), groesse14 numeric, gesamt numeric, whgbestand varchar(255),
+  anmerkung text, vormieter varchar(100), vorm_dst varchar(100), vombisdat varchar(30), vorm_az varchar(50));
