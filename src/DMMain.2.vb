@@ -73,7 +73,7 @@ Partial Public Class DMMain
         Try
 
 
-            Dim SQLString As String = "Server=192.168.13.2;Database=i96X;User Id=dbuser;Password=<password>"
+            Dim SQLString As String = My.Settings.I96XVerbindungstest
             Dim mysqlConnection As New SqlClient.SqlConnection(SQLString)
 
             Dim SQL As String = "select * from Outstations"

@@ -13,7 +13,7 @@ Public Class Energiemanagement
 #Region "Import DRARALIO CA-Tools"
     Public Shared Sub Datenimport(ByVal ds As TORTERIODataSource)
         Try
-            Dim strConext As String = "Server=192.168.13.2;Database=i96X;User Id=RKVVIEW;Password=<PASSWORD>"
+            Dim strConext As String = My.Settings.I96XImport
             Dim ConextHandler As New SqlClient.SqlConnection(strConext)
             Dim strQuery As String
 
@@ -107,9 +107,9 @@ Public Class Energiemanagement
             ds.ExcecuteNonQuery(strQuery)
             strQuery = "delete from t_em_ebb"
             ds.ExcecuteNonQuery(strQuery)
-            Dim Excel As Object = New Object
+            Dim Excel As Object = CreateObject("Excel.Application")
             Excel.Visible = True
-            Dim wb As Object
+            Dim wb As Object = Excel.Workbooks.Open("C:\Temp\Zaehlerstand.xls").Worksheets(1)
 
             'Anzahl kann noch geändert werden, die max Anzahl der Zeilen
 

@@ -31,6 +31,24 @@ Namespace My
                 Return CType(Me("DataSource"), String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Server=127.0.0.1;Database=i96X;User Id=dbuser;Password=<password>")>
+        Public ReadOnly Property I96XVerbindungstest() As String
+            Get
+                Return CType(Me("I96XVerbindungstest"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("Server=127.0.0.1;Database=i96X;User Id=RKVVIEW;Password=<PASSWORD>")>
+        Public ReadOnly Property I96XImport() As String
+            Get
+                Return CType(Me("I96XImport"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

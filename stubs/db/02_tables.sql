@@ -23,15 +23,15 @@ create table T_OBJEKT (id serial primary key, liegid varchar(20), objid varchar(
 -- energy (Energiemanagement)
 create table t_em_ebbtyp (typ_id serial primary key, typbezeichnung varchar(100), typgruppe varchar(100));
 create table t_em_ebb (ebb_id serial primary key, liegid varchar(20), bezeichnung varchar(255), strasse varchar(255), plz varchar(10), ort varchar(100),
-  typ_id integer, abteilung integer, objid varchar(10), adrhg varchar(100));
+  typ_id integer, abteilung integer, objid varchar(10), adrhg varchar(200), adrhg_original varchar(200), hgt_station varchar(20));
 create table T_EM_ENERGIE (ent_id serial primary key, name varchar(100), en_art varchar(100));
 create table T_EM_TARIF_GRUPPE (tgru_id serial primary key, tarifgruppe varchar(100));
 create table T_EM_TARIF (tarif_id serial primary key, name varchar(100), gruppe integer);
 create table t_em_zaehler (zaehler_id serial primary key, zaehler_nr varchar(100), zaehler_art integer, zaehler_periode integer, zaehler_name varchar(255),
-  versorger_id integer, vertrags_id integer, energietraeger integer, einheit varchar(20), sub_zaehler_id integer, datum_beginn varchar(14),
+  versorger_id integer, vertrags_id varchar(100), energietraeger integer, einheit varchar(20), sub_zaehler_id integer, datum_beginn varchar(14),
   tarif_id integer, gruppe integer, ebb_id integer, zaehl_ja varchar(1), konstante numeric, zaehl_me_ja varchar(1), netzebene integer,
   netzverlustebene integer, wetterabhaengig smallint, manuelleendeeingabe smallint, issummenzaehler smallint, autodatumbeginn smallint,
-  anlagen_nr varchar(100));
+  anlagen_nr varchar(100), rse varchar(100), datum_ende varchar(14), datum_lverbrauch varchar(14));
 create table T_EM_VERBRAUCH (vb_id serial primary key, versorger_id integer, ebb_id integer, zaehler_id integer, tarif_id integer,
   zeit_von varchar(14), zeit_bis varchar(14), gmko numeric, gmkonetto numeric, gmeh numeric, jahr integer, tage integer, uid integer, anmerkung varchar(255));
 create table T_EM_VERBRAUCH_DETAIL (id serial primary key, vb_id integer, ebb_id integer, posnr integer, artikel_id integer, versorger_id integer,
@@ -175,3 +175,9 @@ create table __wohndat (id serial primary key, famname varchar(100), vorname var
   zimmer9 varchar(50), groesse9 numeric, zimmer10 varchar(50), groesse10 numeric, zimmer11 varchar(50), groesse11 numeric, zimmer12 varchar(50),
   groesse12 numeric, zimmer13 varchar(50), groesse13 numeric, zimmer14 varchar(50), groesse14 numeric, gesamt numeric, whgbestand varchar(255),
   anmerkung text, vormieter varchar(100), vorm_dst varchar(100), vombisdat varchar(30), vorm_az varchar(50));
+
+-- heating degree days (Heizgradtage) per address and station
+create table T_EM_HGT (id serial primary key, adrhg varchar(200), seehöhe varchar(20), ort varchar(100), hgt numeric, htz numeric, jahr integer,
+  jan numeric, feb numeric, mar numeric, apr numeric, mai numeric, jun numeric, jul numeric, aug numeric, sep numeric, okt numeric, nov numeric,
+  dez numeric, summe numeric, bundesland varchar(50), bezirk varchar(100), externalsource varchar(100), automanlage smallint);
+create table __HGT_Stationsliste (stationcode integer primary key, kurzname varchar(100));
