@@ -22,14 +22,41 @@ Namespace TORTERIO.BLL
             Throw New NotImplementedException()
         End Function
 
+        ' The next free seven-digit number that starts with the prefix.
         Public Shared Function GetNextPNR(ds As TORTERIODataSource, prefix As String) As String
-            Throw New NotImplementedException()
+            Dim last = ds.GetValue("select max(pnr) from t_fms_person where pnr like @prefix and length(pnr) = 7", ds.GetNewParameter("prefix", prefix & "%"))
+            If IsDBNull(last) Then Return prefix.PadRight(6, "0"c) & "1"
+            Return (CLng(last) + 1).ToString()
         End Function
 
+        ' Adds the person, or updates the one with that number; counts additions in iSuccess, changes in iError.
         Public Shared Function SaveUpdateFMSPerson(ds As TORTERIODataSource, pnr As Object, vorname As Object, nachname As Object, titel As Object, titel2 As Object,
                                                    dort As Object, oe As Object, oeLang As Object, zimmernr As Object, telnr As Object, email As Object,
                                                    ByRef meldung As String, ByRef iSuccess As Integer, ByRef iError As Integer) As Boolean
-            Throw New NotImplementedException()
+            Dim exists = CInt(ds.GetValue("select count(*) from t_fms_person where pnr = @pnr", ds.GetNewParameter("pnr", pnr))) > 0
+            Dim person As New InsertUpateManager(ds, "t_fms_person")
+            Dim details As New InsertUpateManager(ds, "T_telvz_vwMitarbeiterErw")
+            For Each value In {("vnam", vorname), ("fnam", nachname), ("ident", CObj(nachname & " " & vorname)), ("atitl", titel), ("btitl", titel2), ("dort", dort),
+                               ("dstnrz", oe), ("orgbez", oeLang), ("zimmernr", zimmernr)}
+                person.AddDataParameter(value.Item1, value.Item2)
+            Next
+            details.AddDataParameter("klappe", telnr)
+            details.AddDataParameter("email", email)
+            If exists Then
+                person.AddWhereParameter("pnr", pnr)
+                details.AddWhereParameter("id", pnr)
+                person.PerformUpdate()
+                details.PerformUpdate()
+                iError += 1
+            Else
+                person.AddDataParameter("pnr", pnr)
+                person.AddDataParameter("dvernr", 1)
+                details.AddDataParameter("id", pnr)
+                person.PerformInsert()
+                details.PerformInsert()
+                iSuccess += 1
+            End If
+            Return True
         End Function
     End Class
 
@@ -59,16 +86,20 @@ Namespace TORTERIO.BLL
             Return CInt(ds.GetValue("select count(*) from t_firmenverwaltung where firma = @firma", ds.GetNewParameter("firma", firma))) > 0
         End Function
 
+        ' The first company of that name (at that property).
         Public Shared Function xxSelectFirma__nicht_benutzen__fuer_imports(ds As TORTERIODataSource, firma As String, Optional liegid As String = Nothing) As DataRow
-            Throw New NotImplementedException()
+            Return ds.GetFirstRow("select * from t_firmenverwaltung where firma = '" & firma.Replace("'", "''") & "'" &
+                                  If(liegid Is Nothing, "", " and left(liegid, 6) = '" & liegid.Replace("'", "''") & "'") & " order by autoid")
         End Function
 
-        Public Shared Function GetAlleFirmen(ds As TORTERIODataSource, nurAktive As Boolean, mitAnsprechpartner As Boolean) As DataTable
-            Throw New NotImplementedException()
+        ' The companies, without the deleted ones unless asked for; only those with an active relation if asked for.
+        Public Shared Function GetAlleFirmen(ds As TORTERIODataSource, nurAktiveBeziehungen As Boolean, mitGeloeschten As Boolean) As DataTable
+            Return ds.RunQuery("select * from t_firmenverwaltung where 1 = 1" & If(mitGeloeschten, "", " and (geloescht is null or geloescht = '0')") &
+                               If(nurAktiveBeziehungen, " and aktivebeziehung = 1", "") & " order by firma")
         End Function
 
         Public Shared Function GetAnsprechpartnerByFirmenID(ds As TORTERIODataSource, firmenId As Object) As DataTable
-            Throw New NotImplementedException()
+            Return ds.RunQuery("select * from T_FIRMENVERWALTUNG_ANSPRECHPARTNER where firmenid = " & CInt(firmenId) & " order by id")
         End Function
     End Class
 

@@ -15,6 +15,10 @@ create operator = (leftarg = text, rightarg = integer, function = dbo.text_eq_in
 create function dbo.int_eq_text(integer, text) returns boolean language sql immutable as 'select $1 = $2::numeric';
 create operator = (leftarg = integer, rightarg = text, function = dbo.int_eq_text);
 
+-- a text plus a number adds, as SQL Server does
+create function dbo.text_plus_int(text, integer) returns numeric language sql immutable as 'select $1::numeric + $2';
+create operator + (leftarg = text, rightarg = integer, function = dbo.text_plus_int);
+
 -- string concatenation with +
 create operator + (leftarg = text, rightarg = text, function = textcat);
 

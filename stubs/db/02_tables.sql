@@ -75,11 +75,20 @@ create table ATV_Aufwand (id serial primary key, AuftragID integer, kosten numer
 -- people and companies
 create table T_FMS_PERSON (id serial primary key, pnr varchar(20), dvernr varchar(5), perstype integer, pnrextern varchar(50), vondat varchar(20),
   vnam varchar(100), fnam varchar(100), ident varchar(255), dort varchar(255), plz varchar(10), ort varchar(100), str varchar(255), dstnrz varchar(50),
-  dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1), aktiv smallint);
+  dstnrk text, dstnrzk text, orgbez varchar(255), eindat varchar(20), ausdat varchar(20), geschl varchar(1), aktiv smallint, knam varchar(20),
+  atitl varchar(60), btitl varchar(60), zimmernr varchar(20));
+create table T_FMS_PERSON_TYP (id integer primary key, bezeichnung varchar(100));
+create table T_telvz_vwMitarbeiterErw (id varchar(20), abteilungsid integer, email varchar(255), fax varchar(50), klappe varchar(50), handy varchar(50));
+create table DI.CSV_PersonenImport (pnr text);
 create table T_FIRMENVERWALTUNG (autoid serial primary key, gewerk varchar(100), firma varchar(255), plz varchar(10), ort varchar(100),
   adresse varchar(255), tel varchar(50), fax varchar(50), email varchar(255), handy varchar(50), liegid varchar(20), chuid integer, chdat timestamp,
   firmenbuchnr varchar(50), kundennr varchar(50), betreuer varchar(100), aktivebeziehung smallint, bemerkung text, geloescht varchar(1),
-  uidnummer varchar(50));
+  uidnummer varchar(50), ansp1 varchar(100), funktion1 varchar(100), tel1 varchar(50), handy1 varchar(50), email1 varchar(255), fax1 varchar(50),
+  ansp2 varchar(100), funktion2 varchar(100), tel2 varchar(50), handy2 varchar(50), email2 varchar(255), fax2 varchar(50), zahlungsbedingungen varchar(255),
+  homepage varchar(255), kommentar text, projekt varchar(100), aranr varchar(50), ankonr varchar(50), tel2firma varchar(50));
+create table T_FIRMENVERWALTUNG_ANSPRECHPARTNER (id serial primary key, firmenid integer, ansprechperson varchar(255), funktion varchar(100),
+  email varchar(255), fax varchar(50), telefon varchar(50), mobil varchar(50), anmerkung text, aranr varchar(50), ankonr varchar(50), firmenbuch varchar(50),
+  inaktiv smallint);
 
 -- rent (Mietflaechenmanagement); dates as yyyyMMddHHmmss
 create table T_MIET_AREAL (areal_id serial primary key, rkv_id varchar(20), name varchar(255), "desc" varchar(255), miet_typ integer,
@@ -112,7 +121,7 @@ create table ixdoc (id serial primary key, rkv varchar(50), rkvid varchar(50), n
   hid varchar(100), key_value varchar(100), data bytea, size bigint);
 create table t_doc_ext (id serial primary key, categoryid integer, wid integer, rkv_id varchar(50), docid integer, bezeichnung varchar(500),
   schlagwoerter text, az varchar(100), kurzinfo varchar(500), datum_vertrag varchar(30), datum_beginn varchar(30), datum_ende varchar(30),
-  categoryid_old integer, wid_old integer, rkv_id_old varchar(50));
+  categoryid_old integer, wid_old integer, rkv_id_old varchar(50), firmenid integer);
 create table t_doc_bin (id serial primary key, docid integer, documentdata bytea, filecreateddate timestamp, filechangeddate timestamp,
   binaryformat varchar(20), thumbnail bytea, cruid integer, crdat timestamp, chuid integer, chdat timestamp);
 create table t_doc_schlagwort (id serial primary key, schlagwort varchar(255), unterscheidung varchar(50), cruid integer, crdat timestamp);
