@@ -255,7 +255,7 @@ Public Class Anlagenmanagement
     Public Shared Sub ImportAnlagenSOLVALIX(ds As XMLStructure.TORTERIODataSource)
         'diese funktion ist zu langsam daher eigene Sub auf Benutzerrolle geschrieben
         Try
-            Dim sql As String = "select * from importoebb"
+            Dim sql As String = "select * from ImportSOLVALIX"
             Dim dt As DataTable = ds.RunQuery(sql)
 
             ' Column order sets the hierarchy depth: building first, then gesteinh, then OrgID,

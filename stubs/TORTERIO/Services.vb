@@ -18,8 +18,10 @@ Namespace TORTERIO.BLL
             person.PerformInsert()
         End Sub
 
+        ' The names (ident) of the people whose numbers the text lists, parted by the separator.
         Public Shared Function PNRs2Names(ds As TORTERIODataSource, pnrs As String, separator As String) As String
-            Throw New NotImplementedException()
+            Return String.Join(separator, pnrs.Split({separator}, StringSplitOptions.RemoveEmptyEntries).
+                Select(Function(pnr) Convert.ToString(ds.GetValue("select ident from t_fms_person where pnr = @pnr", ds.GetNewParameter("pnr", pnr.Trim())))))
         End Function
 
         ' The next free seven-digit number that starts with the prefix.
@@ -136,7 +138,7 @@ Namespace TORTERIO.BLL
             If row Is Nothing Then Return Nothing
             Return New Documents.Document With {.Id = CInt(row("id")), .Key = row("rkvid").ToString(), .Bezeichnung = row("label").ToString(),
                 .Directory = row("path").ToString(), .DestFile = IO.Path.Combine(row("path").ToString(), row("name").ToString() & "." & row("ext").ToString()),
-                .Word = If(IsDBNull(row("words")), 0, CInt(row("words"))), .Category = If(IsDBNull(row("categories")), 0, CInt(row("categories"))),
+                .Word = CInt(Val(row("words").ToString())), .Category = CInt(Val(row("categories").ToString())),
                 .Schlagwoerter = row("schlagwoerter").ToString()}
         End Function
 

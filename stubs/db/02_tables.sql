@@ -117,7 +117,7 @@ create table T_OBJEKT_VERANTWORTLICHE (id serial primary key, rkvid varchar(20),
 
 -- documents, appointments and process events
 create table ixdoc (id serial primary key, rkv varchar(50), rkvid varchar(50), name varchar(255), label varchar(255), tooltip varchar(255),
-  path varchar(500), ext varchar(20), type varchar(50), words integer, categories integer, uid integer, cruid integer, crdat timestamp,
+  path varchar(500), ext varchar(20), type varchar(50), words varchar(100), categories varchar(100), uid integer, cruid integer, crdat timestamp,
   hid varchar(100), key_value varchar(100), data bytea, size bigint);
 create table t_doc_ext (id serial primary key, categoryid integer, wid integer, rkv_id varchar(50), docid integer, bezeichnung varchar(500),
   schlagwoerter text, az varchar(100), kurzinfo varchar(500), datum_vertrag varchar(30), datum_beginn varchar(30), datum_ende varchar(30),
@@ -190,3 +190,25 @@ create table T_EM_HGT (id serial primary key, adrhg varchar(200), seehöhe varch
   jan numeric, feb numeric, mar numeric, apr numeric, mai numeric, jun numeric, jul numeric, aug numeric, sep numeric, okt numeric, nov numeric,
   dez numeric, summe numeric, bundesland varchar(50), bezirk varchar(100), externalsource varchar(100), automanlage smallint);
 create table __HGT_Stationsliste (stationcode integer primary key, kurzname varchar(100));
+
+-- DOX index (held once; the older schema name ish_dox shows the same tables)
+create table torterio_dox.PIDX (id serial primary key, uid varchar(36), hid varchar(255), hid_typeid integer, state integer, childs integer, intend integer,
+  name varchar(500), amount integer, chuid integer, chdat timestamp, cruid integer, crdat timestamp, sort_type integer, type_uid varchar(36),
+  ref_template_uid varchar(36), comment text, rkv_id varchar(100));
+create table torterio_dox.PIDX_ASSIGNS (id serial primary key, xid varchar(36), id1 varchar(255), id2 varchar(255));
+create table torterio_dox.OT_WI_COMMON (id serial primary key, uid varchar(36), hid varchar(255), typenbezeichnung varchar(255));
+create table torterio_dox.OT_INVENTAR (id serial primary key, uid varchar(36), hid varchar(255), anlagennummer varchar(20), inventarnummer varchar(50),
+  bezeichnung varchar(255), anschaffungspreis numeric, aktivierungsdatum timestamp);
+create table torterio_dox.OT_ANLAGEN_LIEGENSCHAFTEN (id serial primary key, uid varchar(36), hid varchar(255), orgid text, orgtext text, gesteinh text,
+  textgesteinh text, orgkost text, gebaeude text, plz text, ort text, strasse text, adresszusatz text, mkl18 text, mgr18 text, wkl18 text, wgr18 text,
+  apges text, apbuero text, apbueron text, apsonst text, apsonstn text, praevgs text, praevsfk text, praevam text, sfkpro text, ampro text, apsypro text,
+  paragraphperson text, svp text, bemerkungen text, oe text);
+create view ish_dox.PIDX as select * from torterio_dox.PIDX;
+create view ish_dox.PIDX_ASSIGNS as select * from torterio_dox.PIDX_ASSIGNS;
+-- door signs, and the staging tables of the plant imports
+create table t_items_point (id serial primary key, rkv_id varchar(50), gewerk_id integer, end_date timestamp);
+create table RALNOFEN_Prüfungsliste (id serial primary key, art varchar(100), bab_num varchar(50), bab_bez varchar(255), obj_num varchar(50),
+  obj_id varchar(50), typ varchar(100), brandschutzklasse varchar(50), prüfungsfirma varchar(255), prüfer varchar(100), prüfungsdatum varchar(30),
+  bemerkung text);
+create table _zalrotix_inventar_alle (id serial primary key, inventarnummer varchar(50), anlage varchar(20), anlagenbezeichnung varchar(255),
+  aktuellerpreis numeric, aktdat timestamp, liegid varchar(20));
