@@ -39,28 +39,34 @@ Public Class Allgemein
             LogText += "sqlLieg:" + sqlstr
             ' Objektdaten
             sqlstr = "update T_Objekt set liegid='" + NeueLIEGID + "' where liegid='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update Objekt" + vbCrLf
             LogText += "sqlObj:" + sqlstr
             ' brandschutzbuch
             sqlstr = "update t_brandschutz set liegid='" + NeueLIEGID + "' where liegid='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update Brandschutz" + vbCrLf
             LogText += "sqlbrandschutz:" + sqlstr
 
             ' Buchungen
             sqlstr = "update t_brandschutzBuch set rkv_id='" + NeueLIEGID + "' where rkv_id='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update BrandschutzBuch" + vbCrLf
             LogText += "sqlbrandschutzbuch:" + sqlstr
 
             'T_Brandschutzbuch_Rundgang
             sqlstr = "update t_brandschutzbuch_rundgang set rkv_id='" + NeueLIEGID + "' where rkv_id='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update t_brandschutzbuch_rundgang" + vbCrLf
             LogText += "sqlbrandschutzbuch_rundgang:" + sqlstr
 
             sqlstr = "update t_brandschutzbuch_eigenkontrolle set rkv_id='" + NeueLIEGID + "' where rkv_id='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update t_brandschutzbuch_eigenkontrolle" + vbCrLf
             LogText += "sqleigenkontrolle:" + sqlstr
 
             sqlstr = "update T_Brandschutzbuch_EigenkontrolleVorgesetzter set rkv_id='" + NeueLIEGID + "' where rkv_id='" + LIEGIDUms + "'"
+            ds.ExcecuteNonQuery(sqlstr)
             LogText += "update T_Brandschutzbuch_EigenkontrolleVorgesetzter" + vbCrLf
             LogText += "sqlvorgesetzter:" + sqlstr
 

@@ -61,6 +61,7 @@ Public Class Mietflaechenmanagement
                         upi.AddWhereParameter("typ", 1)
                         upi.AddWhereParameter("preis_id", row_preis("preis_id"))
                         upi.AddWhereParameter("id1", row_preis("mieter_id"))
+                        upi.PerformUpdate()
                         idx_1 += 1
                     Else
                         ausgabetext &= "Mietername: " & row_preis("name") & " Preis_id: " & row_preis("preis_id") & " preisname: " & dt_preis.Rows(0)("name") & " Areal_id: " & dt_preis.Rows(0)("id1") & vbCrLf

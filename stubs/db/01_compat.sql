@@ -23,7 +23,7 @@ create operator + (leftarg = text, rightarg = integer, function = dbo.text_plus_
 create operator + (leftarg = text, rightarg = text, function = textcat);
 
 create function isnull(anycompatible, anycompatible) returns anycompatible language sql immutable as 'select coalesce($1, $2)';
-create function len(text) returns integer language sql immutable as 'select length(rtrim($1))';
+create function len(varchar) returns integer language sql immutable as 'select length(rtrim($1))';
 create function getdate() returns timestamp language sql stable as 'select localtimestamp';
 create function newid() returns uuid language sql volatile as 'select gen_random_uuid()';
 create function year(timestamp) returns integer language sql immutable as 'select extract(year from $1)::integer';

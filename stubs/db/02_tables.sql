@@ -18,7 +18,7 @@ create table T_LIEGENSCHAFT (liegid varchar(20) primary key, objekttyp varchar(1
   nummer_kg varchar(20), name_kg varchar(100), eznr varchar(20), gstnr varchar(50), anmerkung text, gstfl numeric, name_bezirk varchar(100),
   doris_link varchar(255), name_gemeinde varchar(100), strasse_1 varchar(255), hausnr_1 varchar(50), sap_anlagen_nr varchar(50));
 create table T_OBJEKT (id serial primary key, liegid varchar(20), objid varchar(10), bez varchar(255), nutz varchar(100), strasse varchar(255),
-  hausnr varchar(50), errichtungsjahr varchar(10));
+  hausnr varchar(50), errichtungsjahr varchar(10), betr_haustech varchar(100));
 
 -- energy (Energiemanagement)
 create table t_em_ebbtyp (typ_id serial primary key, typbezeichnung varchar(100), typgruppe varchar(100));
@@ -107,6 +107,9 @@ create table t_brandschutzbuch_rundgang (autoid serial primary key, rkv_id varch
 create table T_Brandschutzbuch_RundgangMangel (autoid serial primary key, refidrundgang integer, bezeichnung varchar(255), behoben smallint);
 create table T_Brandschutzbuch_RundgangMangelUebernahme (autoid serial primary key, vonrundgangid integer, nachrundgangid integer, mangelid integer,
   cruid integer, crdat timestamp);
+create table t_brandschutzBuch (id serial primary key, rkv_id varchar(20));
+create table t_brandschutzbuch_eigenkontrolle (id serial primary key, rkv_id varchar(20));
+create table T_Brandschutzbuch_EigenkontrolleVorgesetzter (id serial primary key, rkv_id varchar(20));
 create table t_brandschutz (id serial primary key, liegid varchar(20), objekt_id varchar(10), bs_gebaudeklasse varchar(50), bs_augenmerk integer,
   bs_sonderbauwerk integer);
 
@@ -212,3 +215,20 @@ create table RALNOFEN_Prüfungsliste (id serial primary key, art varchar(100), b
   bemerkung text);
 create table _zalrotix_inventar_alle (id serial primary key, inventarnummer varchar(50), anlage varchar(20), anlagenbezeichnung varchar(255),
   aktuellerpreis numeric, aktdat timestamp, liegid varchar(20));
+
+-- rooms, areas and desk occupancy (Flaechenmanagement, Belegungsmanagement)
+create table qrr_raum (id serial primary key, rkv_id varchar(50), nutzung varchar(50), tuersnr varchar(50));
+create table t_flnutz (flnutz_id serial primary key, flnutz_text varchar(255), flnorm_id integer);
+create table t_fm_belegflaeche (id serial primary key, rkv_id varchar(50), gewerk_id integer, ber_id integer, beleg_id integer, vers_id integer,
+  cruid integer, crdat timestamp, chuid integer, chdat timestamp);
+create table _DetailOBSARIA (id serial primary key, mitarbeiter varchar(255), pnr varchar(20), kostenstelle varchar(50), eintrittsdatum timestamp,
+  austrittsdatum timestamp, geschlecht varchar(20), bemerkung text, vorgesetzter varchar(100), beschaeftigungsart varchar(100), mentor varchar(100));
+create table T_FMS_PERSON_EXTENDED (id serial primary key, pnr varchar(20), dvernr integer, bemerkung text, vorgesetzter varchar(100),
+  beschaeftigungsart varchar(100), mentor varchar(100));
+create table T_FM_BELEGPERS (id serial primary key, version_id integer, abt_id integer, pnr varchar(20), dvernr varchar(5), ident varchar(255),
+  apfrei smallint, raumnr integer, desk integer, fnam varchar(100), vnam varchar(100), rkv_id varchar(50), rkv_len integer, cruid integer,
+  crdat timestamp, chuid integer, chdat timestamp);
+create table T_FM_BELEGPERS_RAUM (id serial primary key);
+create table T_FM_BELEGPERS_AP (id serial primary key, tuersnr varchar(50), raumnummer varchar(20), versionid integer);
+create table qrr_arbeitsplatz (id serial primary key, rkv_id varchar(50), zu_raum_id varchar(50), nummer integer);
+create table t_fm_abteilung (id serial primary key, rkv_id varchar(50));

@@ -10,12 +10,17 @@ Public Class UpdateLiegidTests
     Public Sub UpdateLiegidRenamesThePropertyInItsDocumentsAndAppointments()
         f.Execute("
 insert into T_LIEGENSCHAFT (liegid) values ('100100'), ('100101');
+insert into T_OBJEKT (liegid, objid) values ('100100', '001'), ('100101', '001');
+insert into t_brandschutz (liegid) values ('100100'); insert into t_brandschutzbuch_rundgang (rkv_id) values ('100100');
 insert into t_doc_ext (rkv_id) values ('100100-001'), ('100101-001');
 insert into ixdoc (rkvid) values ('100100-002'), ('1001001');
 insert into t_fm_termine (zuidtext) values ('100100-003');
 insert into T_PM_EVROOT (params) values ('<Termin><ZUIDText>100100</ZUIDText><Ort>100100-1</Ort></Termin>'), ('<Termin><ZUIDText>100101</ZUIDText></Termin>');")
         f.Click("cmdUpdateSOLVALIXLiegid")
         Assert.Equal({"019000", "100101"}, f.Values("select liegid from t_liegenschaft order by liegid"))
+        Assert.Equal({"019000|001", "100101|001"}, f.Values("select liegid, objid from t_objekt order by liegid"))
+        Assert.Equal({"019000"}, f.Values("select liegid from t_brandschutz"))
+        Assert.Equal({"019000"}, f.Values("select rkv_id from t_brandschutzbuch_rundgang"))
         Assert.Equal({"019000-001", "100101-001"}, f.Values("select rkv_id from t_doc_ext order by rkv_id"))
         Assert.Equal({"019000-002", "1001001"}, f.Values("select rkvid from ixdoc order by rkvid"))
         Assert.Equal({"019000-003"}, f.Values("select zuidtext from t_fm_termine"))
