@@ -232,3 +232,23 @@ create table T_FM_BELEGPERS_RAUM (id serial primary key);
 create table T_FM_BELEGPERS_AP (id serial primary key, tuersnr varchar(50), raumnummer varchar(20), versionid integer);
 create table qrr_arbeitsplatz (id serial primary key, rkv_id varchar(50), zu_raum_id varchar(50), nummer integer);
 create table t_fm_abteilung (id serial primary key, rkv_id varchar(50));
+
+-- cost centres (Kostenstellenmanagement) and IT components of the DOX index
+create table t_kosten (id varchar(50), ugroup varchar(100), ogroup varchar(100), name varchar(500), verwantwortliche varchar(255),
+  beschreibung varchar(500), bereich varchar(255), gültigab timestamp, gültigbis timestamp);
+create table T_FM_BELEGKOSTEN (id serial primary key, rkv_id varchar(50), kosten_id varchar(50), prozent numeric);
+create table torterio_dox.OT_IT_KOMPONENTE (id serial primary key, uid varchar(36), hid varchar(255), kom_kostenstelle varchar(50));
+create view ish_dox.OT_IT_KOMPONENTE as select * from torterio_dox.OT_IT_KOMPONENTE;
+
+-- environment law register (Umweltmanagement)
+create table t_umw_items (id serial primary key, catalogidref varchar(20), berid integer, verantwortung text, bearbeiter text);
+
+-- keys: the key-management tables and the older key database's tables (IKG_*)
+create table t_schlm_schluessel (id serial primary key, schluessel_nr varchar(50), hersteller_id integer, schl_name varchar(255), anlagen_id integer,
+  schl_anzahl integer);
+create table T_SCHLM_ZUWEISUNG_PERSONAL (id serial primary key, schluessel_nr varchar(50), personal_id varchar(20), datum timestamp, anlagen_id integer);
+create table T_SCHLM_ZUWEISUNG_ZYLINDER (id serial primary key, schluessel_nr varchar(50), anlagen_id integer);
+create table IKG_TabAnlage (idanl integer primary key, anlfirma varchar(255));
+create table IKG_TabSchl (idschl integer primary key, schlnr varchar(50), schlfunk varchar(255), schlbem varchar(255), anlid integer);
+create table IKG_TabSchlei (idschlei integer primary key, schlid integer, schleinr integer);
+create table ikg_tabeinaus (ideinaus serial primary key, schleiid integer, ausname varchar(100), aus boolean, ausdat timestamp);
