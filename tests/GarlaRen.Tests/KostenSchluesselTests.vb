@@ -12,8 +12,8 @@ Public Class KostenstellenLeobenTests
         f.Execute("insert into t_kosten (id) values ('alt')")
         Dim ansatz = Enumerable.Range(1, 87).Select(Function(i) If(i = 1, Row(6, (1, "Ansatz"), (6, "Text")),
                                                                   Row(6, (1, CStr(i)), (2, "Bereich " & i), (5, If(i <= 17, CObj("P" & i), Nothing)), (6, If(i <= 17, CObj("Posten " & i), Nothing))))).ToArray()
-        Dim alle = Enumerable.Range(1, 7335).Select(Function(i) Row(3, (1, i), (2, If(i = 2, "5", If(i = 3, "6", If(i = 4, "99", Nothing)))),
-                                                                   (3, If(i = 2, "P2", If(i = 3, "P17", If(i = 4, "P2", Nothing)))))).ToArray()
+        Dim alle = Enumerable.Range(1, 7335).Select(Function(i) Row(3, (1, i), (2, If(i = 2, "5", If(i = 3, "6", If(i = 4, "99", "x")))),
+                                                                   (3, If(i = 2, "P2", If(i = 3, "P17", If(i = 4, "P2", "y")))))).ToArray()
         Workbooks.Write("D:\Firma\Lormetia\Kostenstellen.xlsx", ("Alle", alle), ("ansatz", ansatz))
         f.Click("Button5")
         Assert.Equal({"500P2|Lormetia|Bereich 5;Posten 2|Bereich 5|1900-01-01", "60P17|Lormetia|Bereich 6;Posten 17|Bereich 6|1900-01-01"},
