@@ -62,7 +62,8 @@ create table T_BAUP_SAP_PROJEKTE (id serial primary key, projektdefinition varch
 -- invoices (Rechnungseingabe)
 create table T_RV_RECHNUNGEN (id serial primary key, rechnungstyp integer, liegid varchar(20), kostenstellenid varchar(50), rechnungsnr varchar(100),
   kostenart varchar(100), rechnungsdatum timestamp, satzartid integer, vorbuchnr varchar(50), rechnungstext text, valutadatum timestamp,
-  nettobetrag numeric, mwst numeric, bruttobetrag numeric, vorbuchnrjahr integer, cruid integer, crdat timestamp, konto_uid integer);
+  nettobetrag numeric, mwst numeric, bruttobetrag numeric, vorbuchnrjahr integer, cruid integer, crdat timestamp, konto_uid uuid);
+create table t_fm_konten (id serial primary key, konto_nr varchar(50), konto_uid uuid);
 
 -- work orders (Auftragsmanagement)
 create table ATV_Auftrag (id serial primary key, parentid integer, beginndatum timestamp, auftragsnummer varchar(50), schadensnummer varchar(50),
@@ -252,3 +253,9 @@ create table IKG_TabAnlage (idanl integer primary key, anlfirma varchar(255));
 create table IKG_TabSchl (idschl integer primary key, schlnr varchar(50), schlfunk varchar(255), schlbem varchar(255), anlid integer);
 create table IKG_TabSchlei (idschlei integer primary key, schlid integer, schleinr integer);
 create table ikg_tabeinaus (ideinaus serial primary key, schleiid integer, ausname varchar(100), aus boolean, ausdat timestamp);
+
+-- books (Buechermanagement)
+create table T_BU_INVENTAR (id serial primary key, standort varchar(100), invnr varchar(50), nr varchar(50), freienr varchar(100), titel varchar(500),
+  untertitel varchar(500), autor1 varchar(255), autor2 varchar(255), kategorie varchar(255), orgraumbez varchar(255), rkv_id varchar(50),
+  abteilung varchar(255), beschlagwortung text, verlag varchar(255), erscheinungsjahr varchar(30), kaufdatum varchar(30), auflage varchar(50),
+  bandnummer varchar(50), isbn varchar(50), typ varchar(50), kbez varchar(100), bibl_id varchar(50), bemerkung text);
