@@ -110,36 +110,35 @@ Namespace ExcelStandIn
             Dim last = parts(parts.Length - 1)
             Return New ExcelRange(Me, CInt(parts(0).Groups(2).Value), col(parts(0)), CInt(last.Groups(2).Value), col(last))
         End Function
-
     End Class
 
     Public Class ExcelRange
-            Private ReadOnly m_Sheet As Worksheet
-            Private ReadOnly m_Top, m_Left, m_Bottom, m_Right As Integer
+        Private ReadOnly m_Sheet As Worksheet
+        Private ReadOnly m_Top, m_Left, m_Bottom, m_Right As Integer
 
-            Friend Sub New(sheet As Worksheet, top As Integer, left As Integer, bottom As Integer, right As Integer)
-                m_Sheet = sheet : m_Top = top : m_Left = left : m_Bottom = bottom : m_Right = right
-            End Sub
+        Friend Sub New(sheet As Worksheet, top As Integer, left As Integer, bottom As Integer, right As Integer)
+            m_Sheet = sheet : m_Top = top : m_Left = left : m_Bottom = bottom : m_Right = right
+        End Sub
 
-            ' One cell gives its value, several a 1-based Object(,).
-            Public ReadOnly Property Value As Object
-                Get
-                    If m_Top = m_Bottom AndAlso m_Left = m_Right Then Return m_Sheet.Cell(m_Top, m_Left)
-                    Dim values = CType(Array.CreateInstance(GetType(Object), {m_Bottom - m_Top + 1, m_Right - m_Left + 1}, {1, 1}), Object(,))
-                    For r = m_Top To m_Bottom
-                        For c = m_Left To m_Right
-                            values(r - m_Top + 1, c - m_Left + 1) = m_Sheet.Cell(r, c)
-                        Next
+        ' One cell gives its value, several a 1-based Object(,).
+        Public ReadOnly Property Value As Object
+            Get
+                If m_Top = m_Bottom AndAlso m_Left = m_Right Then Return m_Sheet.Cell(m_Top, m_Left)
+                Dim values = CType(Array.CreateInstance(GetType(Object), {m_Bottom - m_Top + 1, m_Right - m_Left + 1}, {1, 1}), Object(,))
+                For r = m_Top To m_Bottom
+                    For c = m_Left To m_Right
+                        values(r - m_Top + 1, c - m_Left + 1) = m_Sheet.Cell(r, c)
                     Next
-                    Return values
-                End Get
-            End Property
+                Next
+                Return values
+            End Get
+        End Property
 
-            Public ReadOnly Property Value2 As Object
-                Get
-                    Return Value
-                End Get
-            End Property
+        Public ReadOnly Property Value2 As Object
+            Get
+                Return Value
+            End Get
+        End Property
     End Class
 
 End Namespace
