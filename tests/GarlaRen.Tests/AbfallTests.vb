@@ -6,9 +6,24 @@ Public Class AbfallTests
         f = fixture
     End Sub
 
+    ' Answering No to the job's question leaves the data as it is.
+    <Fact>
+    Public Sub AnsweringNoWritesNothing()
+        f.Execute("delete from T_ABM_EINZELEINGABE; delete from T_ABM_BereichLiegZuw; insert into T_ABM_BereichLiegZuw (rkv_id, beauftragter) values ('000300', 'Gruber');
+insert into t_abm_zuw (rkv_id, jahr, abgeschlossen, zurkvid) values ('000300', 2019, 1, 'Z9');")
+        f.Answer = DialogResult.No
+        Try
+            f.Click("cmdAbfallUpdate")
+        Finally
+            f.Answer = DialogResult.Yes
+        End Try
+        Assert.Empty(f.Values("select 1 from T_ABM_EINZELEINGABE"))
+    End Sub
+
     <Fact>
     Public Sub AbfallUpdateWritesOneSumEntryPerPropertyAndYear()
-        f.Execute("insert into T_ABM_BereichLiegZuw (rkv_id, beauftragter) values ('000100', 'Huber'), ('000200', 'Maier');
+        f.Execute("delete from T_ABM_EINZELEINGABE; delete from T_ABM_BereichLiegZuw; delete from t_abm_zuw;
+insert into T_ABM_BereichLiegZuw (rkv_id, beauftragter) values ('000100', 'Huber'), ('000200', 'Maier');
                    insert into t_abm_zuw (rkv_id, jahr, abgeschlossen, zurkvid) values ('000100', 2019, 1, 'Z1'), ('000100', 2020, 0, 'Z2'), ('000100', 2020, 1, 'Z3');")
         f.Click("cmdAbfallUpdate")
         Dim rows = f.Query("select rkv_id, jahr, beauftragter, nameeinzeleingabe, unterscheidung, abgeschlossen, zurkvid from T_ABM_EINZELEINGABE order by rkv_id, jahr").Rows
