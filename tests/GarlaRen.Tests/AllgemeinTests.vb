@@ -45,19 +45,13 @@ insert into T_LIEGENSCHAFT (liegid, ort) values ('000100', 'alt');
 insert into LDB_TBLGB (gbnr, gbbez) values ('45001', 'Salzburg');
 insert into LDB_TBLBenuetzArt values ('10', 'Baufläche');
 insert into LDB_TBLNutzung values ('007', 'Gebäude', 'AKT', '');")
-        Dim row = Function(values As Object()) As Object()
-                      Dim r(27) As Object
-                      Array.Copy(values, r, values.Length)
-                      Return r
-                  End Function
         Dim plot = Function(kgname As String, kg As String, ez As String, gst As String, einheit As String, nutzung As String, flaeche As Object)
-                       Dim r = row({})
-                       r(19) = kgname : r(20) = kg : r(21) = ez : r(22) = gst : r(23) = "Anm" : r(24) = einheit : r(25) = "Baufläche" : r(26) = nutzung : r(27) = flaeche
-                       Return r
+                       Return Row(28, (20, kgname), (21, kg), (22, ez), (23, gst), (24, "Anm"), (25, einheit), (26, "Baufläche"), (27, nutzung), (28, flaeche))
                    End Function
+        Dim lieg = Row(28, (1, "000100"), (2, "Amt"), (3, "Rathaus"), (4, "Platz"), (5, "1"), (6, "5020"), (7, "Salzburg"), (8, "Verwaltung"), (9, "Stadt"), (10, ""),
+                       (11, 1000), (12, 900), (13, 800), (14, "2017"), (15, "1,2"))
         Workbooks.Write("C:\Temp\LIEG_Liegenschaftsliste-Import-RW.xlsx", ("Tabelle1", {
-            row({"LIEGID", "Typ"}), row({"Überschrift 2"}),
-            row({"000100", "Amt", "Rathaus", "Platz", "1", "5020", "Salzburg", "Verwaltung", "Stadt", "", 1000, 900, 800, "2017", "1,2"}),
+            Row(28, (1, "LIEGID"), (2, "Typ")), Row(28, (1, "Überschrift 2")), lieg,
             plot("Salzburg", "56501", "12", "34/1", "1", "Gebäude", 120),
             plot("Salzburg", "56501", "12", "34/2", "2", "Garten", 80)}))
         f.Click("Button11")
@@ -107,8 +101,8 @@ Public Class JallerixDokumenteTests
     <Fact>
     Public Sub JallerixUpdateSetsTheNewHidOfEachDocument()
         f.Execute("insert into ixdoc (id, hid) values (1, 'alt'), (2, 'alt'); insert into t_doc_ext (docid, rkv_id) values (1, 'alt'), (2, 'alt');")
-        Dim row = Function(id As Object, hid As Object, key As Object) New Object() {id, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, hid, key}
-        Workbooks.Write("C:\tmp\JALLERIX\siemensstrasse dokumnte.xlsx", ("Dokumente", {row("ID", "HID", "KEY"), row(1, "005-001", "K1"), row(2, Nothing, "K2")}))
+        Dim document = Function(id As Object, hid As Object, key As Object) Row(10, (1, id), (9, hid), (10, key))
+        Workbooks.Write("C:\tmp\JALLERIX\siemensstrasse dokumnte.xlsx", ("Dokumente", {document("ID", "HID", "KEY"), document(1, "005-001", "K1"), document(2, Nothing, "K2")}))
         f.Click("cmdJALLERIXDokumente")
         Assert.Equal({"1|005-001|K1", "2|alt|"}, f.Values("select id, hid, key_value from ixdoc order by id"))
         Assert.Equal({"1|005-001", "2|alt"}, f.Values("select docid, rkv_id from t_doc_ext order by docid"))
@@ -168,14 +162,6 @@ Public Class GrundstueckVeldatecTests
         f = fixture
     End Sub
 
-    Private Shared Function Row(ParamArray cells As (Column As Integer, Value As Object)()) As Object()
-        Dim r(51) As Object
-        For Each c In cells
-            r(c.Column - 1) = c.Value
-        Next
-        Return r
-    End Function
-
     <Fact>
     Public Sub VeldatecImportAddsMissingPropertiesAndTheirPlots()
         f.Execute("
@@ -183,11 +169,11 @@ insert into T_LIEGENSCHAFT (liegid) values ('3200');
 insert into __Bezirke (kgnr, PLZGemeinde, ortsgemeinde) values ('45001', '4020', 'Linz');
 insert into LDB_TBLNutzung values ('001', 'Wald', 'AKT', '');")
         Workbooks.Write("C:\Temp\fehlende Liegenschaftsdaten.xlsx", ("Tabelle1", {
-            Row((1, "Kopf"), (52, "Bemerkung 2")), Row((1, "Kopf 2")),
-            Row((3, "Forst"), (4, "100"), (6, "SAP1"), (7, "Revier Nord"), (10, "Waldweg"), (12, "neu"), (14, "Linz"), (16, "45001"), (23, "7"), (30, "11/1"), (37, 500), (45, "Wald"),
+            Row(52, (1, "Kopf"), (52, "Bemerkung 2")), Row(52, (1, "Kopf 2")),
+            Row(52, (3, "Forst"), (4, "100"), (6, "SAP1"), (7, "Revier Nord"), (10, "Waldweg"), (12, "neu"), (14, "Linz"), (16, "45001"), (23, "7"), (30, "11/1"), (37, 500), (45, "Wald"),
                 (17, "45001"), (24, "8"), (31, "11/2"), (38, 300), (46, "Acker")),
-            Row((3, "Forst"), (4, "200"), (6, "SAP2"), (12, "da"), (14, "Linz"), (16, "45001"), (23, "9"), (30, "12"), (37, 50), (45, "Wald")),
-            Row((3, "Forst"), (4, "300"), (14, "Nirgends"), (16, "99999"), (23, "1"), (30, "1"), (37, 1), (45, "Wald"))}))
+            Row(52, (3, "Forst"), (4, "200"), (6, "SAP2"), (12, "da"), (14, "Linz"), (16, "45001"), (23, "9"), (30, "12"), (37, 50), (45, "Wald")),
+            Row(52, (3, "Forst"), (4, "300"), (14, "Nirgends"), (16, "99999"), (23, "1"), (30, "1"), (37, 1), (45, "Wald"))}))
         f.Click("cmdGrundstueckimoprtVELDATEC")
         Assert.Equal({"3100|Revier Nord|Forst|Waldweg|4020|Linz|neu|SAP1", "3200||||||da|SAP2"},
                      f.Values("select liegid, wirtschaftskoerper, objekttyp, strasse, plz, ort, anmerkung, sap_anlagen_nr from t_liegenschaft order by liegid"))
@@ -208,8 +194,8 @@ Public Class VeldatecPruefungTests
     <Fact>
     Public Sub KatastralgemeindeVergleichListsUnknownNames()
         f.Execute("insert into ldb_tblkg (kgnr, kgbez) values ('45001', 'Linz-Land'), ('45002', 'Wels')")
-        Dim row = Function(kg As String) New Object() {"x", Nothing, Nothing, "1", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, kg}
-        Workbooks.Write("D:\Firma\SOLBEFEN\ImportGrundstuecke.xlsx", ("Tabelle1", {row("Kopf"), row("Kopf"), row("Linz"), row("Steyr"), row("Wels")}))
+        Dim plot = Function(kg As String) Row(14, (1, "x"), (4, "1"), (14, kg))
+        Workbooks.Write("D:\Firma\SOLBEFEN\ImportGrundstuecke.xlsx", ("Tabelle1", {plot("Kopf"), plot("Kopf"), plot("Linz"), plot("Steyr"), plot("Wels")}))
         f.Click("Button16")
         Assert.Equal("Beginn Import" & vbCrLf & "Importierte Zeilen: 5" & vbCrLf & "KGName ist nicht in der Liste vorhanden (Steyr)" & vbCrLf & "Überprüfung durch" & vbCrLf, f.ProgressText)
         Assert.Contains(f.Messages, Function(m) m.EndsWith("Überprüfung erfolgreich"))

@@ -113,8 +113,8 @@ Public Class Fixture
     ' Keeps the text of each modal window and closes it: Answer where it asks, OK where it tells.
     Private Sub AnswerModalWindows(sender As Object, e As EventArgs)
         For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not m_Inspected.Contains(f)).ToList()
-            Dim isMessage = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic) IsNot Nothing
-            If Not isMessage AndAlso OnWindow IsNot Nothing Then
+            Dim textField = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            If textField Is Nothing AndAlso OnWindow IsNot Nothing Then
                 m_Inspected.Add(frm)
                 Dim inspect = OnWindow
                 frm.BeginInvoke(Sub()
@@ -127,7 +127,7 @@ Public Class Fixture
                                 End Sub)
                 Continue For
             End If
-            Dim text = TryCast(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(frm), String)
+            Dim text = TryCast(textField?.GetValue(frm), String)
             If text Is Nothing Then text = String.Join(vbLf, frm.Controls.OfType(Of TextBox)().Select(Function(t) t.Text))
             Messages.Add(frm.Text & ": " & text)
             Dim buttons = frm.GetType().GetField("msgbox_buttons", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(frm)
@@ -163,4 +163,15 @@ Public Module Workbooks
             package.SaveAs(New FileInfo(fileName))
         End Using
     End Sub
+End Module
+
+Public Module Rows
+    ' A worksheet row of the given width with values at 1-based columns.
+    Public Function Row(width As Integer, ParamArray cells As (Column As Integer, Value As Object)()) As Object()
+        Dim r(width - 1) As Object
+        For Each c In cells
+            r(c.Column - 1) = c.Value
+        Next
+        Return r
+    End Function
 End Module

@@ -37,11 +37,7 @@ Public Class LiegSparkasseTests
             Enumerable.Range(1, 14).Select(Function(i) CObj("S" & i)).ToArray(), lieg,
             New Object() {"2", "200", "Filiale Wels", Nothing, "4600", "Wels", Nothing, Nothing, Nothing, "M", "51234", "9", Nothing, Nothing},
             New Object() {"3", "100", "doppelt", Nothing, "4020", "Linz", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}}))
-        Dim obj = Function(liegid As String, bez As String, strasse As String, verantwortlich As String) As Object()
-                      Dim row(21) As Object
-                      row(0) = liegid : row(1) = bez : row(2) = strasse : row(7) = "Büro" : row(21) = verantwortlich
-                      Return row
-                  End Function
+        Dim obj = Function(liegid As String, bez As String, strasse As String, verantwortlich As String) Row(22, (1, liegid), (2, bez), (3, strasse), (8, "Büro"), (22, verantwortlich))
         Workbooks.Write("D:\Firma\Telrevia_OOE\Objektdaten.xlsx", ("Tabelle1", {
             Enumerable.Range(1, 22).Select(Function(i) CObj("S" & i)).ToArray(),
             obj("100", "Hauptgebäude", "Hauptplatz 3", "Max Huber"), obj("100", "Nebengebäude", "Hauptplatz 5", "Max Huber"),
@@ -182,12 +178,8 @@ Public Class LiegUpdateTests
     <Fact>
     Public Sub LiegenschaftsupdateTakesTheFirst83RowsOfTheList()
         f.Execute("insert into T_LIEGENSCHAFT (liegid, plz) values ('000001', 'alt'), ('000083', 'alt'), ('000084', 'alt')")
-        Dim rows = Enumerable.Range(1, 84).Select(Function(i)
-                                                        Dim row(30) As Object
-                                                        row(0) = If(i = 1, "LIEGID", CStr(i - 1)) : row(5) = "40" & i : row(6) = "Ort" & i
-                                                        row(7) = "SAP" & i : row(9) = "Stadt" : row(29) = "1a" : row(30) = "Gasse"
-                                                        Return row
-                                                    End Function).Concat({Enumerable.Repeat(CObj("85"), 31).ToArray()}).ToArray()
+        Dim rows = Enumerable.Range(1, 84).Select(Function(i) Row(31, (1, If(i = 1, "LIEGID", CStr(i - 1))), (6, "40" & i), (7, "Ort" & i), (8, "SAP" & i), (10, "Stadt"),
+                                                             (30, "1a"), (31, "Gasse"))).Concat({Enumerable.Repeat(CObj("85"), 31).ToArray()}).ToArray()
         Workbooks.Write("c:\Temp\import\gf-dwh-import_fuerObjekttyp50.xlsx", ("Tabelle1", rows))
         f.Click("Button23")
         Assert.Equal({"000001|402|Ort2|SAP2|Stadt|1a|Gasse", "000083|4084|Ort84|SAP84|Stadt|1a|Gasse", "000084|alt|||||"},

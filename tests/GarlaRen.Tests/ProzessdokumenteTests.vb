@@ -1,14 +1,3 @@
-Public Module Rows
-    ' A worksheet row of the given width with values at 1-based columns.
-    Public Function Row(width As Integer, ParamArray cells As (Column As Integer, Value As Object)()) As Object()
-        Dim r(width - 1) As Object
-        For Each c In cells
-            r(c.Column - 1) = c.Value
-        Next
-        Return r
-    End Function
-End Module
-
 Public Class DocZuweisungTests
     Implements IClassFixture(Of Fixture)
     Private ReadOnly f As Fixture
