@@ -55,13 +55,13 @@ Namespace TORTERIO.XMLStructure
             Return cmd
         End Function
 
-        Public Function RunQuery(sql As String) As DataTable
-            Return RunQueryTimeOut(sql, 30)
+        Public Function RunQuery(sql As String, ParamArray parameters As DbParameter()) As DataTable
+            Return RunQueryTimeOut(sql, 30, parameters)
         End Function
 
-        Public Function RunQueryTimeOut(sql As String, timeoutSeconds As Integer) As DataTable
+        Public Function RunQueryTimeOut(sql As String, timeoutSeconds As Integer, ParamArray parameters As DbParameter()) As DataTable
             Dim result As New DataTable
-            Using cmd = NewCommand(sql, Nothing, timeoutSeconds), adapter As New NpgsqlDataAdapter(cmd)
+            Using cmd = NewCommand(sql, parameters, timeoutSeconds), adapter As New NpgsqlDataAdapter(cmd)
                 adapter.Fill(result)
             End Using
             Return result

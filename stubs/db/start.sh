@@ -1,6 +1,7 @@
 #!/bin/bash
 # Starts the database stand-in: a PostgreSQL 15 cluster in $GARLAREN_PG (default /tmp/garlaren-pg), listening on
-# 127.0.0.1:5433 only, with the database "garlaren" made from stubs/db/*.sql when it does not exist yet.
+# 127.0.0.1:5433 only, with the database "garlaren" made from stubs/db/*.sql and the building-control database "i96x"
+# from 01_compat.sql and stubs/db/i96x/*.sql, each when it does not exist yet.
 set -e
 DIR=${GARLAREN_PG:-/tmp/garlaren-pg}
 BIN=/usr/lib/postgresql/15/bin
@@ -13,8 +14,13 @@ if ! as_pg $BIN/pg_ctl -D "$DIR/data" status >/dev/null 2>&1; then
   as_pg $BIN/pg_ctl -D "$DIR/data" -l "$DIR/server.log" -w -o "-p 5433 -c listen_addresses=127.0.0.1 -k $DIR" start >/dev/null
 fi
 PSQL="psql -q -h 127.0.0.1 -p 5433 -U postgres -v ON_ERROR_STOP=1"
-if [ -z "$($PSQL -tAc "select 1 from pg_database where datname = 'garlaren'")" ]; then
-  $PSQL -c "create database garlaren"
-  cat "$HERE"/*.sql | $PSQL -d garlaren >/dev/null
-fi
-echo "database: 127.0.0.1:5433/garlaren ($DIR)"
+make_database() { # name, then its SQL files
+  local name=$1; shift
+  if [ -z "$($PSQL -tAc "select 1 from pg_database where datname = '$name'")" ]; then
+    $PSQL -c "create database $name"
+    cat "$@" | $PSQL -d "$name" >/dev/null
+  fi
+}
+make_database garlaren "$HERE"/*.sql
+make_database i96x "$HERE"/01_compat.sql "$HERE"/i96x/*.sql
+echo "databases: 127.0.0.1:5433/garlaren and i96x ($DIR)"

@@ -126,7 +126,22 @@ insert into T_EM_ZUW_BEZGR_EBB (id, ebb_id, bezgr_id, wert, datumvon, datumbis) 
     End Sub
 End Class
 
-Public Class GebaeudeleittechnikTests
+Public Module BuildingControl
+    ' The building-control server (i96X) on its stand-in, over the test class's database with the building-control tables.
+    Public Function StartServer(f As Fixture, rows As String) As I96X.TdsServer
+        f.Execute(File.ReadAllText(Path.Combine(Fixture.RepoRoot, "stubs", "db", "i96x", "01_tables.sql")) & rows)
+        Dim server As New I96X.TdsServer("127.0.0.1:1433", f.ConnectionString)
+        server.Start()
+        Return server
+    End Function
+
+    Public Sub StopServer(server As I96X.TdsServer)
+        server.Stop()
+        SqlClient.SqlConnection.ClearAllPools()
+    End Sub
+End Module
+
+Public Class VerbindungstestTests
     Implements IClassFixture(Of Fixture)
     Private ReadOnly f As Fixture
 
@@ -134,13 +149,43 @@ Public Class GebaeudeleittechnikTests
         f = fixture
     End Sub
 
-    ' Both jobs reach the building-control SQL Server named in the settings (this machine); none answers here.
     <Fact>
-    Public Sub ImportAndConnectionTestEndInTheirErrorMessage()
-        f.Execute("insert into t_em_zaehler (tarif_id, anlagen_nr) values (283, 'L1O2K1'), (283, '')")
-        f.Click("cmdKombiWeist")
-        f.Click("Button1")
-        Assert.Equal(2, f.Messages.Where(Function(m) m.StartsWith("Energiemanagement: Fehler beim Anlegen") OrElse m.StartsWith("DMMain: ")).Count())
-        Assert.Empty(f.Values("select 1 from T_EM_VERBRAUCH"))
+    Public Sub ConnectionTestShowsTheNumberOfOutstations()
+        Dim server = StartServer(f, "insert into Outstations values (1, 1, 2), (2, 1, 3), (3, 2, 1);")
+        Try
+            f.Click("Button1")
+        Finally
+            StopServer(server)
+        End Try
+        Assert.Equal({": 3"}, f.Messages.Select(Function(m) m.Substring(m.IndexOf(":"c))))
+    End Sub
+End Class
+
+Public Class GebaeudeleittechnikImportTests
+    Implements IClassFixture(Of Fixture)
+    Private ReadOnly f As Fixture
+
+    Public Sub New(fixture As Fixture)
+        f = fixture
+    End Sub
+
+    ' Monthly maxima of the readings above zero since 2013: the first month counts whole, later ones the difference.
+    <Fact>
+    Public Sub ImportWritesMonthlyConsumptionFromTheReadings()
+        f.Execute("insert into t_em_zaehler (zaehler_id, versorger_id, ebb_id, tarif_id, anlagen_nr) values (1, 3, 4, 283, 'L1O2K1'), (2, 3, 4, 51, 'L9O9K9'), (3, 3, 4, 999, 'L1O2K1')")
+        Dim server = StartServer(f, "
+insert into lans values (10, 1); insert into Outstations values (20, 10, 2); insert into StrategyList values (100, 20, 'K1'), (101, 20, 'K2');
+insert into PointValue values (100, '2014-01-05 08:00', 1000), (100, '2014-01-20 08:00', 1050), (100, '2014-02-10 08:00', 1200), (100, '2014-03-01', 0),
+  (100, '2014-04-03', 1500), (100, '2012-06-01', 50), (101, '2014-01-01', 7777);")
+        Try
+            f.Click("cmdKombiWeist")
+        Finally
+            StopServer(server)
+        End Try
+        Assert.Contains(f.Messages, Function(m) m.EndsWith("Der Import war erfolgreich"))
+        Assert.Equal({"1|3|4|283|20140101000000|20140131000000|1050|1050|2014|31", "1|3|4|283|20140201000000|20140228000000|150|150|2014|28",
+                      "1|3|4|283|20140401000000|20140430000000|300|300|2014|30"},
+                     f.Values("select zaehler_id, versorger_id, ebb_id, tarif_id, zeit_von, zeit_bis, gmeh, gmko, jahr, tage from T_EM_VERBRAUCH order by vb_id"))
+        Assert.Equal({"1050|0", "1200|1050", "1500|1200"}, f.Values("select menge_e, menge_a from T_EM_VERBRAUCH_DETAIL order by id"))
     End Sub
 End Class
