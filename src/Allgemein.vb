@@ -710,7 +710,7 @@ Public Class Allgemein
     ''' Order: Grundbuch, plot and EZ, Nutzung lookup, section, assignment. Errors are caught per
     ''' call, so one failing block does not stop the caller's loop.
     ''' </summary>
-    Public Shared Sub InsertGrundstuecksdaten(ds As TORTERIODataSource, tLog As String, tLIEGID As String, tGBNR As String, tKGname As String, tKGNR As String, tGSTNR As String, tEZ As String, tAnmerkung As String, tNutzung As String, tAbschnitt As String, tArt As String, tFlaeche As String)
+    Public Shared Sub InsertGrundstuecksdaten(ds As TORTERIODataSource, ByRef tLog As String, tLIEGID As String, tGBNR As String, tKGname As String, tKGNR As String, tGSTNR As String, tEZ As String, tAnmerkung As String, tNutzung As String, tAbschnitt As String, tArt As String, tFlaeche As String)
         Try
 
             If InsertGrundbuch(ds, tGBNR, tKGname, tKGNR) Then

@@ -390,6 +390,7 @@ Public Class Prozessdokumente
             Dim sql As String = ""
 
             Dim pfad As String = ""
+            pfad = "C:\temp\Vertraege_VELDATEC.xlsx"
             Dim xlApp As Object
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
@@ -981,7 +982,7 @@ Public Class Prozessdokumente
 
                 Dim imdoc3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_MIET_MIETER_ZUW")
                 imdoc3.AddDataParameter("areal_id", ArealID)
-                imdoc3.AddDataParameter("mieter_id", MieterId)
+                imdoc3.AddDataParameter("mieter_id", If(xl(Row, 10).ToString.ToLower = "f r e i", 0, MieterId))
                 imdoc3.AddDataParameter("date_from", DateFrom)
                 imdoc3.AddDataParameter("date_to", DateTo)
 

@@ -10,13 +10,17 @@ Public Module HostProgram
     Public Sub Main()
         Application.EnableVisualStyles()
         Dim settings = ConfigurationManager.AppSettings
-        ' The host's properties and its answers about the FMS tree ("Information.<key>|<tree>|<kind>") come from its configuration.
+        Configure(settings)
+        Start(settings.AllKeys.Where(Function(k) k.StartsWith("DataSource.")).ToDictionary(Function(k) k.Substring(11), Function(k) settings(k)), CInt(settings("UserID")))
+        Application.Run(CreateWindow())
+    End Sub
+
+    ' The host's properties and its answers about the FMS tree ("Information.<key>|<tree>|<kind>") come from its configuration.
+    Public Sub Configure(settings As Specialized.NameValueCollection)
         For Each key In settings.AllKeys
             TORTERIO.PropertyService.Values(key) = settings(key)
             If key.StartsWith("Information.") Then PlugInManager.Instance.Information(key.Substring(12)) = settings(key)
         Next
-        Start(settings.AllKeys.Where(Function(k) k.StartsWith("DataSource.")).ToDictionary(Function(k) k.Substring(11), Function(k) settings(k)), CInt(settings("UserID")))
-        Application.Run(CreateWindow())
     End Sub
 
     ' The host's session: its data sources by name and the signed-in user, in the host's language (German, Austria).

@@ -46,9 +46,15 @@ Namespace TORTERIO.BLL
             details.AddDataParameter("email", email)
             If exists Then
                 person.AddWhereParameter("pnr", pnr)
-                details.AddWhereParameter("id", pnr)
                 person.PerformUpdate()
-                details.PerformUpdate()
+                ' a person without a detail row gets one
+                If CInt(ds.GetValue("select count(*) from T_telvz_vwMitarbeiterErw where id = @id", ds.GetNewParameter("id", pnr))) > 0 Then
+                    details.AddWhereParameter("id", pnr)
+                    details.PerformUpdate()
+                Else
+                    details.AddDataParameter("id", pnr)
+                    details.PerformInsert()
+                End If
                 iError += 1
             Else
                 person.AddDataParameter("pnr", pnr)
@@ -150,7 +156,7 @@ Namespace TORTERIO.BLL
             index.AddDataParameter("rkvid", doc.Key)
             index.AddDataParameter("name", IO.Path.GetFileNameWithoutExtension(file))
             index.AddDataParameter("label", doc.Bezeichnung)
-            index.AddDataParameter("path", doc.Directory)
+            index.AddDataParameter("path", If(doc.Directory, ""))
             index.AddDataParameter("ext", IO.Path.GetExtension(file).TrimStart("."c))
             index.AddDataParameter("words", doc.Word)
             index.AddDataParameter("categories", doc.Category)

@@ -40,3 +40,13 @@ create view sys.tables as select table_name::citext as name, table_schema::citex
   from information_schema.tables where table_type = 'BASE TABLE';
 create view sys.information_schema_tables as select table_catalog, table_schema::citext as table_schema, table_name::citext as table_name, table_type
   from information_schema.tables;
+
+-- text compares without regard to case, as under the host's SQL Server collation: these =, <>, LIKE and NOT LIKE on
+-- text come before PostgreSQL's own, since the database's search path puts pg_catalog after public
+create function dbo.text_eq_ci(text, text) returns boolean language sql immutable as 'select texteq(lower($1), lower($2))';
+create function dbo.text_ne_ci(text, text) returns boolean language sql immutable as 'select textne(lower($1), lower($2))';
+create operator = (leftarg = text, rightarg = text, function = dbo.text_eq_ci, negator = <>);
+create operator <> (leftarg = text, rightarg = text, function = dbo.text_ne_ci, negator = =);
+create operator ~~ (leftarg = text, rightarg = text, function = texticlike, negator = !~~);
+create operator !~~ (leftarg = text, rightarg = text, function = texticnlike, negator = ~~);
+do $$ begin execute format('alter database %I set search_path = "$user", public, pg_catalog', current_database()); end $$;

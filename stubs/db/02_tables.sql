@@ -15,8 +15,10 @@ create table t_um_inventar_sap (id serial primary key, inventarnummer varchar(50
 create table T_LIEGENSCHAFT (liegid varchar(20) primary key, objekttyp varchar(100), wirtschaftskoerper varchar(255), strasse varchar(255),
   hausnr varchar(50), plz varchar(10), ort varchar(100), liegwidmung varchar(100), eigentuemer varchar(255), besonderes varchar(255),
   verkehrswert numeric, sachwertschaetzung numeric, grundwert numeric, datum varchar(20), gfz varchar(50), mappen_nr varchar(50), lfnr varchar(50),
-  nummer_kg varchar(20), name_kg varchar(100), eznr varchar(20), gstnr varchar(50), anmerkung text, gstfl numeric, name_bezirk varchar(100),
+  nummer_kg varchar(20), name_kg varchar(100), eznr varchar(20), gstnr varchar(50), anmerkung text, gstfl text, name_bezirk varchar(100),
   doris_link varchar(255), name_gemeinde varchar(100), strasse_1 varchar(255), hausnr_1 varchar(50), sap_anlagen_nr varchar(50));
+create table T_LIEGENSCHAFT_BEZUGSGROESSEN_eingabe (id serial primary key, bezugsrefid integer, liegid varchar(20), objid varchar(10),
+  eingabewert text, anmerkung varchar(255), datefrom timestamp, cruid integer, crdat timestamp);
 create table T_OBJEKT (id serial primary key, liegid varchar(20), objid varchar(10), bez varchar(255), nutz varchar(100), strasse varchar(255),
   hausnr varchar(50), errichtungsjahr varchar(10), betr_haustech varchar(100));
 
@@ -119,7 +121,7 @@ create table ldb_tblkg (kgnr varchar(10) primary key, kgbez varchar(100));
 create table T_OBJEKT_VERANTWORTLICHE (id serial primary key, rkvid varchar(20), kategorie varchar(100), beschreibung varchar(255), pnr varchar(50),
   cruid integer, crdat timestamp, chdat timestamp, chuid integer);
 
--- documents, appointments and process events
+-- documents, the art inventory (Kunstguetermanagement), appointments and process events
 create table ixdoc (id serial primary key, rkv varchar(50), rkvid varchar(50), name varchar(255), label varchar(255), tooltip varchar(255),
   path varchar(500), ext varchar(20), type varchar(50), words varchar(100), categories varchar(100), uid integer, cruid integer, crdat timestamp,
   hid varchar(100), key_value varchar(100), data bytea, size bigint);
@@ -128,6 +130,8 @@ create table t_doc_ext (id serial primary key, categoryid integer, wid integer, 
   categoryid_old integer, wid_old integer, rkv_id_old varchar(50), firmenid integer);
 create table t_doc_bin (id serial primary key, docid integer, documentdata bytea, filecreateddate timestamp, filechangeddate timestamp,
   binaryformat varchar(20), thumbnail bytea, cruid integer, crdat timestamp, chuid integer, chdat timestamp);
+create table T_KU_INVENTAR (id serial primary key, serialnr varchar(100), bezeichnung varchar(500), inventarnr varchar(100),
+  datumaktivierung text, bemerkung text, kuenstler varchar(255), anlage varchar(255));
 create table t_doc_schlagwort (id serial primary key, schlagwort varchar(255), unterscheidung varchar(50), cruid integer, crdat timestamp);
 create table t_fm_termine (id serial primary key, zuidtext varchar(100));
 create table T_PM_EVROOT (id serial primary key, params xml);

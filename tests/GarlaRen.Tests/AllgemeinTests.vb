@@ -180,6 +180,7 @@ insert into LDB_TBLNutzung values ('001', 'Wald', 'AKT', '');")
         Assert.Equal({"11/1|7|001|500", "11/2|8|Acker|300", "12|9|001|50", "1|1|001|1"}, f.Values("select gstnr, eznr, nunr, flaeche from LDB_TBLBenuetzAbschn order by id"))
         Assert.Equal({"11/1|3100", "11/2|3100", "12|3200", "1|3300"}, f.Values("select gstnr, liegid from T_LIEG_ZUW_GRST order by id"))
         Assert.Contains("Zu der Katastralgemeinde gibt es keine Eintrag (Nirgends/99999)", f.ProgressText)
+        Assert.Contains("Nutzung ist nicht vorhanden(Acker)", f.ProgressText)
     End Sub
 End Class
 

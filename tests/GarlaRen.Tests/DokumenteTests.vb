@@ -60,17 +60,21 @@ Public Class KunstgueterTests
         f = fixture
     End Sub
 
+    ' The pictures' folder is the one the host example's configuration names; the stored documents then serve the other document jobs.
     <Fact>
     Public Sub ArtImagesReplaceTheEarlierOnes()
-        Dim dir = Path.Combine(f.WorkDir, "Kunst")
+        Dim dir = Path.Combine(f.WorkDir, TORTERIO.PropertyService.Values("RKVView.Kunstmanagement.ImagePath"))
         Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(dir, "K-17.jpg"), "Bild")
-        TORTERIO.PropertyService.Values("RKVView.Kunstmanagement.ImagePath") = dir
         f.Execute("insert into ixdoc (id) values (1); select setval('ixdoc_id_seq', 1); insert into t_doc_ext (docid, categoryid, wid, rkv_id) values (1, 2075, 1, 'alt'); insert into t_doc_bin (docid) values (1);")
         f.Click("cmdKunstgueterImport")
         Assert.Equal({"K-17|Inventarnummer: K-17"}, f.Values("select rkv_id, bezeichnung from t_doc_ext where categoryid = 2075"))
         Assert.Empty(f.Values("select 1 from ixdoc where id = 1"))
         Assert.Single(f.Values("select 1 from t_doc_bin"))
+        f.Click("cmdDocs")
+        f.Click("cmdDokGroesse")
+        Assert.Contains(f.Messages, Function(m) m.Contains("Bild nicht vorhanden Docid=2 Pfad:K-17.jpg"))
+        Assert.Contains(f.Messages, Function(m) m.EndsWith("Dateigröße gesammt: 0 MB"))
     End Sub
 End Class
 

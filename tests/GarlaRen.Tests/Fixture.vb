@@ -39,6 +39,12 @@ Public Class Fixture
         Environment.SetEnvironmentVariable("PATH", AppDomain.CurrentDomain.BaseDirectory & ":" & Environment.GetEnvironmentVariable("PATH"))
         Directory.CreateDirectory(WorkDir)
         Environment.CurrentDirectory = WorkDir
+        ' The host example's properties from its configuration; its data source is this class's database.
+        Dim hostSettings As New Specialized.NameValueCollection
+        For Each setting As Configuration.KeyValueConfigurationElement In Configuration.ConfigurationManager.OpenExeConfiguration(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Host.exe")).AppSettings.Settings
+            hostSettings(setting.Key) = setting.Value
+        Next
+        Host.HostProgram.Configure(hostSettings)
         Host.HostProgram.Start(New Dictionary(Of String, String) From {{"FMDatenbank", ConnectionString}}, 7777)
         Window = Host.HostProgram.CreateWindow()
         Window.Show()

@@ -133,11 +133,11 @@ Public Class LiegOeffentlichesGutTests
         f.Execute("insert into ldb_tblkg values ('49215', 'Steyr'); insert into T_LIEGENSCHAFT (liegid, nummer_kg, gstnr) values ('000109', '49215', '5')")
         Workbooks.Write("D:\Firma\Mag Telrelor\gnr_oeffgut.xls", ("Tabelle1", {
             New Object() {"KG", "GST", "Fläche"},
-            New Object() {"49215", "1001", 350},
+            New Object() {"49215", "1001", 350.5},
             New Object() {"49215", "5", 10},
             New Object() {"49215", "1002", 20}}))
         f.Click("Button10")
-        Assert.Equal({"000110|Öffentliches Gut Nr.:1001; KG:49215 Steyr|1001|350|Öffentliches Gut", "000111|Öffentliches Gut Nr.:1002; KG:49215 Steyr|1002|20|Öffentliches Gut"},
+        Assert.Equal({"000110|Öffentliches Gut Nr.:1001; KG:49215 Steyr|1001|350,5|Öffentliches Gut", "000111|Öffentliches Gut Nr.:1002; KG:49215 Steyr|1002|20|Öffentliches Gut"},
                      f.Values("select liegid, wirtschaftskoerper, gstnr, gstfl, objekttyp from t_liegenschaft where liegid > '000109' order by liegid"))
         Assert.Contains("Eintrag vorhanden   excelzeile:3 nummer_kg:49215 gstrn:5", f.ProgressText)
     End Sub

@@ -24,16 +24,16 @@ Public Class PersSparkasseTests
 
     <Fact>
     Public Sub PersonenimportAddsAndUpdatesStaffByNumber()
-        f.Execute("insert into T_FMS_PERSON (pnr, dvernr, vnam) values ('0000002', '1', 'alt'); insert into T_telvz_vwMitarbeiterErw (id) values ('0000002');")
+        f.Execute("insert into T_FMS_PERSON (pnr, dvernr, vnam) values ('0000002', '1', 'alt'), ('0000003', '1', 'alt'); insert into T_telvz_vwMitarbeiterErw (id) values ('0000002');")
         Dim header As Object() = {"EN", "GN", "SN", "TIT", "AOU", "QFNOU", "FMTXT", "ZiNr", "TN", "RMB", "Ende"}
         Dim person = Function(pnr As Object, vn As String, nn As String) New Object() {pnr, vn, nn, "Mag.", "OE1", "Organisation 1", "Linz", "12", "0732 1", vn & "@bank.at", Nothing}
-        Workbooks.Write("D:\Firma\RenreDex\Personalmanagement\Persdaten.xlsx", ("Tabelle1", {header, person("12300001", "Eva", "Bauer"), person("0000002", "Max", "Huber"),
+        Workbooks.Write("D:\Firma\RenreDex\Personalmanagement\Persdaten.xlsx", ("Tabelle1", {header, person("12300001", "Eva", "Bauer"), person("0000002", "Max", "Huber"), person("0000003", "Ida", "Ohnedetail"),
                                                                                            person("80000001", "Lang", "Nummer"), person(Nothing, "Ohne", "Nummer"), person("0000009", "Letzte", "Zeile")}))
         f.Click("cmdPersSparkasse")
-        Assert.Equal({"0000002|Max|Huber|Huber Max|Mag.|OE1|Organisation 1|12", "2300001|Eva|Bauer|Bauer Eva|Mag.|OE1|Organisation 1|12"},
+        Assert.Equal({"0000002|Max|Huber|Huber Max|Mag.|OE1|Organisation 1|12", "0000003|Ida|Ohnedetail|Ohnedetail Ida|Mag.|OE1|Organisation 1|12", "2300001|Eva|Bauer|Bauer Eva|Mag.|OE1|Organisation 1|12"},
                      f.Values("select pnr, vnam, fnam, ident, atitl, dstnrz, orgbez, zimmernr from T_FMS_PERSON order by pnr"))
-        Assert.Equal({"0000002|0732 1|Max@bank.at", "2300001|0732 1|Eva@bank.at"}, f.Values("select id, klappe, email from T_telvz_vwMitarbeiterErw order by id"))
-        Assert.Contains(f.Messages, Function(m) m.Contains("1 Personen hinzugefügt" & vbCrLf & "1 Personen geändert" & vbCrLf & "1 Personen haben keine PNR eingetragen" & vbCrLf & "1 Personen wurden nicht übernommen"))
+        Assert.Equal({"0000002|0732 1|Max@bank.at", "0000003|0732 1|Ida@bank.at", "2300001|0732 1|Eva@bank.at"}, f.Values("select id, klappe, email from T_telvz_vwMitarbeiterErw order by id"))
+        Assert.Contains(f.Messages, Function(m) m.Contains("1 Personen hinzugefügt" & vbCrLf & "2 Personen geändert" & vbCrLf & "1 Personen haben keine PNR eingetragen" & vbCrLf & "1 Personen wurden nicht übernommen"))
     End Sub
 End Class
 

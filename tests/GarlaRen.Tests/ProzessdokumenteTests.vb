@@ -142,7 +142,7 @@ Public Class VersicherungsevidenzTests
 
     <Fact>
     Public Sub VersicherungsevidenzImportsPoliciesWithCompanyAmountsAndCategories()
-        f.Execute("insert into t_firmenverwaltung (firma) values ('Versicherung AG'); insert into t_pm_doc (typ, bezeichnung) values ('Versicherungsevidenz', 'alt'), ('Miete', 'bleibt');")
+        f.Execute("insert into t_firmenverwaltung (firma) values ('VERSICHERUNG AG'); insert into t_pm_doc (typ, bezeichnung) values ('Versicherungsevidenz', 'alt'), ('Miete', 'bleibt');")
         Dim policy = Function(firma As String, nr As Object, jahr As Object) Row(31, (1, firma), (2, nr), (3, "Auto"), (4, "KFZ; Haftpflicht"), (7, "10.000"), (8, "1.200"),
                                                                                  (10, New Date(2017, 1, 1)), (11, New Date(2017, 12, 31)), (20, jahr), (31, "Maier"))
         Workbooks.Write("C:\temp\Polizzenerhebung_VE_alle_Abt.xlsx", ("Erhebung 2017", {Row(31, (1, "Firma")), policy("Versicherung AG", "P-1", "2009"),
@@ -170,7 +170,7 @@ Public Class LansafenTests
         f.Execute("
 insert into t_pm_doc (autoid, external_id) values (1, 501), (2, 502);
 insert into lansafen_keylogic.Q_LANSAFENTree (objid, tag, txt) values
-  (501, 'Mieterhöhung', 'w=100 d=20150101 n=1'), (501, 'Mieterhöhung', 'w=120 d=20170101 n=2'), (502, 'Mieterhöhung', 'w=50 d=20160301 n=1'), (502, 'Notiz', 'x');")
+  (501, 'Mieterhöhung', 'w=100 d=20150101 n=1'), (501, 'Erhöhung Miete', 'w=120 d=20170101 n=2'), (502, 'Mieterhöhung', 'w=50 d=20160301 n=1'), (502, 'Notiz', 'x');")
         f.Click("Button29")
         Assert.Equal({"1|1|100|2015-01-01|2016-12-31", "1|1|120|2017-01-01|", "2|1|50|2016-03-01|"},
                      f.Values("select vertragrefid, typ, preis, to_char(preisvon, 'YYYY-MM-DD'), to_char(preisbis, 'YYYY-MM-DD') from T_PM_VERTRAG_PREISHISTORIE order by id"))
@@ -200,7 +200,31 @@ Public Class DienstwohnungenTests
         Assert.Equal({"65|Keller"}, f.Values("select flaechemv, aufbewahrung from T_MIET_VERTRAG"))
         Assert.Equal({"3100-001|Wohnung A|DW Top 1|20160501000000", "3100-001|Wohnung B|DW Top 1|19900101000000", "3200-001|Wohnung C|DW Top 1|19900101000000"},
                      f.Values("select rkv_id, name, ""desc"", date_from from t_miet_areal order by areal_id"))
-        Assert.Equal(3, f.Values("select 1 from T_MIET_MIETER_ZUW z join t_miet_mieter m on m.mieter_id = z.mieter_id").Length)
+        Assert.Equal({"Wohnung A|2|Bauer Eva", "Wohnung B|0|", "Wohnung C|2|Bauer Eva"},
+                     f.Values("select a.name, z.mieter_id, m.name from T_MIET_MIETER_ZUW z join t_miet_areal a on a.areal_id = z.areal_id left join t_miet_mieter m on m.mieter_id = z.mieter_id order by a.areal_id"))
         Assert.Contains(f.Messages, Function(m) m.Contains("Person NICHT angelegt. PNR bereits vorhanden /idx:4 0000042"))
+    End Sub
+End Class
+
+Public Class VertraegeVeldatecTests
+    Implements IClassFixture(Of Fixture)
+    Private ReadOnly f As Fixture
+
+    Public Sub New(fixture As Fixture)
+        f = fixture
+    End Sub
+
+    <Fact>
+    Public Sub VeldatecContractsAreImportedForKnownProperties()
+        f.Execute("insert into T_LIEGENSCHAFT (liegid) values ('3100')")
+        Dim contract = Function(liegid As String, firma As String) Row(32, (2, "Wartung"), (4, liegid), (12, firma), (13, "Lift"), (14, "Hauptstraße 1"), (15, "4020"), (16, "Linz"),
+                                                                        (17, "Direktvergabe"), (19, New Date(2018, 1, 1)), (21, New Date(2020, 12, 31)), (22, 1200), (25, 0.25), (29, "AZ-1"), (32, "Notiz"))
+        Workbooks.Write("C:\temp\Vertraege_VELDATEC.xlsx", ("Tabelle1", {Row(32, (1, "Verträge")), Row(32, (2, "Typ")), contract("100", "Lift AG"), contract("999", "Niemand"), Row(32, (1, "Ende"))}))
+        f.Click("Button17")
+        Assert.Equal({"1|Wartung|G|Lift AG - Lift|3100|2018-01-01|2020-12-31|Notiz"},
+                     f.Values("select autoid, typ, status, bezeichnung, rkvid, to_char(laufzeitvon, 'YYYY-MM-DD'), to_char(laufzeitbis, 'YYYY-MM-DD'), bemerkung from t_pm_doc"))
+        Assert.Equal({"1|Direktvergabe|1200|AZ-1"}, f.Values("select vertragsid, verfahrensart, auftragswertnetto, az from T_PM_VERTRAG"))
+        Assert.Equal({"1|Hauptstraße 1|4020|Linz|25%"}, f.Values("select vertragsid, anschrift, plz, ort, steigerung from T_PM_DOC_ZUSATZ"))
+        Assert.Contains(f.Messages, Function(m) m.Contains("Keine Liegenschaft vorhanden(3999)") AndAlso m.Contains("1 Verträge hinzugefügt"))
     End Sub
 End Class
