@@ -210,51 +210,35 @@ Public Class TdsServer
         End If
     End Sub
 
-    ' COLMETADATA, then a ROW per row. Whole numbers go as INTN, other numbers as FLTN, timestamps as DATETIMN,
-    ' everything else as NVARCHAR.
+    ' COLMETADATA, then a ROW per row.
     Private Shared Sub WriteRows(w As BinaryWriter, table As DataTable)
+        Dim columns = table.Columns.Cast(Of DataColumn)().ToArray()
+        Dim typeInfos = columns.Select(AddressOf TypeInfo).ToArray()
         w.Write(CByte(&H81))
-        w.Write(CUShort(table.Columns.Count))
-        For Each column As DataColumn In table.Columns
+        w.Write(CUShort(columns.Length))
+        For c = 0 To columns.Length - 1
             w.Write(0I)
             w.Write(CUShort(1))
-            Select Case Type.GetTypeCode(column.DataType)
-                Case TypeCode.Int16, TypeCode.Int32 : w.Write(New Byte() {&H26, 4})
-                Case TypeCode.Int64 : w.Write(New Byte() {&H26, 8})
-                Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal : w.Write(New Byte() {&H6D, 8})
-                Case TypeCode.DateTime : w.Write(New Byte() {&H6F, 8})
-                Case Else
-                    w.Write(CByte(&HE7))
-                    w.Write(CUShort(8000))
-                    w.Write(Collation)
-            End Select
-            WriteBVarChar(w, column.ColumnName)
+            w.Write(typeInfos(c))
+            WriteBVarChar(w, columns(c).ColumnName)
         Next
         For Each row As DataRow In table.Rows
             w.Write(CByte(&HD1))
-            For Each column As DataColumn In table.Columns
-                Dim value = row(column)
-                Dim code = Type.GetTypeCode(column.DataType)
+            For c = 0 To columns.Length - 1
+                Dim value = row(c)
+                Dim dataType = typeInfos(c)(0)
                 If value Is DBNull.Value Then
-                    If code = TypeCode.Int16 OrElse code = TypeCode.Int32 OrElse code = TypeCode.Int64 OrElse code = TypeCode.Single OrElse
-                       code = TypeCode.Double OrElse code = TypeCode.Decimal OrElse code = TypeCode.DateTime Then
-                        w.Write(CByte(0))
-                    Else
-                        w.Write(CUShort(&HFFFF))
-                    End If
+                    If dataType = &HE7 Then w.Write(CUShort(&HFFFF)) Else w.Write(CByte(0))
                     Continue For
                 End If
-                Select Case code
-                    Case TypeCode.Int16, TypeCode.Int32
-                        w.Write(CByte(4))
-                        w.Write(CInt(value))
-                    Case TypeCode.Int64
-                        w.Write(CByte(8))
-                        w.Write(CLng(value))
-                    Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal
+                Select Case dataType
+                    Case &H26
+                        w.Write(typeInfos(c)(1))
+                        If typeInfos(c)(1) = 4 Then w.Write(CInt(value)) Else w.Write(CLng(value))
+                    Case &H6D
                         w.Write(CByte(8))
                         w.Write(CDbl(value))
-                    Case TypeCode.DateTime
+                    Case &H6F
                         ' days since 1900-01-01, then three-hundredths of a second since midnight
                         Dim d = CDate(value)
                         w.Write(CByte(8))
@@ -268,6 +252,17 @@ Public Class TdsServer
             Next
         Next
     End Sub
+
+    ' Whole numbers go as INTN, other numbers as FLTN, timestamps as DATETIMN, everything else as NVARCHAR(4000).
+    Private Shared Function TypeInfo(column As DataColumn) As Byte()
+        Select Case Type.GetTypeCode(column.DataType)
+            Case TypeCode.Int16, TypeCode.Int32 : Return New Byte() {&H26, 4}
+            Case TypeCode.Int64 : Return New Byte() {&H26, 8}
+            Case TypeCode.Single, TypeCode.Double, TypeCode.Decimal : Return New Byte() {&H6D, 8}
+            Case TypeCode.DateTime : Return New Byte() {&H6F, 8}
+            Case Else : Return New Byte() {&HE7, &H40, &H1F}.Concat(Collation).ToArray()
+        End Select
+    End Function
 
     ' ERROR (severity 16), then DONE with its error bit.
     Private Shared Sub WriteError(w As BinaryWriter, message As String)
