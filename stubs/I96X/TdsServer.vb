@@ -24,9 +24,10 @@ Public Class TdsServer
 
     ' The stand-in as a program of its own, configured in App.config.
     Public Shared Sub Main()
-        Dim server As New TdsServer(ConfigurationManager.AppSettings("Listen"), ConfigurationManager.AppSettings("Database"))
+        Dim listen = ConfigurationManager.AppSettings("Listen")
+        Dim server As New TdsServer(listen, ConfigurationManager.AppSettings("Database"))
         server.Start()
-        Console.WriteLine("i96X stand-in listening on " & ConfigurationManager.AppSettings("Listen"))
+        Console.WriteLine("i96X stand-in listening on " & listen)
         Thread.Sleep(Timeout.Infinite)
     End Sub
 

@@ -4,6 +4,13 @@ Imports TORTERIO.XMLStructure
 
 Namespace TORTERIO.BLL
 
+    Friend Module Lookup
+        ' Whether the table has a row whose column holds the value.
+        Friend Function RowExists(ds As TORTERIODataSource, table As String, column As String, value As Object) As Boolean
+            Return CInt(ds.GetValue("select count(*) from " & table & " where " & column & " = @value", ds.GetNewParameter("value", value))) > 0
+        End Function
+    End Module
+
     Public Class FMPerson
         ' A person of the host's staff list; fnam is the surname, vnam the first name.
         Public Shared Sub InsertPerson(ds As TORTERIODataSource, pnr As String, fnam As String, vnam As String, dvernr As Integer, aktiv As Boolean, perstype As Integer)
@@ -35,7 +42,7 @@ Namespace TORTERIO.BLL
         Public Shared Function SaveUpdateFMSPerson(ds As TORTERIODataSource, pnr As Object, vorname As Object, nachname As Object, titel As Object, titel2 As Object,
                                                    dort As Object, oe As Object, oeLang As Object, zimmernr As Object, telnr As Object, email As Object,
                                                    ByRef meldung As String, ByRef iSuccess As Integer, ByRef iError As Integer) As Boolean
-            Dim exists = CInt(ds.GetValue("select count(*) from t_fms_person where pnr = @pnr", ds.GetNewParameter("pnr", pnr))) > 0
+            Dim exists = RowExists(ds, "t_fms_person", "pnr", pnr)
             Dim person As New InsertUpateManager(ds, "t_fms_person")
             Dim details As New InsertUpateManager(ds, "T_telvz_vwMitarbeiterErw")
             For Each value In {("vnam", vorname), ("fnam", nachname), ("ident", CObj(nachname & " " & vorname)), ("atitl", titel), ("btitl", titel2), ("dort", dort),
@@ -48,7 +55,7 @@ Namespace TORTERIO.BLL
                 person.AddWhereParameter("pnr", pnr)
                 person.PerformUpdate()
                 ' a person without a detail row gets one
-                If CInt(ds.GetValue("select count(*) from T_telvz_vwMitarbeiterErw where id = @id", ds.GetNewParameter("id", pnr))) > 0 Then
+                If RowExists(ds, "T_telvz_vwMitarbeiterErw", "id", pnr) Then
                     details.AddWhereParameter("id", pnr)
                     details.PerformUpdate()
                 Else
@@ -73,7 +80,7 @@ Namespace TORTERIO.BLL
         Public Shared Function UpdateInsertFirma(ds As TORTERIODataSource, mandant As Integer, typ As Integer, id As Integer, gewerk As String, firma As String,
                                                  adresse As String, plz As String, ort As String, tel As String, fax As String, email As String, handy As String,
                                                  bemerkung As String, liegid As String) As Integer
-            Dim exists = id > 0 AndAlso CInt(ds.GetValue("select count(*) from t_firmenverwaltung where autoid = @id", ds.GetNewParameter("id", id))) > 0
+            Dim exists = id > 0 AndAlso RowExists(ds, "t_firmenverwaltung", "autoid", id)
             Dim company As New InsertUpateManager(ds, "t_firmenverwaltung")
             For Each value In {("gewerk", gewerk), ("firma", firma), ("adresse", adresse), ("plz", plz), ("ort", ort), ("tel", tel), ("fax", fax),
                                ("email", email), ("handy", handy), ("bemerkung", bemerkung), ("liegid", liegid)}
@@ -91,7 +98,7 @@ Namespace TORTERIO.BLL
         End Function
 
         Public Shared Function xxFirmaVorhanden__nicht_benutzen__fuer_imports(ds As TORTERIODataSource, firma As String) As Boolean
-            Return CInt(ds.GetValue("select count(*) from t_firmenverwaltung where firma = @firma", ds.GetNewParameter("firma", firma))) > 0
+            Return RowExists(ds, "t_firmenverwaltung", "firma", firma)
         End Function
 
         ' The first company of that name (at that property).

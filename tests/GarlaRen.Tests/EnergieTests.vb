@@ -127,10 +127,11 @@ insert into T_EM_ZUW_BEZGR_EBB (id, ebb_id, bezgr_id, wert, datumvon, datumbis) 
 End Class
 
 Public Module BuildingControl
-    ' The building-control server (i96X) on its stand-in, over the test class's database with the building-control tables.
+    ' The building-control server (i96X) on its stand-in, where its configuration has it listen, over the test class's
+    ' database with the building-control tables.
     Public Function StartServer(f As Fixture, rows As String) As I96X.TdsServer
         f.Execute(File.ReadAllText(Path.Combine(Fixture.RepoRoot, "stubs", "db", "i96x", "01_tables.sql")) & rows)
-        Dim server As New I96X.TdsServer("127.0.0.1:1433", f.ConnectionString)
+        Dim server As New I96X.TdsServer(Fixture.AppSettingsOf("I96X.exe")("Listen").Value, f.ConnectionString)
         server.Start()
         Return server
     End Function

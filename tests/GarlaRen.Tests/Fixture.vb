@@ -41,7 +41,7 @@ Public Class Fixture
         Environment.CurrentDirectory = WorkDir
         ' The host example's properties from its configuration; its data source is this class's database.
         Dim hostSettings As New Specialized.NameValueCollection
-        For Each setting As Configuration.KeyValueConfigurationElement In Configuration.ConfigurationManager.OpenExeConfiguration(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Host.exe")).AppSettings.Settings
+        For Each setting As Configuration.KeyValueConfigurationElement In AppSettingsOf("Host.exe")
             hostSettings(setting.Key) = setting.Value
         Next
         Host.HostProgram.Configure(hostSettings)
@@ -61,6 +61,11 @@ Public Class Fixture
             Return dir
         End Get
     End Property
+
+    ' The settings in the App.config of a program beside the tests (the host example, the building-control stand-in).
+    Public Shared Function AppSettingsOf(program As String) As Configuration.KeyValueConfigurationCollection
+        Return Configuration.ConfigurationManager.OpenExeConfiguration(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, program)).AppSettings.Settings
+    End Function
 
     Public ReadOnly Property Plugin As GarlaRen.DMMain
         Get
