@@ -252,7 +252,7 @@ Public Class Allgemein
             xlObject.Quit()
 
         Catch ex As Exception
-            xlObject.Quit()
+            If xlObject IsNot Nothing Then xlObject.Quit()
 
             TORTERIO.LogHandler.ShowError(GetType(Allgemein), vbCrLf & ex.Message, ex)
         End Try
@@ -261,14 +261,15 @@ Public Class Allgemein
 
 
     ''' <summary>
-    ''' Inserts the plot if missing, then the EZ. The result reflects only the EZ insert. Any
-    ''' exception is swallowed and the function then returns False.
+    ''' Inserts the plot if missing, then the EZ. The result reflects only the EZ insert. An
+    ''' error is passed on to the caller, which shows it and skips what depends on the plot.
     ''' </summary>
     Public Shared Function SaveGRST(ds As TORTERIODataSource, KGNummer As String, GSTNR As String, EZ As String, ADR As String, Anmerkung As String, gbnr As String) As Boolean
         Try
             InsertGST(ds, KGNummer, GSTNR, EZ, ADR, Anmerkung)
             Return InsertEZ(ds, gbnr, EZ, "")
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
@@ -328,7 +329,7 @@ Public Class Allgemein
             xlObject.Quit()
 
         Catch ex As Exception
-            xlObject.Quit()
+            If xlObject IsNot Nothing Then xlObject.Quit()
 
             TORTERIO.LogHandler.ShowError(GetType(Allgemein), vbCrLf & ex.Message, ex)
         End Try
@@ -421,6 +422,7 @@ Public Class Allgemein
                 Return False
             End If
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
@@ -536,8 +538,8 @@ Public Class Allgemein
     ''' <remarks></remarks>
     Public Shared Function InsertGrundstueckVELDATEC(ds As TORTERIODataSource)
         Dim log As String = ""
+        Dim xlObject As Object = Nothing
         Try
-            Dim xlObject As Object
             Dim blattzahl As Integer = 10
             Dim Pfad As String = "C:\Temp\fehlende Liegenschaftsdaten.xlsx"
 
@@ -674,6 +676,7 @@ Public Class Allgemein
 
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(Allgemein), "Fehler beim Grundstücksimport " & vbCrLf & ex.Message, ex)
+            If xlObject IsNot Nothing Then xlObject.Quit()
         End Try
 
 

@@ -8,15 +8,15 @@ Public Class Auftragsmanagement
 
     Public Shared Function InsertSchadensmeldungenVELDATEC(ds As TORTERIODataSource)
         Dim log As String = ""
-        ' The table is emptied before the workbook is even opened, so any failure later in the
-        ' import leaves it empty or only partly filled. This delete is outside the Try, so an
-        ' error here reaches the caller instead of LogHandler.
-        ds.ExcecuteNonQuery("delete from atv_auftrag")
+        Dim objExcel As Object = Nothing
         Try
+            ' The table is emptied and refilled in one transaction, so a failure anywhere in
+            ' the import leaves the earlier orders in place.
+            ds.BeginTransaction()
+            ds.ExcecuteNonQuery("delete from atv_auftrag")
             Dim intUsedRangeCount As Integer = 10
             Dim path As String = "D:\Firma\SOLBEFEN\Betriebshaftpflicht.xlsx"
 
-            Dim objExcel As Object
             Dim wb, ws As Object
             Dim arrFromRangeValues As Array
             objExcel = CreateObject("Excel.Application")
@@ -42,14 +42,13 @@ Public Class Auftragsmanagement
             frm.Show()
 
             For i = 2 To intUsedRangeCount
-                Dim sql = "select * from atv_auftrag where auftragsnummer='" & Replace(CStr(arrFromRangeValues(i, 2)), "'", "''") & "'"
+                Dim sql = "select * from atv_auftrag where schadensnummer='" & Replace(CStr(arrFromRangeValues(i, 2)), "'", "''") & "'"
                 Dim dt As DataTable = ds.RunQuery(sql)
                 If dt.Rows.Count = 0 Then
                     Dim im As New TORTERIO.BLL.InsertUpateManager(ds, "ATV_Auftrag")
                     Dim astrBeginndatum As DateTime = New DateTime
                     ' A cell in column 1 that cannot convert to DateTime throws here. The outer
-                    ' Catch then stops the whole loop, and rows inserted before it stay in the
-                    ' table.
+                    ' Catch then stops the whole loop and rolls the import back.
                     astrBeginndatum = arrFromRangeValues(i, 1)
                     im.AddDataParameter("Beginndatum", arrFromRangeValues(i, 1))
                     ' The order number is the year of the column 1 date plus the worksheet row,
@@ -96,10 +95,13 @@ Public Class Auftragsmanagement
             Next
             log = log & "Import durch" & vbNewLine
             frm.AusgabeText = log
+            ds.CommitTransaction()
             MsgBox("import erfolgreich")
             objExcel.Quit()
         Catch ex As Exception
+            ds.RollbackTransaction()
             LogHandler.ShowError(GetType(Allgemein), "Fehler beim Grundstücksimport " & vbNewLine & ex.Message, ex)
+            If objExcel IsNot Nothing Then objExcel.Quit()
         End Try
 
     End Function

@@ -12,7 +12,9 @@ Public Class Belegungsmanagement
             Dim tsql As String = "select * from " & "_DetailOBSARIA"
             Dim tDTMitarbeiter As DataTable = ds.RunQuery(tsql)
             ' Only persons of type 45 are replaced. Dependent rows go first because their
-            ' subqueries need the type 45 rows in t_fms_person to still exist.
+            ' subqueries need the type 45 rows in t_fms_person to still exist. The whole
+            ' replacement is one transaction, so a failing row leaves the earlier persons.
+            ds.BeginTransaction()
             tsql = "delete from T_telvz_vwMitarbeiterErw where id in (select pnr from t_fms_person where perstype=45)"
             ds.ExcecuteNonQuery(tsql)
             tsql = "delete from T_fms_person_extended where pnr in (select pnr from t_fms_person where perstype=45)"
@@ -103,9 +105,11 @@ Public Class Belegungsmanagement
             ds.ExcecuteNonQuery(tsql)
             tsql = "delete from T_FM_BELEGPERS_AP"
             ds.ExcecuteNonQuery(tsql)
+            ds.CommitTransaction()
             MsgBox("durch")
 
         Catch ex As Exception
+            ds.RollbackTransaction()
             LogHandler.ShowError(GetType(Belegungsmanagement), "Fehler " & vbCrLf & ex.Message, ex)
         End Try
 
@@ -174,8 +178,8 @@ Public Class Belegungsmanagement
 
 
     ''' <summary>
-    ''' Inserts a free placeholder desk with pnr "0000000". Returns False on any failure and does
-    ''' not report the error.
+    ''' Inserts a free placeholder desk with pnr "0000000". Returns False on any failure, after
+    ''' showing the error.
     ''' </summary>
     Public Shared Function APAppendEmptyDesks(ds As TORTERIODataSource, RaumNr As Integer, AbtId As Integer, RKVId As String, VersId As Integer, UID As Integer, tNewDesk As Integer) As Boolean
 
@@ -202,6 +206,7 @@ Public Class Belegungsmanagement
         sql = sql & "@desk,@fnam,@vnam,@rkv_id,Len(@rkv_id),@uid,GetDate(),@uid, GetDate() )"
         Dim ErrCode As Integer = ds.ExcecuteNonQuery(sql, NewArbeitsplatzParameters)
         Catch ex As Exception
+            LogHandler.ShowError(GetType(Belegungsmanagement), "Fehler beim Anlegen des leeren AP " & vbCrLf & ex.Message, ex)
             Return False
         End Try
         Return True

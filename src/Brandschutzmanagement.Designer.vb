@@ -63,6 +63,7 @@ Partial Class Brandschutzmanagement
         Me.dgDaten.AllowUserToAddRows = False
         Me.dgDaten.AllowUserToDeleteRows = False
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Cornsilk
+        Me.dgDaten.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
         Me.dgDaten.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
@@ -76,6 +77,7 @@ Partial Class Brandschutzmanagement
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgDaten.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
         Me.dgDaten.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.TableLayoutPanel1.SetColumnSpan(Me.dgDaten, 2)
         Me.dgDaten.ContextMenuStrip = Me.cms
@@ -86,6 +88,7 @@ Partial Class Brandschutzmanagement
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgDaten.DefaultCellStyle = DataGridViewCellStyle3
         Me.dgDaten.EnableHeadersVisualStyles = False
         Me.dgDaten.Location = New System.Drawing.Point(0, 0)
         Me.dgDaten.Margin = New System.Windows.Forms.Padding(0)
@@ -98,6 +101,7 @@ Partial Class Brandschutzmanagement
         DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgDaten.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
         Me.dgDaten.RowHeadersWidth = 25
         Me.dgDaten.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.dgDaten.ShowEditingIcon = False

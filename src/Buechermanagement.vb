@@ -6,13 +6,12 @@ Imports TORTERIO.BLL
 Public Class Buechermanagement
 
     Public Shared Sub BuechermanagmentImport(ds As TORTERIODataSource)
+        Dim oApp As Object = Nothing
         Try
             Dim meldungen As String = ""
 
             Dim pfad As String
             pfad = "D:\Firma\LORVEMEX\Buchdaten\ImportBuchdaten.xls"
-
-            Dim oApp As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -33,7 +32,9 @@ Public Class Buechermanagement
 
             Dim katList As New Dictionary(Of String, String)
 
-            For i = 1 To 30
+            For i = 1 To kategorienListe.GetUpperBound(0)
+                ' A row with an empty first column holds no category.
+                If kategorienListe(i, 1) Is Nothing Then Continue For
                 ' The first row with a given column-1 value is keyed by that value alone. Later
                 ' rows use "col1-col2". A third row with the same pair makes Add throw, which ends
                 ' the import.
@@ -45,7 +46,7 @@ Public Class Buechermanagement
 
             Next
 
-            For i = 2 To 1593
+            For i = 2 To arr.GetUpperBound(0)
                 If Not IsDBNull(arr(i, 5)) AndAlso Not arr(i, 5) Is Nothing AndAlso arr(i, 5).ToString.Length > 0 Then
 
                     Dim um As InsertUpateManager = New InsertUpateManager(ds, "t_bu_inventar")
@@ -71,7 +72,7 @@ Public Class Buechermanagement
 
                     um.PerformInsert()
                 Else
-                    meldungen &= "Kein Titel beim Buchnr.  " & arr(i, 3).ToString & vbCrLf
+                    meldungen &= "Kein Titel beim Buchnr.  " & arr(i, 3) & vbCrLf
 
                 End If
 
@@ -85,10 +86,12 @@ Public Class Buechermanagement
             MsgBox("import durch")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Buechermanagement), " " & vbCrLf & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
 #Region "KategorienBuecher"
     Public Shared Sub BuechermanagmentKategorienNachziehen(ds As TORTERIODataSource)
+        Dim oApp As Object = Nothing
         Try
             Dim meldungen As String = ""
 
@@ -96,8 +99,6 @@ Public Class Buechermanagement
             pfad = ""
 
             pfad = "c:\Temp\KategorieSKADradevio012015.xls"
-
-            Dim oApp As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -113,7 +114,7 @@ Public Class Buechermanagement
 
             Dim katList As New Dictionary(Of String, String)
 
-            For i = 2 To 41
+            For i = 2 To kategorienListe.GetUpperBound(0)
                 If Not katList.ContainsKey(kategorienListe(i, 1)) Then
                     katList.Add(kategorienListe(i, 1).ToString, kategorienListe(i, 2))
                 Else
@@ -151,20 +152,20 @@ Public Class Buechermanagement
             MsgBox("import durch")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Buechermanagement), " " & vbCrLf & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
 #End Region
     Public Shared Sub BuechermanagmentImportDRARALIO(ds As TORTERIODataSource, PfadFile As String)
         ' Begins before Try, so a failure on any row rolls back every insert from this run.
         ds.BeginTransaction()
+        Dim oApp As Object = Nothing
 
         Try
             Dim meldungen As String = ""
 
 
             Dim pfad As String = PfadFile
-
-            Dim oApp As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -245,6 +246,7 @@ Public Class Buechermanagement
         Catch ex As Exception
             ds.RollbackTransaction()
             LogHandler.ShowError(GetType(Buechermanagement), "Importdaten wurden rückgesetzt/gelöscht " & vbCrLf & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
 

@@ -292,7 +292,9 @@ Public Class DBlayerAuslesenKosten
             If ShowSumme Then
                 Dim Summe1 As Double = 0
                 For Each row As DataRow In dt.Rows
-                    Summe1 += row("auftragswert")
+                    If IsDBNull(row("auftragswert")) = False Then
+                        Summe1 += row("auftragswert")
+                    End If
                 Next
                 Dim dr2 As DataRow = dt.NewRow()
                 dr2("Anzeige") = "Summe"
@@ -323,7 +325,9 @@ Public Class DBlayerAuslesenKosten
             If ShowSumme Then
                 Dim Summe1 As Double = 0
                 For Each row As DataRow In dt.Rows
-                    Summe1 += row("auftragswert")
+                    If IsDBNull(row("auftragswert")) = False Then
+                        Summe1 += row("auftragswert")
+                    End If
                 Next
                 Dim dr2 As DataRow = dt.NewRow()
                 dr2("Anzeige") = "Summe"
@@ -367,7 +371,9 @@ Public Class DBlayerAuslesenKosten
                 If ShowSumme Then
                     Dim Summe As Double = 0
                     For Each dr2 As DataRow In dt2.Rows
-                        Summe += dr2("geskosten")
+                        If IsDBNull(dr2("geskosten")) = False Then
+                            Summe += dr2("geskosten")
+                        End If
                     Next
                     Dim dr3 As DataRow = dt2.NewRow
                     dr3("Anzeige") = "Summe"

@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports TORTERIO
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.BLL
@@ -198,6 +198,7 @@ Partial Public Class DMMain
         tform.Width = 900
         tform.StartPosition = FormStartPosition.CenterParent
         tform.ShowDialog()
+        tform.Dispose()
     End Sub
 
     Private Sub cmdProcessDokumenteZuw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProcessDokumenteZuw.Click
@@ -403,8 +404,8 @@ Partial Public Class DMMain
                             Next
                             ' The table is rebuilt on every run, so its columns always follow
                             ' the current file's header and rows from an earlier import are
-                            ' discarded.
-                            Dim tDropCommand = "drop table DI.CSV_PersonenImport"
+                            ' discarded. On the first run there is no table to drop yet.
+                            Dim tDropCommand = "drop table if exists DI.CSV_PersonenImport"
                             ds.ExcecuteNonQuery(tDropCommand)
                             Dim tCreateCommand As String = "create table DI.CSV_PersonenImport ("
                             For Each tKeyname In tKeyCollection.Keys

@@ -178,7 +178,7 @@ Partial Public Class DMMain
                 ' prefix is unique for at most 999 types.
                 strSQLINsert += "values  (NEWID()," & "'" & Strings.Right("000" & iIndex, 3) & "', 1, 10, 1, 0, '" & row.Item("objekttyp").ToString().Replace("'", "''") & "', 1, 0, GETDATE(), 509, GETDATE(),'d218a04a-f438-451e-bc79-88aa40801ed7','bf35abd2-b71c-45e3-b31d-81592fabfd56')"
                 m_ds.ExcecuteNonQuery(strSQLINsert)
-                lst.Add(iIndex, row.Item("objekttyp"))
+                lst.Add(iIndex, row.Item("objekttyp").ToString())
                 ' Properties are selected by the type value just inserted, so the level-1 rows
                 ' always fall under the level-0 row written in the same pass.
                 Dim strSQLObj = "select * from t_liegenschaft where objekttyp='" & row.Item("objekttyp").ToString().Replace("'", "''") & "'"

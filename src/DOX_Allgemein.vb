@@ -39,9 +39,8 @@ Public Class DOX_Allgemein
 
             Dim iUM As New BLL.InsertUpateManager(ds, "torterio_dox.OT_WI_COMMON")
             iUM.AddDataParameter("uid", tmpGUID.ToString)
-            ' Only the last two digits of the counter are kept. 3 gives "03", but 103 also gives
-            ' "03", so suffixes stay distinct only up to 99.
-            iUM.AddDataParameter("hid", hidStart & Strings.Right("000" & intCount, 2))
+            ' The counter has at least two digits: 3 gives "03" and 103 gives "103".
+            iUM.AddDataParameter("hid", hidStart & Format(intCount, "00"))
             iUM.AddDataParameter("typenbezeichnung", tmpRow("art"))
             iUM.PerformInsert()
 
@@ -60,7 +59,7 @@ Public Class DOX_Allgemein
 
             iUM = New BLL.InsertUpateManager(ds, "torterio_dox.PIDX")
             iUM.AddDataParameter("uid", tmpGUID.ToString)
-            iUM.AddDataParameter("hid", hidStart & Strings.Right("000" & intCount, 2))
+            iUM.AddDataParameter("hid", hidStart & Format(intCount, "00"))
             iUM.AddDataParameter("hid_typeid", 1)
             iUM.AddDataParameter("state", 10)
             iUM.AddDataParameter("childs", 1)

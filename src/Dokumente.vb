@@ -73,6 +73,9 @@ Public Class Dokumentenmanagement
         Try
             Dim msg As String = ""
             Dim sqlD As String
+            ' The folder is read before anything is deleted: an empty property value or a missing
+            ' folder makes Directory.GetFiles throw, and the earlier documents stay.
+            Dim files As String() = IO.Directory.GetFiles(TORTERIO.PropertyService.[Get](Of String)("RKVView.Kunstmanagement.ImagePath", ""))
             ' Order matters: the first two deletes find their rows through t_doc_ext, so t_doc_ext
             ' must be emptied last. Otherwise the subqueries return nothing and the binaries and
             ' ixDoc rows of category 2075 stay behind.
@@ -84,11 +87,8 @@ Public Class Dokumentenmanagement
             ds.ExcecuteNonQuery(sqlD)
 
 
-            ' An empty property value makes Directory.GetFiles throw before any file is read. The
-            ' deletes above have already run by then.
-            Dim files As String() = IO.Directory.GetFiles(TORTERIO.PropertyService.[Get](Of String)("RKVView.Kunstmanagement.ImagePath", ""))
             For Each datei In files
-                ' A file that fails is skipped silently and is only missing from the list.
+                ' A file that fails is skipped and listed with its error.
                 Try
 
                     Dim bez = IO.Path.GetFileNameWithoutExtension(datei)
@@ -106,7 +106,7 @@ Public Class Dokumentenmanagement
                     BLL.Documents.DocumentHelper.AddDocument(doc, ds, plugin, plugin.SecurityProvider.CurrentUser.ID)
                     msg &= (doc.Bezeichnung & " hinzugefügt (" & bez & ")" & vbNewLine)
                 Catch ex As Exception
-
+                    msg &= "Fehler bei " & datei & ": " & ex.Message & vbNewLine
                 End Try
             Next
 

@@ -59,11 +59,11 @@ Public Class Energiemanagement
                         Dim wertfrueher As Double = 0
                         Dim werte As Double = 0
                         ' Only values above zero are queried, so wertFrueherJahr is zero only
-                        ' before the first month. That month's full reading counts as its
-                        ' consumption. Readings 1000, 1150 and 1300 give 1000, 150 and 150.
+                        ' before the first month. That month's reading is the starting point, so
+                        ' its consumption is 0. Readings 1000, 1150 and 1300 give 0, 150 and 150.
                         If wertFrueherJahr = 0 Then
-                            wertfrueher = 0
                             werte = drMst("wert")
+                            wertfrueher = werte
                             verbrauch = werte - wertfrueher
                         Else
                             wertfrueher = wertFrueherJahr
@@ -96,7 +96,9 @@ Public Class Energiemanagement
             Dim strProtokoll As String = ""
             Dim strQuery As String
             ' The tables are emptied before reading, so the import replaces all meters,
-            ' consumption rows and sites rather than adding to them.
+            ' consumption rows and sites rather than adding to them. All of it runs in one
+            ' transaction, so a failed import leaves the earlier data in place.
+            ds.BeginTransaction()
             strQuery = "delete from t_em_zaehler"
             ds.ExcecuteNonQuery(strQuery)
             strQuery = "delete from t_em_verbrauch"
@@ -250,12 +252,14 @@ Public Class Energiemanagement
 
             Next
 
+            ds.CommitTransaction()
             If strProtokoll <> String.Empty Then
                 FMCommon.ShowMeldungsFenster(strProtokoll, 800, 600, "Meldungen")
             End If
             MsgBox("Durch")
 
         Catch ex As Exception
+            ds.RollbackTransaction()
             LogHandler.ShowError(GetType(Energiemanagement), "Fehler " & vbCrLf & ex.Message, ex)
             Exit Sub
         End Try
@@ -358,13 +362,14 @@ Public Class Energiemanagement
 
 #Region "DRARALIO__Datenimport RSE"
     Public Shared Sub DatenRSEMagValdeTo(ByVal ds As TORTERIODataSource)
+        Dim E As Object = Nothing
         Try
             Dim strProtokoll As String = ""
             Dim filename As String = ""
             Dim dt As DataTable
 
             filename = "C:\Temp\Zaehlerstand.xls"
-            Dim E As Object = CreateObject("Excel.Application")
+            E = CreateObject("Excel.Application")
             E.Visible = True
             Dim wb As Object = E.Workbooks.Open(filename)
 
@@ -374,9 +379,8 @@ Public Class Energiemanagement
             Dim MyValues As Array = wb.Worksheets("Haupt").UsedRange.Value
 
             E.Quit()
-            ' Row 1 is the header. The loop ends one row before the last used row, so that row
-            ' is not read.
-            For i = 2 To MyValues.GetUpperBound(0) - 1
+            ' Row 1 is the header; the loop reads every row after it up to the last used row.
+            For i = 2 To MyValues.GetUpperBound(0)
                 'Daten prüfen
                 If MyValues(i, 11) IsNot Nothing Then
                     If MyValues(i, 7) IsNot Nothing Then
@@ -413,6 +417,7 @@ Public Class Energiemanagement
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Energiemanagement), "Fehler " & vbCrLf & ex.Message, ex)
+            If E IsNot Nothing Then E.Quit()
             Exit Sub
         End Try
     End Sub
@@ -622,10 +627,12 @@ Public Class Energiemanagement
                         'Adresse ohne Station
                         strProtokoll += "Adresse ohne Code " & dr("adrhg").ToString & vbCrLf
                         strquery = "select * from t_em_ebb where adrhg='" & dr("adrhg").ToString.Replace("'", "''") & "'"
-                        ' Rows(0) throws when no site carries this address, and a null
-                        ' HGT_Station fails the conversion to String. Either case rolls back
-                        ' the whole run.
-                        Dim hgtstationstring As String = ds.RunQuery(strquery).Rows(0)("HGT_Station")
+                        ' When no site carries this address, the station stays empty and the
+                        ' address is reported below. A null HGT_Station fails the conversion to
+                        ' String and rolls back the whole run.
+                        Dim dtStation As DataTable = ds.RunQuery(strquery)
+                        Dim hgtstationstring As String = ""
+                        If dtStation.Rows.Count > 0 Then hgtstationstring = dtStation.Rows(0)("HGT_Station")
                         If Not hgtstationstring = String.Empty Then
                             'ADRHG ergänzen
                             Dim neuadrhgstationString As String = dr("adrhg") & "-" & hgtstationstring

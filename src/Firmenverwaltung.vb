@@ -28,10 +28,14 @@ Public Class Firmenverwaltung
     ''' Running it twice therefore gives the same result rather than duplicates.
     ''' </summary>
     Public Shared Sub FirmenimportSparkasse(ds As TORTERIODataSource)
+        Dim oApp As Object = Nothing
         Try
             Dim result = ""
             Dim SQL As String = ""
 
+            ' The tables are emptied and refilled in one transaction, so a failed import leaves
+            ' the earlier companies in place.
+            ds.BeginTransaction()
             SQL = "delete from t_firmenverwaltung"
             ds.ExcecuteNonQuery(SQL)
             result = result & "Firmen gelöscht" & vbNewLine
@@ -43,7 +47,7 @@ Public Class Firmenverwaltung
             Dim fileNameComplete As String = ""
             fileNameComplete = "C:\temp\Firmenliste.xlsx"
 
-            Dim oApp As Object, oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheets As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -53,7 +57,7 @@ Public Class Firmenverwaltung
 
             Dim i As Integer = 0
             ' UsedRange.Value gives a 1-based two-dimensional array of rows and columns. Row 1
-            ' holds the headers, and the loop ends one row before the last used row.
+            ' holds the headers, and the loop reads every row after it.
             Dim vArray As Array = oSheets.UsedRange.Value
 
             ' The values are already held in vArray, so Excel can be closed before the loop.
@@ -62,7 +66,7 @@ Public Class Firmenverwaltung
             Dim liegid As String = ""
 
             result = result & "Beginn Import" & vbNewLine
-            For x = 2 To vArray.GetUpperBound(0) - 1
+            For x = 2 To vArray.GetUpperBound(0)
                 SQL = "Select liegid from t_liegenschaft where lfnr='" & SqlText(vArray(x, 2)) & "'"
                 Dim dt1 As DataTable = ds.RunQuery(SQL)
                 If dt1.Rows.Count > 0 Then
@@ -149,10 +153,13 @@ Public Class Firmenverwaltung
                 TORTERIO.BLL.FMCommon.ShowMeldungsFenster(result, 800, 600, "Information Import Firmen")
             End If
 
+            ds.CommitTransaction()
             MsgBox("Import erfolgreich")
 
         Catch ex As Exception
+            ds.RollbackTransaction()
             LogHandler.ShowError(GetType(Firmenverwaltung), "Fehler beim Import " & vbNewLine & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
 
@@ -162,6 +169,7 @@ Public Class Firmenverwaltung
     ''' contact added or extended.
     ''' </summary>
     Public Shared Sub FirmenimportEigentuemerSparkasse(ds As TORTERIODataSource)
+        Dim oApp As Object = Nothing
         Try
             Dim result = ""
             Dim SQL As String = ""
@@ -169,7 +177,7 @@ Public Class Firmenverwaltung
             Dim fileNameComplete As String = ""
             fileNameComplete = "C:\temp\FirmenlisteEigentuemer.xlsx"
 
-            Dim oApp As Object, oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheets As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -185,7 +193,7 @@ Public Class Firmenverwaltung
             Dim liegid As String = ""
 
             result = result & "Beginn Import" & vbNewLine
-            For x = 2 To vArray.GetUpperBound(0) - 1
+            For x = 2 To vArray.GetUpperBound(0)
                 ' When no property matches lfnr, liegid keeps the value from the last matched row.
                 SQL = "Select liegid from t_liegenschaft where lfnr='" & SqlText(vArray(x, 2)) & "'"
                 Dim dt1 As DataTable = ds.RunQuery(SQL)
@@ -260,9 +268,8 @@ Public Class Firmenverwaltung
                         result = result & "Firma bereits vorhanden (" & vArray(x, 9) & ")" & vbNewLine
 
                         If Not vArray(x, 19) Is Nothing Then
-                            ' The existence check matches the contact name across all companies,
-                            ' while the update below is limited to this company. A name found only
-                            ' under another company therefore changes no row.
+                            ' The contact counts as present only under this company; the same name
+                            ' under another company gets a row of its own here.
                             SQL = "select * from T_FIRMENVERWALTUNG_ANSPRECHPARTNER where ansprechperson='" & SqlText(vArray(x, 19)) & "'"
                             Dim dtp = ds.RunQuery(SQL)
 
@@ -270,7 +277,7 @@ Public Class Firmenverwaltung
                             ' insert and the update need the id.
                             Dim firmenid As Integer = FMFirmen.xxSelectFirma__nicht_benutzen__fuer_imports(ds, vArray(x, 9)).Item("autoID")
 
-                            If dtp.Rows.Count = 0 Then
+                            If dtp.Select("firmenid = " & firmenid).Length = 0 Then
 
                                 Dim insUp = New InsertUpateManager(ds, "T_FIRMENVERWALTUNG_ANSPRECHPARTNER")
                                 insUp.AddDataParameter("firmenid", firmenid)
@@ -311,6 +318,7 @@ Public Class Firmenverwaltung
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Firmenverwaltung), "Fehler beim Import " & vbNewLine & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
     Public Shared Sub FirmenToPersonalImport(ds As TORTERIODataSource)
@@ -346,11 +354,6 @@ Public Class Firmenverwaltung
 
             Dim dt As DataTable = FMFirmen.GetAlleFirmen(ds, False, False)
             For Each row As DataRow In dt.Rows
-                ' count starts at 1 and the loop stops once it reaches 20, so at most 19 companies
-                ' are processed per run.
-                If (count = 20) Then
-                    Exit For
-                End If
                 count += 1
 
                 ' Persons of both types were deleted above, so a match here is a person of another
@@ -544,11 +547,12 @@ Public Class Firmenverwaltung
     ''' account manager and relationship flag come from columns 33 to 36.
     ''' </summary>
     Public Shared Sub FirmenUpdateSparkasse(ds As TORTERIODataSource)
+        Dim oApp As Object = Nothing
         Try
             Dim result = ""
 
             Dim fileNameComplete As String = "M:\CAFM\Downloads\Muster\01 Firmenliste_20160914_Kunden.xlsx"
-            Dim oApp As Object, oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheets As Object
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
             oBook = oApp.Workbooks.Open(fileNameComplete)
@@ -559,7 +563,7 @@ Public Class Firmenverwaltung
             Dim vArray As Array = oSheets.UsedRange.Value
             oApp.Quit()
 
-            For x = 2 To vArray.GetUpperBound(0) - 1
+            For x = 2 To vArray.GetUpperBound(0)
                 If Not vArray(x, 1) Is Nothing Then
 
                     ' CInt throws on a non-numeric id and ends the run in the Catch.
@@ -628,6 +632,7 @@ Public Class Firmenverwaltung
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Personalmanagement), "Fehler beim Import der Daten " & vbNewLine & ex.Message, ex)
+            If oApp IsNot Nothing Then oApp.Quit()
         End Try
     End Sub
 

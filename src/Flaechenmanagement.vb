@@ -24,11 +24,10 @@ Public Class Flaechenmanagement
             ' already handled.
             tQUery &= "and flae.rkv_id  is null" & vbCrLf
             Dim TDTRKVID As DataTable = ds.RunQuery(tQUery)
-            ' tBelegID keeps its previous value when a use code matches no branch. Before any
-            ' match that value is 1. A category text not found returns Nothing, which becomes 0
-            ' here.
-            Dim tBelegID As Integer = 1
+            ' A use code that matches no branch leaves tBelegID at 0 for that room, as does a
+            ' category text not found (GetBelegID returns Nothing, which becomes 0 here).
             For Each tRow As DataRow In TDTRKVID.Rows
+                Dim tBelegID As Integer = 0
                 If tRow("nutzung") = "ABSTR" Then
                     tBelegID = GetBelegID(ds, "Abstellräume", tGewerkID)
                 ElseIf tRow("nutzung") = "ARCHIV" Then

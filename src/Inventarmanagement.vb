@@ -6,12 +6,13 @@ Imports TORTERIO.XMLStructure
 
 Public Class Inventarmanagement
     Public Shared Sub ImportInventarSZL(ds As TORTERIO.XMLStructure.TORTERIODataSource)
+        Dim objExcel As Object = Nothing
         Try
             Dim strTextzulaengliche As String = ""
             Dim file As String = "C:\Temp\RKVView\INVENTARISIERUNG.xlsx"
 
 
-            Dim objExcel = CreateObject("Excel.Application")
+            objExcel = CreateObject("Excel.Application")
 
 
             objExcel.Visible = True
@@ -26,7 +27,7 @@ Public Class Inventarmanagement
             ' Excel schließen:
             objExcel.Quit()
             ' The loop starts at 2 to skip the header row.
-            For i As Integer = 2 To arrData.GetUpperBound(0) - 1
+            For i As Integer = 2 To arrData.GetUpperBound(0)
                 ' Column 4 holds the location as parts separated by "---", and the second part is
                 ' used. A value without "---" throws, which ends the import and leaves earlier
                 ' updates in place.
@@ -62,6 +63,7 @@ Public Class Inventarmanagement
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Inventarmanagement), "Fehler beim Update des Inventar " & vbCrLf & ex.Message, ex)
+            If objExcel IsNot Nothing Then objExcel.Quit()
         End Try
 
     End Sub

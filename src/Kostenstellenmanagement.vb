@@ -3,9 +3,10 @@ Imports Microsoft.VisualBasic.FileIO
 Public Class Kostenstellenmanagement
 
     Public Shared Sub KostenstellenLormetia(ds As TORTERIO.XMLStructure.TORTERIODataSource)
+        Dim oExcel As Object = Nothing
         Try
             Dim filename1 As String = "D:\Firma\Lormetia\Kostenstellen.xlsx"
-            Dim oExcel As Object = CreateObject("Excel.Application")
+            oExcel = CreateObject("Excel.Application")
             oExcel.Visible = True
 
 
@@ -34,7 +35,7 @@ Public Class Kostenstellenmanagement
             ' aborts before anything is deleted.
             sqlString = "delete from t_kosten"
             ds.ExcecuteNonQuery(sqlString)
-            For i = 2 To 7335
+            For i = 2 To bestandteile.GetUpperBound(0)
                 Dim f1 As String = bestandteile(i, 2)
                 Dim f2 As String = bestandteile(i, 3)
                 ' Rows whose area or sub-code is missing from either mapping are skipped without a
@@ -71,6 +72,7 @@ Public Class Kostenstellenmanagement
 
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(Kostenstellenmanagement), " " + vbCrLf + ex.Message, ex)
+            If oExcel IsNot Nothing Then oExcel.quit()
         End Try
     End Sub
 

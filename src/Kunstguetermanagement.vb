@@ -107,7 +107,7 @@ Public Class Kunstguetermanagement
 
         Public Sub New(path As String)
             ID = IO.Path.GetFileName(path)
-            Dim xdoc = XDocument.Load(File.OpenRead(IO.Path.Combine(path, "metadata.xml")))
+            Dim xdoc = XDocument.Load(IO.Path.Combine(path, "metadata.xml"))
             Dim ns = xdoc.Elements.FirstOrDefault.GetDefaultNamespace
             Dim Notes = xdoc.Element(ns + "note")
             Dim inputs As IEnumerable(Of XElement) = Notes.Elements(ns + "item")
@@ -131,10 +131,8 @@ Public Class Kunstguetermanagement
                             dtValue = Nothing
                         Else
                             Dim dt = Date.MinValue
-                            ' If parsing fails, TryParse leaves dt at Date.MinValue, so an
-                            ' unparseable date is stored as MinValue rather than Nothing.
-                            Date.TryParse(strVal, Globalization.CultureInfo.CreateSpecificCulture("de-at"), Nothing, dt)
-                            dtValue = dt
+                            ' An unparseable date leaves the value empty.
+                            If Date.TryParse(strVal, Globalization.CultureInfo.CreateSpecificCulture("de-at"), Nothing, dt) Then dtValue = dt
                         End If
                     Case Else
 

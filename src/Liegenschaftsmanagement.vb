@@ -15,7 +15,7 @@ Public Class Liegenschaftsmanagement
 #Region "Importfunktionen"
 
     Public Shared Sub ImportLiegenschaftenTelrelor(ByVal ds As TORTERIODataSource)
-
+        Dim NewConnection As OleDb.OleDbConnection = Nothing
         Try
             ' All three tables are cleared before the source database is opened. If opening or
             ' reading fails, the tables stay empty or only partly filled.
@@ -28,7 +28,7 @@ Public Class Liegenschaftsmanagement
 
             ' The Jet 4.0 OLE DB provider exists only in 32-bit form, so this only works in a
             ' 32-bit process.
-            Dim NewConnection As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\Users\user\Desktop\Firma\Mag Telrelor\LiegdatenTelrelor.mdb;")
+            NewConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=C:\Users\user\Desktop\Firma\Mag Telrelor\LiegdatenTelrelor.mdb;")
             NewConnection.Open()
             ' These nine IDs are never imported.
             Dim NewCommand As New OleDb.OleDbCommand("select * from Liegenschaft where [liegenschafts-id] not in ('000001','000002','000003','000004','000005','000006','000007','000008','000009')", NewConnection)
@@ -110,8 +110,10 @@ Public Class Liegenschaftsmanagement
 
             MsgBox("durch")
         Catch ex As Exception
-            ' The first error ends the loop. Rows inserted before it stay in the tables.
+            ' The first error ends the loop. Rows inserted before it stay in the tables. Closing
+            ' the connection also closes its reader.
             LogHandler.ShowError(GetType(Liegenschaftsmanagement), " " & vbNewLine & ex.Message, ex)
+            If NewConnection IsNot Nothing Then NewConnection.Close()
         End Try
 
     End Sub
@@ -145,6 +147,7 @@ Public Class Liegenschaftsmanagement
     ''' mapped through colDic to column names, and every column is nvarchar(max).
     ''' </summary>
     Public Shared Sub ImportLiegenschaftenSolvalix(ByVal ds As TORTERIODataSource)
+        Dim ExcelAppObj As Object = Nothing
         Try
 
 
@@ -187,7 +190,7 @@ Public Class Liegenschaftsmanagement
 
             Dim strFilename = "D:\Firma\JALTAZA\LiegListe\ListeSolvalix.xlsx"
             Dim strResult = ""
-            Dim ExcelAppObj = CreateObject("Excel.Application")
+            ExcelAppObj = CreateObject("Excel.Application")
             ExcelAppObj.Visible = True
             ExcelAppObj.Workbooks.Open(strFilename)
             ExcelAppObj.Workbooks(1)
@@ -243,6 +246,7 @@ Public Class Liegenschaftsmanagement
             MsgBox("import erfolgreich")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Liegenschaftsmanagement), "Fehler " & vbNewLine & ex.Message, ex)
+            If ExcelAppObj IsNot Nothing Then ExcelAppObj.Quit()
         End Try
     End Sub
 
@@ -252,6 +256,7 @@ Public Class Liegenschaftsmanagement
     ''' workbook.
     ''' </summary>
     Public Shared Sub ImportLiegenschaftTelreviaOOE(ByVal ds As TORTERIODataSource)
+        Dim ExcelAppObj As Object = Nothing
         Try
             Dim rl = 10
             Dim sp = 10
@@ -259,7 +264,7 @@ Public Class Liegenschaftsmanagement
 
             Dim strFilename = "D:\Firma\Telrevia_OOE\Liegenschaftsdaten.xlsx"
             Dim strResult = ""
-            Dim ExcelAppObj = CreateObject("Excel.Application")
+            ExcelAppObj = CreateObject("Excel.Application")
             ExcelAppObj.Visible = True
             ExcelAppObj.Workbooks.Open(strFilename)
             ExcelAppObj.Workbooks(1)
@@ -280,7 +285,7 @@ Public Class Liegenschaftsmanagement
                 ' "1234567" becomes "234567".
                 Dim liegidzv As String = "000000" & arr(r, 2)
                 Dim liegid = Strings.Right(liegidzv, 6)
-                Dim sqllieg = "select * from t_liegenschaft where liegid=" & liegid & vbNewLine
+                Dim sqllieg = "select * from t_liegenschaft where liegid='" & SqlText(liegid) & "'" & vbNewLine
                 If ds.RunQuery(sqllieg).Rows.Count = 0 Then
                     Dim uey = New TORTERIO.BLL.InsertUpateManager(ds, "T_liegenschaft")
                     uey.AddDataParameter("liegid", liegid)
@@ -354,7 +359,7 @@ Public Class Liegenschaftsmanagement
 
                 Dim liegidzv = "000000" & arr(r, 1)
                 Dim liegid = Strings.Right(liegidzv, 6)
-                Dim sqllieg = "select * from t_liegenschaft where liegid=" & liegid & vbNewLine
+                Dim sqllieg = "select * from t_liegenschaft where liegid='" & SqlText(liegid) & "'" & vbNewLine
                 ' A row whose liegenschaft is missing gets no object and is only reported.
                 If ds.RunQuery(sqllieg).Rows.Count > 0 Then
                     'liegenschaft ist da befüllen-objekt
@@ -378,7 +383,7 @@ Public Class Liegenschaftsmanagement
                         Case 5
                             uey.AddDataParameter("objid", "006")
                     End Select
-                    If arr(r, 3) IsNot Nothing Then
+                    If arr(r, 2) IsNot Nothing Then
                         uey.AddDataParameter("bez", arr(r, 2))
                     Else
                         uey.AddDataParameter("bez", "Keine Bezeichnung")
@@ -445,6 +450,7 @@ Public Class Liegenschaftsmanagement
             MsgBox("import erfolgreich")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Liegenschaftsmanagement), "Fehler bei Import " & vbNewLine & ex.Message, ex)
+            If ExcelAppObj IsNot Nothing Then ExcelAppObj.Quit()
         End Try
     End Sub
 

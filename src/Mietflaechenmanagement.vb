@@ -48,7 +48,7 @@ Public Class Mietflaechenmanagement
 
                     ' Checks whether a typ 1 row for this tenant and price already carries that
                     ' area, so the link is not prepared twice.
-                    Dim temp2 = "select * from t_miet_preis_zuw where typ=1 and preis_id=" & row_preis("preis_id") & " and id1=" & row_preis("mieter_id") & " and areal_id=" & dt_preis.Rows(0)("id1")
+                    Dim temp2 = "select * from t_miet_preis_zuw where typ=1 and preis_id=" & row_preis("preis_id") & " and id1=" & row_preis("id1") & " and areal_id=" & dt_preis.Rows(0)("id1")
 
 
                     Dim dt_zuw As DataTable
@@ -60,7 +60,7 @@ Public Class Mietflaechenmanagement
                         upi.AddDataParameter("areal_id", dt_preis.Rows(0)("id1"))
                         upi.AddWhereParameter("typ", 1)
                         upi.AddWhereParameter("preis_id", row_preis("preis_id"))
-                        upi.AddWhereParameter("id1", row_preis("mieter_id"))
+                        upi.AddWhereParameter("id1", row_preis("id1"))
                         upi.PerformUpdate()
                         idx_1 += 1
                     Else
@@ -136,7 +136,7 @@ Public Class Mietflaechenmanagement
 
                 ' A value in column 2 starts a new block. Rows without it reuse the last key pair,
                 ' which starts as empty strings.
-                If data_array(lngZeile, 2) <> "" Then
+                If CStr(data_array(lngZeile, 2)) <> "" Then
 
                     ' Example: column 2 = 4711 and the last character of column 3 in the next row
                     ' = 3 give rkv_id "004711-003".

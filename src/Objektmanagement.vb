@@ -77,8 +77,8 @@ Public Class Objektmanagement
                     Liegenschaftsmanagement.InsertKategorieModul(ds, dr.Item("liegid") & "-" & dr.Item("objid"), "GE-Wartung", "Zuständigkeit bei Gebäudeerhaltung - Wartung", "")
                     Liegenschaftsmanagement.InsertKategorieModul(ds, dr.Item("liegid") & "-" & dr.Item("objid"), "GE-ZV", "Zuständigkeit bei Gebäudeerhaltung - Zus. Vereinbarung", "")
                 Next
+                MsgBox("Anlegen erfolgreich", MsgBoxStyle.Information)
             End If
-            MsgBox("Anlegen erfolgreich", MsgBoxStyle.Information)
         Catch ex As Exception
             ' Chr(13) & Chr(10) is a CR/LF pair, so the exception message starts on its own line.
             LogHandler.ShowError(GetType(Objektmanagement), " " & Chr(13) & Chr(10) & ex.Message, ex)
@@ -120,10 +120,10 @@ Public Class Objektmanagement
             ' Starting at 2 skips the header row; index 1 is the first sheet row.
             For i As Integer = 2 To row
                 ' Takes the first four characters of column 1 and left-pads them with zeros to
-                ' six, e.g. "1234/2" gives liegid "001234" and objnr "002". Only the last
-                ' character of the cell goes into objnr.
+                ' six, e.g. "1234/2" gives liegid "001234" and objnr "002". The characters after
+                ' the separator are the object number, so "1234/12" gives objnr "012".
                 liegid = Microsoft.VisualBasic.Right("000000" & Left(xlsarray(i, 1), 4), 6)
-                objnr = "00" & Right(xlsarray(i, 1), 1)
+                objnr = Right("000" & Mid(xlsarray(i, 1), 6), 3)
                 ' In VB an empty cell turns into Nothing, and Nothing compares equal to "". So an
                 ' empty cell matches none of the texts below and writes nothing for that column.
                 Dim betriebstech As String = xlsarray(i, 3)

@@ -59,7 +59,7 @@ Public Class Personalmanagement
 
             ' Row 1 holds the column codes. A missing code makes a later dic lookup throw, and a
             ' repeated code makes Add throw; either one stops the whole import.
-            For i As Integer = 1 To curVals.GetUpperBound(1) - 1
+            For i As Integer = 1 To curVals.GetUpperBound(1)
                 If curVals(1, i) = "EN" Then
                     dic.Add("PNR", i)
                 ElseIf curVals(1, i) = "GN" Then
@@ -83,7 +83,7 @@ Public Class Personalmanagement
                 End If
             Next
 
-            For i As Integer = 2 To curVals.GetUpperBound(0) - 1
+            For i As Integer = 2 To curVals.GetUpperBound(0)
 
                 Dim pnr As String = curVals(i, dic("PNR"))
 
@@ -149,7 +149,7 @@ Public Class Personalmanagement
 
             Dim doppelte As String = ""
 
-            For i As Integer = 2 To curValsa.GetUpperBound(0) - 1
+            For i As Integer = 2 To curValsa.GetUpperBound(0)
 
                 If curValsa(i, 1) IsNot Nothing Then
                     ' One cell can hold several people on separate lines, with column 1 giving the
@@ -184,9 +184,9 @@ Public Class Personalmanagement
                         If ds.RunQuery(sSqlMitarb).Rows.Count = 0 Then
 
                             ' The next PNR is read again for every insert, so each new record
-                            ' follows the one before it. For example, the highest "A000041" gives
-                            ' 42 and then "A000042", and an empty table gives "A000001".
-                            Dim sSqlh As String = "select max(replace(pnr,'A',''))+1 as naechstePNR from t_fms_person"
+                            ' follows the one before it. Only A-numbers count: the highest
+                            ' "A000041" gives 42 and then "A000042", and none gives "A000001".
+                            Dim sSqlh As String = "select max(replace(pnr,'A',''))+1 as naechstePNR from t_fms_person where pnr like 'A%'"
                             Dim drh As DataRow = ds.GetFirstRow(sSqlh)
 
                             Dim sPnrNv As String = ""
@@ -221,11 +221,11 @@ Public Class Personalmanagement
                             ubm.AddDataParameter("fnam", sFN)
                             ubm.AddDataParameter("ident", sCeTitel)
                             If sVF <> String.Empty Then
-                                ' Text longer than 10 characters, such as "01.08.2016 00:00:00",
-                                ' is parsed and written as "01.08.16". Shorter text keeps its
-                                ' first 8 characters, so it must be at least 8 long or Substring
-                                ' throws.
-                                If sVF.ToString.Length > 10 Then
+                                ' Text of 10 characters or more, such as "01.08.2016" or
+                                ' "01.08.2016 00:00:00", is parsed and written as "01.08.16".
+                                ' Shorter text keeps its first 8 characters, so it must be at
+                                ' least 8 long or Substring throws.
+                                If sVF.ToString.Length >= 10 Then
                                     Dim dtVF As Date = CDate(sVF)
                                     ubm.AddDataParameter("eindat", dtVF.ToString("dd.MM.yy"))
                                 Else
@@ -234,7 +234,7 @@ Public Class Personalmanagement
                             End If
 
                             If sBF <> String.Empty Then
-                                If sBF.ToString.Length > 10 Then
+                                If sBF.ToString.Length >= 10 Then
                                     Dim dtBF As Date = CDate(sBF)
                                     ubm.AddDataParameter("ausdat", dtBF.ToString("dd.MM.yy"))
                                 Else
@@ -297,7 +297,7 @@ Public Class Personalmanagement
 
             objApp.Quit()
 
-            For i As Integer = 2 To curValsa.GetUpperBound(0) - 1
+            For i As Integer = 2 To curValsa.GetUpperBound(0)
 
                 If curValsa(i, 5) IsNot Nothing Then
 

@@ -113,7 +113,7 @@ Public Class Prozessdokumente
 
             ResultLog &= "Beginn Import" & vbNewLine
 
-            For Row = 2 To xl.GetUpperBound(0) - 1
+            For Row = 2 To xl.GetUpperBound(0)
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "T_PM_DOC")
 
                 Dim LiegID As String = ""
@@ -406,7 +406,7 @@ Public Class Prozessdokumente
 
             ResultLog &= "Beginn Import" & vbNewLine
 
-            For Row = 3 To xl.GetUpperBound(0) - 1
+            For Row = 3 To xl.GetUpperBound(0)
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "T_PM_DOC")
 
                 Dim LiegID As String = ""
@@ -507,8 +507,8 @@ Public Class Prozessdokumente
                     ' base = SchwellenwertPlus / (100 + Steigerung) * 100. For example, 107.1 /
                     ' (100 + 2) * 100 = 105.0. Both fields are text; dots become commas before the
                     ' numeric conversion, so parsing relies on a culture that uses a decimal
-                    ' comma.
-                    wertvonbasis = row("SchwellenwertPlus").replace(".", ",") / (100 + row("steigerung").replace(".", ",")) * 100
+                    ' comma. The contract import stores Steigerung with a trailing "%".
+                    wertvonbasis = row("SchwellenwertPlus").replace(".", ",") / (100 + row("steigerung").replace(".", ",").TrimEnd("%"c)) * 100
 
                     '' (SchwellenwertPlus/(100+Steigerung))*100
                     sql = "select * from T_PM_DOC_INDEX_VALUES" & vbNewLine
@@ -589,7 +589,7 @@ Public Class Prozessdokumente
 
             ResultLog &= "Beginn Import" & vbNewLine
 
-            For Row = 2 To xl.GetUpperBound(0) - 1
+            For Row = 2 To xl.GetUpperBound(0)
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "T_PM_DOC")
                 Dim aNax As Integer = 0
                 ' The company is matched by exact name and the first match's autoid is used. An
@@ -787,6 +787,8 @@ Public Class Prozessdokumente
                 Dim gültigBis As Nullable(Of DateTime) = Nothing
                 For Each rowNext As DataRow In dtNext.Rows
                     Dim arrNext() As String = rowNext("txt").ToString().Split(" "c)
+                    ' The like above also matches longer numbers (n=20 for n=2).
+                    If Not arrNext.Contains("n=" & reference + 1) Then Continue For
                     For Each arrtmp In arrNext
                         If arrtmp.Contains("d=") Then
                             gültigBis = FMCommon.FromX8Date(arrtmp.Replace("d=", ""))
@@ -863,6 +865,7 @@ Public Class Prozessdokumente
             xlApp.Quit()
 
             Dim personen As New List(Of String)
+            Dim mieterIds As New Dictionary(Of String, Integer)
             Dim MieterId As Integer = 0
             Dim ArealID As Integer = 0
 
@@ -891,9 +894,9 @@ Public Class Prozessdokumente
                     DateFrom = 19900101000000
                 End If
 
-                ' "f r e i" marks an empty flat. Such rows get an area and an allocation but no
-                ' person, tenant or contract.
-                If Not xl(Row, 10).ToString.ToLower = "f r e i" Then
+                ' "f r e i" or an empty name cell marks an empty flat. Such rows get an area and an
+                ' allocation but no person, tenant or contract.
+                If xl(Row, 10) IsNot Nothing AndAlso Not xl(Row, 10).ToString.ToLower = "f r e i" Then
                     ' Column 10 must hold at least two words: the first is taken as the first name
                     ' and the second as the last name. A single word makes arr(1) throw and stops
                     ' the import.
@@ -944,7 +947,10 @@ Public Class Prozessdokumente
                         End If
 
                         personen.Add(PNR8)
+                        mieterIds.Add(PNR8, MieterId)
                     Else
+                        ' The flat goes to the tenant made for this number on its first row.
+                        MieterId = mieterIds(PNR8)
                         ResultLog &= "Person NICHT angelegt. PNR bereits vorhanden /idx:" & Row & " " & PNR8 & vbNewLine
                     End If
                 End If
@@ -982,7 +988,7 @@ Public Class Prozessdokumente
 
                 Dim imdoc3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_MIET_MIETER_ZUW")
                 imdoc3.AddDataParameter("areal_id", ArealID)
-                imdoc3.AddDataParameter("mieter_id", If(xl(Row, 10).ToString.ToLower = "f r e i", 0, MieterId))
+                imdoc3.AddDataParameter("mieter_id", If(xl(Row, 10) Is Nothing OrElse xl(Row, 10).ToString.ToLower = "f r e i", 0, MieterId))
                 imdoc3.AddDataParameter("date_from", DateFrom)
                 imdoc3.AddDataParameter("date_to", DateTo)
 
@@ -1440,12 +1446,12 @@ Public Class Prozessdokumente
     Public Shared Sub DRARALIO_Schlagwoerter(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Dim sql As String = ""
 
-        ' The contract id is read from characters 7 to 10 of the "PMDoc-" key. This covers ids of
-        ' up to four digits: "PMDoc-123" gives 123, but "PMDoc-12345" gives 1234.
-        sql &= "select SUBSTRING(rkv_id,7,4),ver.Vertragsart,*" & vbNewLine
+        ' The contract id is read from character 7 of the "PMDoc-" key on: "PMDoc-123" gives 123
+        ' and "PMDoc-12345" gives 12345.
+        sql &= "select SUBSTRING(rkv_id,7,20),ver.Vertragsart,*" & vbNewLine
         sql &= " " & vbNewLine
         sql &= "from T_DOC_EXT " & vbNewLine
-        sql &= " left join t_pm_doc doc on doc.AutoID =  SUBSTRING(rkv_id,7,4)" & vbNewLine
+        sql &= " left join t_pm_doc doc on doc.AutoID =  SUBSTRING(rkv_id,7,20)" & vbNewLine
         sql &= "left join T_PM_VERTRAG ver on ver.VertragsID = doc.AutoID" & vbNewLine
         sql &= "where CategoryID=1360 and wid=11" & vbNewLine
         ' Only contracts created by DRARALIO_ImportDokumente, which marks them with creator 7777.

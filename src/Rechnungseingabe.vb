@@ -12,13 +12,14 @@ Public Class Rechnungseingabe
     ''' sheet's year.
     ''' </summary>
     Public Shared Sub InsertRechnungSparkasse(ByVal ds As TORTERIODataSource)
+        Dim xlApp As Object = Nothing
         Try
             Dim texterr As String = ""
 
             Dim filepath = "D:\Firma\RenreDex\SparkasseRechnungen.xlsx"
 
 
-            Dim xlApp = CreateObject("Excel.Application")
+            xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
             Dim xlWorkBook
             xlWorkBook = xlApp.Workbooks.Open(filepath)
@@ -158,6 +159,7 @@ Public Class Rechnungseingabe
             MsgBox("Insert erfolgreich")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Rechnungseingabe), " " & vbNewLine & ex.Message, ex)
+            If xlApp IsNot Nothing Then xlApp.Quit()
 
         End Try
 
@@ -168,13 +170,14 @@ Public Class Rechnungseingabe
     ''' inserted.
     ''' </summary>
     Public Shared Sub InsertRechnungSparkasse2016(ByVal ds As TORTERIODataSource)
+        Dim xlApp As Object = Nothing
         Try
             Dim texterr As String = ""
 
             Dim filepath = "M:\CAFM\Downloads\Mustermann\01_Subkontierung_2016_aus_Benchmarking.xlsx"
 
 
-            Dim xlApp = CreateObject("Excel.Application")
+            xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
             Dim xlWorkBook
             xlWorkBook = xlApp.Workbooks.Open(filepath)
@@ -294,6 +297,7 @@ Public Class Rechnungseingabe
             MsgBox("Insert erfolgreich")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Rechnungseingabe), " " & vbNewLine & ex.Message, ex)
+            If xlApp IsNot Nothing Then xlApp.Quit()
 
         End Try
     End Sub
@@ -302,12 +306,13 @@ Public Class Rechnungseingabe
     ''' Same layout and rules as the 2016 import, with 2017 as the booking year.
     ''' </summary>
     Public Shared Sub InsertRechnungSparkasse2017(ByVal ds As TORTERIODataSource)
+        Dim xlApp As Object = Nothing
         Try
             Dim texterr As String = ""
 
             Dim filepath = "D:\Firma\RenreDex\Mappe3.xlsx"
 
-            Dim xlApp = CreateObject("Excel.Application")
+            xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
             Dim xlWorkBook
             xlWorkBook = xlApp.Workbooks.Open(filepath)
@@ -422,6 +427,7 @@ Public Class Rechnungseingabe
             MsgBox("Insert erfolgreich")
         Catch ex As Exception
             LogHandler.ShowError(GetType(Rechnungseingabe), " " & vbNewLine & ex.Message, ex)
+            If xlApp IsNot Nothing Then xlApp.Quit()
 
         End Try
     End Sub

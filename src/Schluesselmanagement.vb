@@ -20,7 +20,6 @@ Public Class Schluesselmanagement
             ds.ExcecuteNonQuery(strSql)
             strSql = "update T_SCHLM_ZUWEISUNG_PERSONAL  set schluessel_nr=schluessel_nr+ '_alt' where    anlagen_id=39"
             ds.ExcecuteNonQuery(strSql)
-            ds.ExcecuteNonQuery(strSql)
             MsgBox("Schlüsselnummer wurde geändert" & vbCrLf &
                    "Bitte beachten Sie, das die Ausgabescheine(für bereits ausgegebene) nochmals ausgeführt werden müssen", MsgBoxStyle.Information)
         Catch ex As Exception
@@ -46,7 +45,7 @@ Public Class Schluesselmanagement
                 ' The holder is matched by name only. If no person has that name, pnr is
                 ' DBNull.
                 strsql2 &= "left join T_FMS_Person pers On pers.VNAM = einaus.ausName" & vbNewLine
-                strsql2 &= "where schleiID=" & row("idSchlei")
+                strsql2 &= "where schleiID=" & row("idSchlei") & vbNewLine
                 strsql2 &= "order by ideinaus desc"
                 Dim dtSchleiAus As DataTable = ds.RunQuery(strsql2)
                 If dtSchleiAus.Rows.Count > 0 AndAlso dtSchleiAus.Rows(0)("aus") = True Then

@@ -21,14 +21,16 @@ Public Class Umweltmanagement
 
                     'hier werden jene zulasten welche das rechtsregister2018 hatten aber ihren zugriff verloren haben aus katalogeinträgen entfernt
                     Dim updateQuery As String = "update t_umw_items" & vbNewLine
-                    ' Removes the text "pnr;" wherever it occurs, so entries are expected to end
-                    ' with a semicolon. Quotes in pnr are doubled for the SQL literal.
-                    updateQuery &= "set verantwortung = replace(verantwortung,'" & Replace(dataRow("pnr").ToString(), "'", "''") & ";','')" & vbNewLine
+                    ' Removes the entry "pnr;", so entries are expected to end with a semicolon. A
+                    ' leading ";" is added for the match and cut off again, so only a whole entry
+                    ' is removed, not the end of a longer number. Quotes in pnr are doubled for the
+                    ' SQL literal.
+                    updateQuery &= "set verantwortung = substring(replace(';' + verantwortung,';" & Replace(dataRow("pnr").ToString(), "'", "''") & ";',';'), 2, len(verantwortung))" & vbNewLine
                     updateQuery &= " where catalogidref='1593' and BerID = 230" & vbNewLine
                     ds.ExcecuteNonQuery(updateQuery)
 
                     updateQuery = "update t_umw_items" & vbNewLine
-                    updateQuery &= "set Bearbeiter = replace(Bearbeiter,'" & Replace(dataRow("pnr").ToString(), "'", "''") & ";','')" & vbNewLine
+                    updateQuery &= "set Bearbeiter = substring(replace(';' + Bearbeiter,';" & Replace(dataRow("pnr").ToString(), "'", "''") & ";',';'), 2, len(Bearbeiter))" & vbNewLine
                     updateQuery &= "where catalogidref='1593' and BerID = 230" & vbNewLine
                     ds.ExcecuteNonQuery(updateQuery)
 
@@ -39,7 +41,7 @@ Public Class Umweltmanagement
             End If
 
         Catch ex As Exception
-
+            TORTERIO.LogHandler.ShowError(GetType(Umweltmanagement), "Fehler " & vbNewLine & ex.Message, ex)
         End Try
     End Sub
 End Class

@@ -28,6 +28,7 @@ Partial Public Class ucKostenanzeige
         dgEnergiekostenjem2ENart.AutoGenerateColumns = False
 
         dgMieteAreal.AutoGenerateColumns = False
+        dgRechnungen.AutoGenerateColumns = False
 
         ' The property list is filled before the columns are built. No data is loaded until Reload
         ' is clicked.
@@ -251,8 +252,8 @@ Partial Public Class ucKostenanzeige
             For Each tbRow As DataRow In tbTemp.Rows
                 ' Every row is divided, including a sum row if the query returns one. Example:
                 ' 1200 in costs over 400 m² gives 3. The m2 value is fetched once and used for
-                ' every row.
-                tbRow("kostenjem2") = tbRow("sumkosten") / m2
+                ' every row. Without a recorded area (0 m²) the cost per m² stays empty.
+                If m2 <> 0 Then tbRow("kostenjem2") = tbRow("sumkosten") / m2
                 tbRow("m2") = m2
 
             Next
@@ -271,7 +272,7 @@ Partial Public Class ucKostenanzeige
             For Each tbRow As DataRow In tbTemp.Rows
                 ' This follows the same rule as the tariff-group grid: kostenjem2 is sumkosten /
                 ' m2, with columns added as text.
-                tbRow("kostenjem2") = tbRow("sumkosten") / m2
+                If m2 <> 0 Then tbRow("kostenjem2") = tbRow("sumkosten") / m2
                 tbRow("m2") = m2
 
             Next

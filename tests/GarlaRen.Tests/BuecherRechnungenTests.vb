@@ -6,18 +6,17 @@ Public Class BuecherLorvemexTests
         f = fixture
     End Sub
 
-    ' The job reads the category rows 1 to 30 of "Tabelle1" and the book rows 2 to 1593 of "Liste".
+    ' Categories are keyed by group, then by group and subgroup; a row without a group holds none.
     <Fact>
     Public Sub BooksGetTheirCategoryByGroupAndSubgroup()
-        Dim kategorien = Enumerable.Range(1, 30).Select(Function(i) Row(3, (1, If(i = 2, "1", "K" & i)), (2, If(i = 2, "a", "")), (3, "Kategorie " & i))).ToArray()
-        kategorien(0) = Row(3, (1, "1"), (2, ""), (3, "Allgemein"))
-        Dim buecher = Enumerable.Range(1, 1593).Select(Function(i) If(i = 1, Row(5, (1, "Gruppe")),
-                         Row(5, (1, "1"), (2, If(i = 3, "a", "z")), (3, i & ".0"), (4, "Autor " & i), (5, If(i <= 3, CObj("Titel " & i), Nothing))))).ToArray()
-        Workbooks.Write("D:\Firma\LORVEMEX\Buchdaten\ImportBuchdaten.xls", ("Tabelle1", kategorien), ("Liste", buecher))
+        Dim kategorien = {Row(3, (1, "1"), (2, ""), (3, "Allgemein")), Row(3, (1, "1"), (2, "a"), (3, "Kategorie 2")), Row(3, (3, "ohne Gruppe"))}
+        Dim buch = Function(subgroup As String, nr As String, titel As String) Row(5, (1, "1"), (2, subgroup), (3, nr), (4, If(nr Is Nothing, Nothing, "Autor " & nr)), (5, titel))
+        Workbooks.Write("D:\Firma\LORVEMEX\Buchdaten\ImportBuchdaten.xls", ("Tabelle1", kategorien),
+                        ("Liste", {Row(5, (1, "Gruppe")), buch("z", "2.0", "Titel 2"), buch("a", "3.0", "Titel 3"), buch("z", "4.0", Nothing), buch("z", Nothing, Nothing), buch("z", "6.0", "Titel 6")}))
         f.Click("cmdBucherImport")
-        Assert.Equal({"001431|BRN-2.0|20|Titel 2|Autor 2|Allgemein", "001431|BRN-3.0|30|Titel 3|Autor 3|Kategorie 2"},
+        Assert.Equal({"001431|BRN-2.0|20|Titel 2|Autor 2.0|Allgemein", "001431|BRN-3.0|30|Titel 3|Autor 3.0|Kategorie 2", "001431|BRN-6.0|60|Titel 6|Autor 6.0|Allgemein"},
                      f.Values("select standort, invnr, nr, titel, autor1, kategorie from t_bu_inventar order by id"))
-        Assert.Contains(f.Messages, Function(m) m.Contains("Kein Titel beim Buchnr.  4.0"))
+        Assert.Contains(f.Messages, Function(m) m.Contains("Kein Titel beim Buchnr.  4.0" & vbCrLf & "Kein Titel beim Buchnr.  " & vbCrLf))
     End Sub
 End Class
 
@@ -32,7 +31,7 @@ Public Class BuecherKategorienTests
     <Fact>
     Public Sub CategoriesFollowTheGroupOfTheInventoryNumber()
         f.Execute("insert into t_bu_inventar (standort, invnr) values ('001431', 'BRN-12-7'), ('001431-B', 'BRN-13-1'), ('009999', 'BRN-12-8');")
-        Workbooks.Write("c:\Temp\KategorieSKADradevio012015.xls", ("Kategorie", Enumerable.Range(1, 41).Select(Function(i) Row(2, (1, CStr(i)), (2, "Gruppe " & i))).ToArray()))
+        Workbooks.Write("c:\Temp\KategorieSKADradevio012015.xls", ("Kategorie", Enumerable.Range(1, 13).Select(Function(i) Row(2, (1, CStr(i)), (2, "Gruppe " & i))).ToArray()))
         f.Click("Button7")
         Assert.Equal({"BRN-12-7|12-7|Gruppe 12", "BRN-13-1|13-1|Gruppe 13", "BRN-12-8||"}, f.Values("select invnr, freienr, kategorie from t_bu_inventar order by id"))
     End Sub
@@ -80,6 +79,8 @@ Public Class SchadensmeldungenTests
     <Fact>
     Public Sub DamageReportsBecomeWorkOrders()
         f.Execute("insert into atv_auftrag (auftragsnummer) values ('alt')")
+        f.Click("cmdAtvImport")
+        Assert.Equal({"alt"}, f.Values("select auftragsnummer from atv_auftrag"))
         Dim report = Function(datum As Date, nr As String, kat As String, status As String) Row(18, (1, datum), (2, nr), (3, "Amt 1"), (4, "Linz"), (6, "Wasserschaden"), (7, kat), (9, 100), (12, status))
         Workbooks.Write("D:\Firma\SOLBEFEN\Betriebshaftpflicht.xlsx", ("Tabelle1", {Row(18, (1, "Datum"), (18, "Bemerkung")),
             report(New Date(2017, 3, 1), "S-1", "was", "offen"), report(New Date(2018, 1, 5), "S-2", "xy", "erledigt")}))

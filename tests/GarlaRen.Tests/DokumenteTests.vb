@@ -64,9 +64,11 @@ Public Class KunstgueterTests
     <Fact>
     Public Sub ArtImagesReplaceTheEarlierOnes()
         Dim dir = Path.Combine(f.WorkDir, TORTERIO.PropertyService.Values("RKVView.Kunstmanagement.ImagePath"))
+        f.Execute("insert into ixdoc (id) values (1); select setval('ixdoc_id_seq', 1); insert into t_doc_ext (docid, categoryid, wid, rkv_id) values (1, 2075, 1, 'alt'); insert into t_doc_bin (docid) values (1);")
+        f.Click("cmdKunstgueterImport")
+        Assert.Equal({"alt"}, f.Values("select rkv_id from t_doc_ext where categoryid = 2075"))
         Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(dir, "K-17.jpg"), "Bild")
-        f.Execute("insert into ixdoc (id) values (1); select setval('ixdoc_id_seq', 1); insert into t_doc_ext (docid, categoryid, wid, rkv_id) values (1, 2075, 1, 'alt'); insert into t_doc_bin (docid) values (1);")
         f.Click("cmdKunstgueterImport")
         Assert.Equal({"K-17|Inventarnummer: K-17"}, f.Values("select rkv_id, bezeichnung from t_doc_ext where categoryid = 2075"))
         Assert.Empty(f.Values("select 1 from ixdoc where id = 1"))
@@ -150,11 +152,15 @@ Public Class DoxElementeTests
 
     <Fact>
     Public Sub DoxIndexHasTypesPropertiesAndObjects()
-        f.Execute("insert into T_LIEGENSCHAFT (liegid, objekttyp, wirtschaftskoerper) values ('000100', 'Amt', 'Rathaus'), ('000200', 'Amt', 'Stadthaus'), ('000300', 'Schule', 'VS Nord');
+        f.Execute("insert into T_LIEGENSCHAFT (liegid, objekttyp, wirtschaftskoerper) values ('000100', 'Amt', 'Rathaus'), ('000200', 'Amt', 'Stadthaus'), ('000300', 'Schule', 'VS Nord'), ('000400', null, 'Lager');
 insert into T_OBJEKT (liegid, objid, bez) values ('000100', '001', 'Haupthaus'), ('000100', '002', 'Garage');")
         f.Click("cmdImportDoxElemente")
-        Assert.Equal({"001|Amt|0|", "001-000100|Rathaus|1|000100", "001-000100-001|Haupthaus|2|000100-001", "001-000100-002|Garage|2|000100-002",
-                      "001-000200|Stadthaus|1|000200", "002|Schule|0|", "002-000300|VS Nord|1|000300"},
+        ' The types are numbered in the order the database lists them, the one without a type among them.
+        Dim type = f.Query("select name, hid from torterio_dox.PIDX where intend = 0").Rows.Cast(Of DataRow)().ToDictionary(Function(r) r(0).ToString(), Function(r) r(1).ToString())
+        Assert.Equal({"001", "002", "003"}, type.Values.OrderBy(Function(h) h))
+        Dim amt = type("Amt"), schule = type("Schule")
+        Assert.Equal({amt & "|Amt|0|", amt & "-000100|Rathaus|1|000100", amt & "-000100-001|Haupthaus|2|000100-001", amt & "-000100-002|Garage|2|000100-002",
+                      amt & "-000200|Stadthaus|1|000200", schule & "|Schule|0|", schule & "-000300|VS Nord|1|000300", type("") & "||0|"}.OrderBy(Function(s) s.Split("|"c)(0), StringComparer.Ordinal),
                      f.Values("select hid, name, intend, rkv_id from torterio_dox.PIDX order by hid"))
         Assert.Contains(f.Messages, Function(m) m.EndsWith("import durch"))
     End Sub
@@ -171,10 +177,13 @@ Public Class RalnofenTests
     <Fact>
     Public Sub RalnofenChecksBecomeDoxElements()
         f.Execute("insert into torterio_dox.PIDX (uid, hid, chuid) values ('u1', 'alt', 509); insert into torterio_dox.OT_WI_COMMON (uid, hid) values ('u1', 'alt');
-insert into RALNOFEN_Prüfungsliste (art, obj_num, bab_num, prüfer) values ('Feuerlöscher', 'FL-1', 'B1', 'Maier'), ('Brandschutztür', 'T-7', 'B2', 'Huber');")
+insert into RALNOFEN_Prüfungsliste (art, obj_num, bab_num, prüfer) values ('Feuerlöscher', 'FL-1', 'B1', 'Maier'), ('Brandschutztür', 'T-7', 'B2', 'Huber');
+insert into RALNOFEN_Prüfungsliste (art, obj_num) select 'Melder', 'M-' || g from generate_series(1, 97) g;")
         f.Click("Button33")
-        Assert.Equal({"01-000001-001-ET-BR-T21_01-11_01-013_03|FL-1|7", "01-000001-001-ET-BR-T21_01-11_01-013_04|T-7|7"}, f.Values("select hid, name, intend from torterio_dox.PIDX order by hid"))
-        Assert.Equal({"Feuerlöscher", "Brandschutztür"}, f.Values("select w.typenbezeichnung from torterio_dox.OT_WI_COMMON w join torterio_dox.PIDX p on p.uid = w.uid order by p.hid"))
+        Assert.Equal({"01-000001-001-ET-BR-T21_01-11_01-013_03|FL-1|7", "01-000001-001-ET-BR-T21_01-11_01-013_04|T-7|7"}, f.Values("select hid, name, intend from torterio_dox.PIDX where name in ('FL-1', 'T-7') order by hid"))
+        Assert.Equal({"99|99"}, f.Values("select count(*), count(distinct hid) from torterio_dox.PIDX"))
+        Assert.Equal({"01-000001-001-ET-BR-T21_01-11_01-013_101"}, f.Values("select hid from torterio_dox.PIDX where name = 'M-97'"))
+        Assert.Equal({"Feuerlöscher", "Brandschutztür"}, f.Values("select w.typenbezeichnung from torterio_dox.OT_WI_COMMON w join torterio_dox.PIDX p on p.uid = w.uid where p.name in ('FL-1', 'T-7') order by p.hid"))
         Assert.Contains("Prüfer=Maier", f.Values("select comment from torterio_dox.PIDX order by hid")(0))
     End Sub
 End Class

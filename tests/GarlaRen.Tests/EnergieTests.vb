@@ -9,6 +9,8 @@ Public Class MagStPoeltenImportTests
     <Fact>
     Public Sub StPoeltenImportReplacesSitesMetersAndConsumption()
         f.Execute("insert into t_em_zaehler (zaehler_nr) values ('alt'); insert into T_EM_VERBRAUCH (jahr) values (2000);")
+        f.Click("cmdImportMagStPoelten")
+        Assert.Equal({"alt"}, f.Values("select zaehler_nr from t_em_zaehler"))
         Dim meter = Function(ebb As String, sort As String, nr As String, ort As String, zk2011 As Object, spitze2011 As Object)
                         Return Row(18, (1, ebb), (2, sort), (3, 4), (5, nr), (6, ort), (13, zk2011), (14, spitze2011), (15, 200), (16, 20), (17, 300), (18, 30))
                     End Function
@@ -40,7 +42,7 @@ Public Class MagStPoeltenRseTests
         Workbooks.Write("C:\Temp\Zaehlerstand.xls", ("Haupt", {Row(11, (1, "Kopf")), device("Schule", "RSE-1"), device("Hort", "RSE-2"), device("Bad", "RSE-3"),
                                                                device("Schule", Nothing), device("Schule", "RSE-9")}))
         f.Click("cmdEnergiePoelten")
-        Assert.Equal({"Schule|RSE-1", "Hort|", "Hort|", "Bad|"}, f.Values("select zaehler_nr, rse from t_em_zaehler order by zaehler_id"))
+        Assert.Equal({"Schule|RSE-9", "Hort|", "Hort|", "Bad|"}, f.Values("select zaehler_nr, rse from t_em_zaehler order by zaehler_id"))
         Assert.Contains(f.Messages, Function(m) m.Contains("Zählername gibt es öfters (Hort)"))
     End Sub
 End Class
@@ -97,12 +99,13 @@ Public Class HgtBezeichnungTests
     Public Sub HgtAddressesGetTheStationName()
         f.Execute("
 insert into __HGT_Stationsliste values (11010, 'Linz Stadt'), (11020, 'Wels');
-insert into T_EM_HGT (adrhg, jahr) values ('Linz-11010', 2017), ('Steyr-99999', 2017), ('Enns-abc', 2017), ('Wels', 2017);
+insert into T_EM_HGT (adrhg, jahr) values ('Linz-11010', 2017), ('Steyr-99999', 2017), ('Enns-abc', 2017), ('Wels', 2017), ('Freistadt', 2017);
 insert into t_em_ebb (adrhg, hgt_station) values ('Linz-11010', '11010'), ('Wels', '11020');")
         f.Click("Button44")
-        Assert.Equal({"Enns-abc", "Linz Stadt-11010 (bis 2017 Linz)", "Steyr-99999", "Wels-11020 (bis 2017 Wels)"}, f.Values("select adrhg from T_EM_HGT order by adrhg"))
+        Assert.Equal({"Enns-abc", "Freistadt", "Linz Stadt-11010 (bis 2017 Linz)", "Steyr-99999", "Wels-11020 (bis 2017 Wels)"}, f.Values("select adrhg from T_EM_HGT order by adrhg"))
         Assert.Equal({"Linz Stadt-11010 (bis 2017 Linz)", "Wels-11020 (bis 2017 Wels)"}, f.Values("select adrhg from t_em_ebb order by adrhg"))
-        Assert.Contains(f.Messages, Function(m) m.Contains("Code wurde nicht gefunden 99999") AndAlso m.Contains("Code ist keine Zahl Enns-abc"))
+        Assert.Contains(f.Messages, Function(m) m.Contains("Code wurde nicht gefunden 99999") AndAlso m.Contains("Code ist keine Zahl Enns-abc") AndAlso
+                                                m.Contains("Adresse ohne Code Freistadt" & vbCrLf & "in der T_EM_EBB gibt es keinen passenden Stationseintrag"))
     End Sub
 End Class
 
@@ -170,7 +173,7 @@ Public Class GebaeudeleittechnikImportTests
         f = fixture
     End Sub
 
-    ' Monthly maxima of the readings above zero since 2013: the first month counts whole, later ones the difference.
+    ' Monthly maxima of the readings above zero since 2013: the first month is the starting reading, later ones count the difference.
     <Fact>
     Public Sub ImportWritesMonthlyConsumptionFromTheReadings()
         f.Execute("insert into t_em_zaehler (zaehler_id, versorger_id, ebb_id, tarif_id, anlagen_nr) values (1, 3, 4, 283, 'L1O2K1'), (2, 3, 4, 51, 'L9O9K9'), (3, 3, 4, 999, 'L1O2K1')")
@@ -184,9 +187,9 @@ insert into PointValue values (100, '2014-01-05 08:00', 1000), (100, '2014-01-20
             StopServer(server)
         End Try
         Assert.Contains(f.Messages, Function(m) m.EndsWith("Der Import war erfolgreich"))
-        Assert.Equal({"1|3|4|283|20140101000000|20140131000000|1050|1050|2014|31", "1|3|4|283|20140201000000|20140228000000|150|150|2014|28",
+        Assert.Equal({"1|3|4|283|20140101000000|20140131000000|0|0|2014|31", "1|3|4|283|20140201000000|20140228000000|150|150|2014|28",
                       "1|3|4|283|20140401000000|20140430000000|300|300|2014|30"},
                      f.Values("select zaehler_id, versorger_id, ebb_id, tarif_id, zeit_von, zeit_bis, gmeh, gmko, jahr, tage from T_EM_VERBRAUCH order by vb_id"))
-        Assert.Equal({"1050|0", "1200|1050", "1500|1200"}, f.Values("select menge_e, menge_a from T_EM_VERBRAUCH_DETAIL order by id"))
+        Assert.Equal({"1050|1050", "1200|1050", "1500|1200"}, f.Values("select menge_e, menge_a from T_EM_VERBRAUCH_DETAIL order by id"))
     End Sub
 End Class

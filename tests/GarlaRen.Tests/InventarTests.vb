@@ -15,13 +15,13 @@ Public Class InventarTests
             New Object() {1, 2, 3, "Linz---000100-001", 5, 6, "INV1", "Tisch", "Eiche"},
             New Object() {1, 2, 3, "Wels---000200-002", 5, 6, "INV2", "Stuhl's", "Buche"},
             New Object() {1, 2, 3, "Linz---000100-003", 5, 6, "INV3", "Lampe", "Messing"},
-            New Object() {1, 2, 3, "Linz---000100-004", 5, 6, "INV4", "Schluss", "wird nicht gelesen"}}))
+            New Object() {1, 2, 3, "Linz---000100-004", 5, 6, "INV4", "Schluss", "Glas"}}))
         f.Click("Button13")
         Dim rows = f.Query("select inventarnummer, bezeichnung, ""bezeichnung 2"", ixfms_rkvid from t_um_inventar_sap order by inventarnummer").Rows
         Assert.Equal({"INV1", "Tisch", "Eiche", "000100-001"}, rows(0).ItemArray.Select(Function(v) v.ToString()))
         Assert.Equal({"INV2", "Stuhl's", "Buche", "000200-002"}, rows(1).ItemArray.Select(Function(v) v.ToString()))
-        Assert.Equal({"INV4", "alt", "", ""}, rows(2).ItemArray.Select(Function(v) v.ToString()))
-        Assert.Contains(f.Messages, Function(m) m.Contains("Inventargegenstand nicht vorhanden INV3 Zeile:4") AndAlso m.Contains("2 Inventargegenstände geändert"))
+        Assert.Equal({"INV4", "Schluss", "Glas", "000100-004"}, rows(2).ItemArray.Select(Function(v) v.ToString()))
+        Assert.Contains(f.Messages, Function(m) m.Contains("Inventargegenstand nicht vorhanden INV3 Zeile:4") AndAlso m.Contains("3 Inventargegenstände geändert"))
         Assert.Contains(f.Messages, Function(m) m.EndsWith("durch"))
     End Sub
 End Class

@@ -6,14 +6,13 @@ Public Class KostenstellenLeobenTests
         f = fixture
     End Sub
 
-    ' The job reads the mapping rows 2 to 87 and 2 to 17 of "ansatz" and the rows 2 to 7335 of "Alle".
+    ' The job reads the mapping rows 2 to 87 and 2 to 17 of "ansatz" and every row after the first of "Alle".
     <Fact>
     Public Sub CostCentresAreBuiltFromBothMappings()
         f.Execute("insert into t_kosten (id) values ('alt')")
         Dim ansatz = Enumerable.Range(1, 87).Select(Function(i) If(i = 1, Row(6, (1, "Ansatz"), (6, "Text")),
                                                                   Row(6, (1, CStr(i)), (2, "Bereich " & i), (5, If(i <= 17, CObj("P" & i), Nothing)), (6, If(i <= 17, CObj("Posten " & i), Nothing))))).ToArray()
-        Dim alle = Enumerable.Range(1, 7335).Select(Function(i) Row(3, (1, i), (2, If(i = 2, "5", If(i = 3, "6", If(i = 4, "99", "x")))),
-                                                                   (3, If(i = 2, "P2", If(i = 3, "P17", If(i = 4, "P2", "y")))))).ToArray()
+        Dim alle = {Row(3, (1, "Nr")), Row(3, (1, 2), (2, "5"), (3, "P2")), Row(3, (1, 3), (2, "99"), (3, "P2")), Row(3, (1, 4), (2, "6"), (3, "P17"))}
         Workbooks.Write("D:\Firma\Lormetia\Kostenstellen.xlsx", ("Alle", alle), ("ansatz", ansatz))
         f.Click("Button5")
         Assert.Equal({"500P2|Lormetia|Bereich 5;Posten 2|Bereich 5|1900-01-01", "60P17|Lormetia|Bereich 6;Posten 17|Bereich 6|1900-01-01"},
@@ -57,9 +56,10 @@ Public Class UmweltTests
     <Fact>
     Public Sub VirtualPeopleAreRemovedFromTheLawRegister()
         f.Execute("insert into T_FMS_PERSON (pnr, perstype) values ('9000001', 11500), ('0000002', 1);
-insert into t_umw_items (catalogidref, berid, verantwortung, bearbeiter) values ('1593', 230, '9000001;0000002;', '9000001;'), ('1600', 230, '9000001;', '9000001;');")
+insert into t_umw_items (catalogidref, berid, verantwortung, bearbeiter) values ('1593', 230, '9000001;0000002;', '9000001;'), ('1600', 230, '9000001;', '9000001;'),
+  ('1593', 230, '19000001;9000001;', '');")
         f.Click("Button31")
-        Assert.Equal({"1593|0000002;|", "1600|9000001;|9000001;"}, f.Values("select catalogidref, verantwortung, bearbeiter from t_umw_items order by catalogidref"))
+        Assert.Equal({"1593|0000002;|", "1593|19000001;|", "1600|9000001;|9000001;"}, f.Values("select catalogidref, verantwortung, bearbeiter from t_umw_items order by catalogidref, verantwortung"))
         Assert.Contains(f.Messages, Function(m) m.EndsWith("durch"))
     End Sub
 End Class

@@ -36,18 +36,19 @@ Public Class LiegSparkasseTests
         Workbooks.Write("D:\Firma\Telrevia_OOE\Liegenschaftsdaten.xlsx", ("Tabelle1", {
             Enumerable.Range(1, 14).Select(Function(i) CObj("S" & i)).ToArray(), lieg,
             New Object() {"2", "200", "Filiale Wels", Nothing, "4600", "Wels", Nothing, Nothing, Nothing, "M", "51234", "9", Nothing, Nothing},
+            New Object() {"4", "12A", "Filiale Steyr", Nothing, "4400", "Steyr", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing},
             New Object() {"3", "100", "doppelt", Nothing, "4020", "Linz", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}}))
         Dim obj = Function(liegid As String, bez As String, strasse As String, verantwortlich As String) Row(22, (1, liegid), (2, bez), (3, strasse), (8, "Büro"), (22, verantwortlich))
         Workbooks.Write("D:\Firma\Telrevia_OOE\Objektdaten.xlsx", ("Tabelle1", {
             Enumerable.Range(1, 22).Select(Function(i) CObj("S" & i)).ToArray(),
             obj("100", "Hauptgebäude", "Hauptplatz 3", "Max Huber"), obj("100", "Nebengebäude", "Hauptplatz 5", "Max Huber"),
-            obj("200", "Filiale", "Ring 1", "Niemand"), obj("300", "unbekannt", "Weg 1", "Eva Bauer")}))
+            obj("200", "Filiale", "Ring 1", "Niemand"), obj("300", "unbekannt", "Weg 1", "Eva Bauer"), obj("12A", "Werkstatt", Nothing, "Max Huber")}))
         f.Click("cmdImportLiegSparkasseOOE")
-        Assert.Equal({"000100|Filiale Linz|Hauptplatz 3|3|4020|Linz|Eigentum|45204|Linz|123|1|250", "000200|Filiale Wels|||4600|Wels|Miete|51234||9|2|"},
+        Assert.Equal({"000100|Filiale Linz|Hauptplatz 3|3|4020|Linz|Eigentum|45204|Linz|123|1|250", "00012A|Filiale Steyr|||4400|Steyr|||||4|", "000200|Filiale Wels|||4600|Wels|Miete|51234||9|2|"},
                      f.Values("select liegid, wirtschaftskoerper, strasse, hausnr, plz, ort, eigentuemer, nummer_kg, name_kg, eznr, lfnr, gstfl from t_liegenschaft order by liegid"))
-        Assert.Equal({"000100|001|Hauptgebäude|Büro|Hauptplatz 3|3", "000100|002|Nebengebäude|Büro|Hauptplatz 5|5", "000200|001|Filiale|Büro|Ring 1|1"},
+        Assert.Equal({"000100|001|Hauptgebäude|Büro|Hauptplatz 3|3", "000100|002|Nebengebäude|Büro|Hauptplatz 5|5", "00012A|001|Werkstatt|Büro||", "000200|001|Filiale|Büro|Ring 1|1"},
                      f.Values("select liegid, objid, bez, nutz, strasse, hausnr from t_objekt order by liegid, objid"))
-        Assert.Equal({"000100-000|HV-Tech|9000001", "000200-000|HV-Tech|"}, f.Values("select rkvid, kategorie, pnr from T_OBJEKT_VERANTWORTLICHE order by rkvid"))
+        Assert.Equal({"000100-000|HV-Tech|9000001", "00012A-000|HV-Tech|9000001", "000200-000|HV-Tech|"}, f.Values("select rkvid, kategorie, pnr from T_OBJEKT_VERANTWORTLICHE order by rkvid"))
         Assert.Contains("Liegenschaft 000100 ist bereits vorhanden", f.ProgressText)
         Assert.Contains("Liegenschaft nicht vorhanden 000300", f.ProgressText)
         Assert.Contains("LiegID:000200 gibt es keinen verantwortlichen:Niemand", f.ProgressText)
