@@ -325,8 +325,6 @@ Public Class Firmenverwaltung
         Try
             Dim result = "Beginn Import" & vbNewLine
 
-            Dim count As Integer = 1
-
             Dim SQL As String = ""
             ' Extended rows go first because the subquery finds them through t_fms_person; once
             ' those person rows are deleted, the old extended rows could no longer be matched.
@@ -354,7 +352,6 @@ Public Class Firmenverwaltung
 
             Dim dt As DataTable = FMFirmen.GetAlleFirmen(ds, False, False)
             For Each row As DataRow In dt.Rows
-                count += 1
 
                 ' Persons of both types were deleted above, so a match here is a person of another
                 ' type whose ident equals the company name.

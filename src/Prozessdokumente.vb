@@ -864,7 +864,7 @@ Public Class Prozessdokumente
 
             xlApp.Quit()
 
-            Dim personen As New List(Of String)
+            ' The tenant made for each personnel number in this run.
             Dim mieterIds As New Dictionary(Of String, Integer)
             Dim MieterId As Integer = 0
             Dim ArealID As Integer = 0
@@ -908,7 +908,7 @@ Public Class Prozessdokumente
                     Dim PNR8 As String = Right("000000" & xl(Row, 12), 7)
                     ' A person is created only once per run. Later rows with the same number are
                     ' logged and create no second person or tenant.
-                    If Not personen.Contains(PNR8) Then
+                    If Not mieterIds.ContainsKey(PNR8) Then
                         '' Insert person
                         FMPerson.InsertPerson(ds, PNR8, Name, Vorname, 1, True, 55)
 
@@ -946,7 +946,6 @@ Public Class Prozessdokumente
                             ResultLog &= "Zusatzspeicherung erfolgreich" & vbNewLine
                         End If
 
-                        personen.Add(PNR8)
                         mieterIds.Add(PNR8, MieterId)
                     Else
                         ' The flat goes to the tenant made for this number on its first row.
