@@ -28,10 +28,4 @@ Partial Public Class DMMain
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
-
-    Friend WithEvents cmdImportLiegSparkasseOOE As Button
-    Friend WithEvents cmdImportQuabeno As Button
-    Friend WithEvents cmdImportTelrelorLieg As Button
-    Friend WithEvents cmdImportMieterMagMeldatia As Button
-    Friend WithEvents cmdJALLERIXDokumente As Button
 End Class

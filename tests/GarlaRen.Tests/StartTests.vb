@@ -8,7 +8,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub HostShowsDMMainWithItsTabsAndButtons()
-        Dim tabs = f.Plugin.Controls.Find("Kunstgütermanagement", True).OfType(Of TabControl)().Single()
+        Dim tabs = f.Plugin.Controls.Find("TabControlMain", True).OfType(Of TabControl)().Single()
         Assert.True(tabs.TabPages.Count >= 25)
         Assert.Contains(tabs.TabPages.Cast(Of TabPage)(), Function(t) t.Text = "Abfallmanagement")
         Assert.True(f.Plugin.Visible)

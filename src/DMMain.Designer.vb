@@ -47,7 +47,7 @@ Partial Class DMMain
         Me.cmnuBrs = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.add_brandschutz = New System.Windows.Forms.ToolStripMenuItem()
         Me.hlp = New System.Windows.Forms.HelpProvider()
-        Me.Kunstgütermanagement = New System.Windows.Forms.TabControl()
+        Me.TabControlMain = New System.Windows.Forms.TabControl()
         Me.TabAllgemein = New System.Windows.Forms.TabPage()
         Me.TableLayoutPanel10 = New System.Windows.Forms.TableLayoutPanel()
         Me.cmdUpdateSOLVALIXLiegid = New System.Windows.Forms.Button()
@@ -291,7 +291,7 @@ Partial Class DMMain
         Me.cmsPrinter.SuspendLayout()
         Me.cmnuSelect.SuspendLayout()
         Me.cmnuBrs.SuspendLayout()
-        Me.Kunstgütermanagement.SuspendLayout()
+        Me.TabControlMain.SuspendLayout()
         Me.TabAllgemein.SuspendLayout()
         Me.TableLayoutPanel10.SuspendLayout()
         Me.FlowLayoutPanel3.SuspendLayout()
@@ -573,41 +573,41 @@ Partial Class DMMain
         Me.add_brandschutz.Size = New System.Drawing.Size(136, 22)
         Me.add_brandschutz.Text = "Hinzufügen"
         '
-        'Kunstgütermanagement
+        'TabControlMain
         '
-        Me.Kunstgütermanagement.Controls.Add(Me.TabAllgemein)
-        Me.Kunstgütermanagement.Controls.Add(Me.tabAllg2)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabAbfallmanagement)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabAnlagen)
-        Me.Kunstgütermanagement.Controls.Add(Me.tabAuftrag)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabBeleg)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabBuecher)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabBrandschutz)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabDokumente)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabEnergie)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabFirma)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabFlaeche)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabInventar)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabKostenstelle)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabLiegenschaft)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabMiete)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabObjekt)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabPerson)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabProzessdokumente)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabProzessdokumente2)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabProzessdokumente3)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabRechnung)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabSchluessel)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabPM)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabDox)
-        Me.Kunstgütermanagement.Controls.Add(Me.TabUmwelt)
-        Me.Kunstgütermanagement.Controls.Add(Me.Kunstguetermanagement)
-        Me.Kunstgütermanagement.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Kunstgütermanagement.Location = New System.Drawing.Point(0, 0)
-        Me.Kunstgütermanagement.Name = "Kunstgütermanagement"
-        Me.Kunstgütermanagement.SelectedIndex = 0
-        Me.Kunstgütermanagement.Size = New System.Drawing.Size(1073, 543)
-        Me.Kunstgütermanagement.TabIndex = 0
+        Me.TabControlMain.Controls.Add(Me.TabAllgemein)
+        Me.TabControlMain.Controls.Add(Me.tabAllg2)
+        Me.TabControlMain.Controls.Add(Me.TabAbfallmanagement)
+        Me.TabControlMain.Controls.Add(Me.TabAnlagen)
+        Me.TabControlMain.Controls.Add(Me.tabAuftrag)
+        Me.TabControlMain.Controls.Add(Me.TabBeleg)
+        Me.TabControlMain.Controls.Add(Me.TabBuecher)
+        Me.TabControlMain.Controls.Add(Me.TabBrandschutz)
+        Me.TabControlMain.Controls.Add(Me.TabDokumente)
+        Me.TabControlMain.Controls.Add(Me.TabEnergie)
+        Me.TabControlMain.Controls.Add(Me.TabFirma)
+        Me.TabControlMain.Controls.Add(Me.TabFlaeche)
+        Me.TabControlMain.Controls.Add(Me.TabInventar)
+        Me.TabControlMain.Controls.Add(Me.TabKostenstelle)
+        Me.TabControlMain.Controls.Add(Me.TabLiegenschaft)
+        Me.TabControlMain.Controls.Add(Me.TabMiete)
+        Me.TabControlMain.Controls.Add(Me.TabObjekt)
+        Me.TabControlMain.Controls.Add(Me.TabPerson)
+        Me.TabControlMain.Controls.Add(Me.TabProzessdokumente)
+        Me.TabControlMain.Controls.Add(Me.TabProzessdokumente2)
+        Me.TabControlMain.Controls.Add(Me.TabProzessdokumente3)
+        Me.TabControlMain.Controls.Add(Me.TabRechnung)
+        Me.TabControlMain.Controls.Add(Me.TabSchluessel)
+        Me.TabControlMain.Controls.Add(Me.TabPM)
+        Me.TabControlMain.Controls.Add(Me.TabDox)
+        Me.TabControlMain.Controls.Add(Me.TabUmwelt)
+        Me.TabControlMain.Controls.Add(Me.Kunstguetermanagement)
+        Me.TabControlMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControlMain.Location = New System.Drawing.Point(0, 0)
+        Me.TabControlMain.Name = "TabControlMain"
+        Me.TabControlMain.SelectedIndex = 0
+        Me.TabControlMain.Size = New System.Drawing.Size(1073, 543)
+        Me.TabControlMain.TabIndex = 0
         '
         'TabAllgemein
         '
@@ -3242,7 +3242,7 @@ Partial Class DMMain
         Me.panMain.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.panMain.Controls.Add(Me.Kunstgütermanagement)
+        Me.panMain.Controls.Add(Me.TabControlMain)
         Me.panMain.Location = New System.Drawing.Point(3, 106)
         Me.panMain.Name = "panMain"
         Me.panMain.Size = New System.Drawing.Size(1073, 543)
@@ -3356,7 +3356,7 @@ Partial Class DMMain
         Me.cmsPrinter.ResumeLayout(False)
         Me.cmnuSelect.ResumeLayout(False)
         Me.cmnuBrs.ResumeLayout(False)
-        Me.Kunstgütermanagement.ResumeLayout(False)
+        Me.TabControlMain.ResumeLayout(False)
         Me.TabAllgemein.ResumeLayout(False)
         Me.TableLayoutPanel10.ResumeLayout(False)
         Me.TableLayoutPanel10.PerformLayout()
@@ -3446,4 +3446,279 @@ Partial Class DMMain
 
     End Sub
 
+    Friend WithEvents panTop As System.Windows.Forms.Panel
+    Friend WithEvents cmnuBrs As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents add_brandschutz As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuSelect As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuSelectAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeselectAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents hlp As System.Windows.Forms.HelpProvider
+    Friend WithEvents DataGridViewTextBoxColumn1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cmsVerwaltung As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmnuFehlendeLiegenschaften As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnPVAupdateuebung As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuDatenuebernahme As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewTextBoxColumn8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cmnProzCancel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnEigenkontrollencreate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuDefIDs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuNichtVorhandeneAnlegen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridViewTextBoxColumn9 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cmnDatenAufObjektabhaengigkeit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuIMSNormImport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnProzesseNeuStarten As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsPrinter As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmnuCmbJahr As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents GesamtuebersichtBrandschutzbuchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GesamtübersichtBrandschutzbuchMitarbeiterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuCmbMitarbeiter As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cmnuPrintMitarbeiter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GesamtübersichtBrandschutzbuchMonatToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuMonatsAuswahl As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cmnuPrintMonatsbericht As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuRundgangmangelArt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuKlassifizierung As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuBSBRundgangMangelSumme As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BrandschutzbuchProzesseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BrandschutzbuchEigenkontrollenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmnuProzesseErstellenSolvalix As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControlMain As Windows.Forms.TabControl
+    Friend WithEvents TabEnergie As Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel1 As Windows.Forms.TableLayoutPanel
+    Friend WithEvents cmdKombiWeist As Windows.Forms.Button
+    Friend WithEvents TextBox1 As Windows.Forms.TextBox
+    Friend WithEvents TabAbfallmanagement As Windows.Forms.TabPage
+    Friend WithEvents panMain As Windows.Forms.Panel
+    Friend WithEvents TableLayoutPanel2 As Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox2 As Windows.Forms.TextBox
+    Friend WithEvents cmdAbfallUpdate As Windows.Forms.Button
+    Friend WithEvents TabSchluessel As Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel3 As Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox3 As Windows.Forms.TextBox
+    Friend WithEvents bSchliessplan As Windows.Forms.Button
+    Friend WithEvents Button1 As Windows.Forms.Button
+    Friend WithEvents TextBox4 As Windows.Forms.TextBox
+    Friend WithEvents TabDokumente As Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel4 As Windows.Forms.TableLayoutPanel
+    Friend WithEvents cmdDocs As Windows.Forms.Button
+    Friend WithEvents TabLiegenschaft As Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Button2 As Button
+    Friend WithEvents TextBox5 As TextBox
+    Friend WithEvents TabBrandschutz As TabPage
+    Friend WithEvents TableLayoutPanel6 As TableLayoutPanel
+    Friend WithEvents TextBox6 As TextBox
+    Friend WithEvents cmdBrandschutz As Button
+    Friend WithEvents TabPerson As TabPage
+    Friend WithEvents TableLayoutPanel7 As TableLayoutPanel
+    Friend WithEvents TextBox7 As TextBox
+    Friend WithEvents Button3 As Button
+    Friend WithEvents cmdImportMagStRaltelix As Button
+    Friend WithEvents TextBox8 As TextBox
+    Friend WithEvents TextBox9 As TextBox
+    Friend WithEvents TextBox10 As TextBox
+    Friend WithEvents cmdDokUnterschriften As System.Windows.Forms.Button
+    Friend WithEvents TextBox11 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdKunstgueterImport As System.Windows.Forms.Button
+    Friend WithEvents TextBox12 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdDokGroesse As System.Windows.Forms.Button
+    Friend WithEvents TabMiete As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel8 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TextBox13 As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMieter As Button
+    Friend WithEvents TextBox14 As TextBox
+    Friend WithEvents cmdLiegSolvalix As Button
+    Friend WithEvents TextBox15 As TextBox
+    Friend WithEvents cmdImportLiegRenreDex As Button
+    Friend WithEvents TabAnlagen As TabPage
+    Friend WithEvents TableLayoutPanel9 As TableLayoutPanel
+    Friend WithEvents TextBox16 As TextBox
+    Friend WithEvents cmdImportAnlagen As Button
+    Friend WithEvents TabAllgemein As TabPage
+    Friend WithEvents TableLayoutPanel10 As TableLayoutPanel
+    Friend WithEvents cmdUpdateSOLVALIXLiegid As Button
+    Friend WithEvents TextBox17 As TextBox
+    Friend WithEvents cmdKostenanzeige As Button
+    Friend WithEvents TextBox18 As TextBox
+    Friend WithEvents TabProzessdokumente As TabPage
+    Friend WithEvents TableLayoutPanel11 As TableLayoutPanel
+    Friend WithEvents cmdProcessDokumenteZuw As Button
+    Friend WithEvents TextBox19 As TextBox
+    Friend WithEvents TabBuecher As TabPage
+    Friend WithEvents TableLayoutPanel12 As TableLayoutPanel
+    Friend WithEvents cmdBucherImport As Button
+    Friend WithEvents TextBox20 As TextBox
+    Friend WithEvents TextBox21 As TextBox
+    Friend WithEvents cmdPersSparkasse As Button
+    Friend WithEvents cmdEnergieRaltelix As Button
+    Friend WithEvents TextBox22 As TextBox
+    Friend WithEvents cmdImportVertraege As Button
+    Friend WithEvents TextBox23 As TextBox
+    Friend WithEvents TextBox24 As TextBox
+    Friend WithEvents cmdFiktiveLiegenschaft As Button
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents cmdPfadLiegenschaft As Button
+    Friend WithEvents TabFirma As TabPage
+    Friend WithEvents TableLayoutPanel13 As TableLayoutPanel
+    Friend WithEvents cmdImportFirmenSparkasse As Button
+    Friend WithEvents TextBox25 As TextBox
+    Friend WithEvents TextBox26 As TextBox
+    Friend WithEvents cmdImportFirmenSparkasseEigentuemer As Button
+    Friend WithEvents cmdFirmeToPerson As Button
+    Friend WithEvents TextBox27 As TextBox
+    Friend WithEvents TextBox28 As TextBox
+    Friend WithEvents cmdFirmenNachziehen As Button
+    Friend WithEvents TabKostenstelle As TabPage
+    Friend WithEvents TableLayoutPanel14 As TableLayoutPanel
+    Friend WithEvents Button5 As Button
+    Friend WithEvents TextBox30 As TextBox
+    Friend WithEvents cmdImportAnsfelden As Button
+    Friend WithEvents Button7 As Button
+    Friend WithEvents TextBox31 As TextBox
+    Friend WithEvents Button8 As Button
+    Friend WithEvents TextBox32 As TextBox
+    Friend WithEvents FlowLayoutPanel2 As FlowLayoutPanel
+    Friend WithEvents cmdImportSteyrLieg As Button
+    Friend WithEvents TabPM As TabPage
+    Friend WithEvents TableLayoutPanel15 As TableLayoutPanel
+    Friend WithEvents Button4 As Button
+    Friend WithEvents TextBox29 As TextBox
+    Friend WithEvents TextBox33 As TextBox
+    Friend WithEvents cmdPMGrundstuecke As Button
+    Friend WithEvents TextBox34 As TextBox
+    Friend WithEvents Button9 As Button
+    Friend WithEvents Button10 As Button
+    Friend WithEvents TabRechnung As TabPage
+    Friend WithEvents TableLayoutPanel16 As TableLayoutPanel
+    Friend WithEvents TextBox35 As TextBox
+    Friend WithEvents cmdRechnungsimport As Button
+    Friend WithEvents TextBox36 As TextBox
+    Friend WithEvents TextBox37 As TextBox
+    Friend WithEvents Button6 As Button
+    Friend WithEvents TabFlaeche As TabPage
+    Friend WithEvents TableLayoutPanel17 As TableLayoutPanel
+    Friend WithEvents TextBox39 As TextBox
+    Friend WithEvents cmdSparkasseUdateFlaeche As Button
+    Friend WithEvents TextBox40 As TextBox
+    Friend WithEvents Button12 As Button
+    Friend WithEvents Button11 As Button
+    Friend WithEvents TabObjekt As TabPage
+    Friend WithEvents TableLayoutPanel18 As TableLayoutPanel
+    Friend WithEvents cmdObjektverantwortliche As Button
+    Friend WithEvents TextBox38 As TextBox
+    Friend WithEvents TabDox As TabPage
+    Friend WithEvents TableLayoutPanel19 As TableLayoutPanel
+    Friend WithEvents cmdImportDoxElemente As Button
+    Friend WithEvents TextBox41 As TextBox
+    Friend WithEvents TextBox42 As TextBox
+    Friend WithEvents cmdImportMieterMagSalzburg As Button
+    Friend WithEvents TextBox43 As TextBox
+    Friend WithEvents cmdBrunnenImport As Button
+    Friend WithEvents TextBox44 As TextBox
+    Friend WithEvents TextBox45 As TextBox
+    Friend WithEvents cmdImportBrunnenObjekt As Button
+    Friend WithEvents cmdPersImportOBSARIA As Button
+    Friend WithEvents TextBox46 As TextBox
+    Friend WithEvents TabInventar As TabPage
+    Friend WithEvents TableLayoutPanel20 As TableLayoutPanel
+    Friend WithEvents Button13 As Button
+    Friend WithEvents TextBox47 As TextBox
+    Friend WithEvents TextBox48 As TextBox
+    Friend WithEvents Button14 As Button
+    Friend WithEvents TextBox49 As TextBox
+    Friend WithEvents Button15 As Button
+    Friend WithEvents cmdGrundstueckimoprtVELDATEC As Button
+    Friend WithEvents FlowLayoutPanel3 As FlowLayoutPanel
+    Friend WithEvents Button16 As Button
+    Friend WithEvents Button17 As Button
+    Friend WithEvents tabAuftrag As TabPage
+    Friend WithEvents TableLayoutPanel21 As TableLayoutPanel
+    Friend WithEvents cmdAtvImport As Button
+    Friend WithEvents TextBox50 As TextBox
+    Friend WithEvents TextBox51 As TextBox
+    Friend WithEvents Button18 As Button
+    Friend WithEvents TextBox52 As TextBox
+    Friend WithEvents Button19 As Button
+    Friend WithEvents TextBox53 As TextBox
+    Friend WithEvents cmdUpdateBezrik As Button
+    Friend WithEvents Button20 As Button
+    Friend WithEvents TextBox54 As TextBox
+    Friend WithEvents Button21 As Button
+    Friend WithEvents TextBox55 As TextBox
+    Friend WithEvents Button22 As Button
+    Friend WithEvents Button23 As Button
+    Friend WithEvents TextBox56 As TextBox
+    Friend WithEvents TextBox57 As TextBox
+    Friend WithEvents Button24 As Button
+    Friend WithEvents TextBox58 As TextBox
+    Friend WithEvents Button25 As Button
+    Friend WithEvents TabBeleg As TabPage
+    Friend WithEvents TableLayoutPanel22 As TableLayoutPanel
+    Friend WithEvents Button26 As Button
+    Friend WithEvents TextBox59 As TextBox
+    Friend WithEvents Button27 As Button
+    Friend WithEvents TextBox60 As TextBox
+    Friend WithEvents Button28 As Button
+    Friend WithEvents TextBox61 As TextBox
+    Friend WithEvents Button29 As Button
+    Friend WithEvents Button30 As Button
+    Friend WithEvents TextBox62 As TextBox
+    Friend WithEvents TabUmwelt As TabPage
+    Friend WithEvents TableLayoutPanel23 As TableLayoutPanel
+    Friend WithEvents Button31 As Button
+    Friend WithEvents TextBox63 As TextBox
+    Friend WithEvents TabProzessdokumente2 As TabPage
+    Friend WithEvents TableLayoutPanel24 As TableLayoutPanel
+    Friend WithEvents Button32 As Button
+    Friend WithEvents TextBox64 As TextBox
+    Friend WithEvents tabAllg2 As TabPage
+    Friend WithEvents TableLayoutPanel25 As TableLayoutPanel
+    Friend WithEvents TextBox65 As TextBox
+    Friend WithEvents Button33 As Button
+    Friend WithEvents TextBox66 As System.Windows.Forms.TextBox
+    Friend WithEvents Button34 As System.Windows.Forms.Button
+    Friend WithEvents TextBox67 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox68 As System.Windows.Forms.TextBox
+    Friend WithEvents Button35 As System.Windows.Forms.Button
+    Friend WithEvents tbDraralioImport As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tbImportPfadDRARALIO As System.Windows.Forms.TextBox
+    Friend WithEvents Button36 As System.Windows.Forms.Button
+    Friend WithEvents FlowLayoutPanel4 As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents Button37 As System.Windows.Forms.Button
+    Friend WithEvents Button38 As System.Windows.Forms.Button
+    Friend WithEvents TextBox69 As System.Windows.Forms.TextBox
+    Friend WithEvents Button39 As System.Windows.Forms.Button
+    Friend WithEvents TextBox70 As System.Windows.Forms.TextBox
+    Friend WithEvents Button40 As System.Windows.Forms.Button
+    Friend WithEvents TextBox72 As System.Windows.Forms.TextBox
+    Friend WithEvents Button41 As System.Windows.Forms.Button
+    Friend WithEvents TextBox71 As System.Windows.Forms.TextBox
+    Friend WithEvents TabProzessdokumente3 As TabPage
+    Friend WithEvents TableLayoutPanel26 As TableLayoutPanel
+    Friend WithEvents Button42 As Button
+    Friend WithEvents Button43 As Button
+    Friend WithEvents tbimportBuchDraralio As TextBox
+    Friend WithEvents Button44 As Button
+    Friend WithEvents TextBox73 As TextBox
+    Friend WithEvents TextBox74 As TextBox
+    Friend WithEvents Button45 As Button
+    Friend WithEvents Button46 As Button
+    Friend WithEvents btBezugsgroesseDatumBis As Button
+    Friend WithEvents TextBox75 As TextBox
+    Friend WithEvents Kunstguetermanagement As TabPage
+    Friend WithEvents TableLayoutPanel27 As TableLayoutPanel
+    Friend WithEvents ImportKunstRB As Button
+    Friend WithEvents TextBox76 As TextBox
+    Friend WithEvents ProgressBar1 As ProgressBar
+    Friend WithEvents cmdImportLiegSparkasseOOE As Button
+    Friend WithEvents cmdJALLERIXDokumente As Button
 End Class

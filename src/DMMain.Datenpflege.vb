@@ -6,8 +6,6 @@ Imports System.Windows.Forms
 Partial Public Class DMMain
     Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
-    Friend WithEvents tbimportBuchLrooe As System.Windows.Forms.TextBox
-
     Private Sub Button43_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button43.Click
 
         If MsgBox("Wollen Sie die Büchermanagementdaten importieren, LROOE", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
@@ -17,14 +15,14 @@ Partial Public Class DMMain
     End Sub
 
 
-    Private Sub Button43_Click22(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button43.Click
+    Private Sub Button43_ObjektverantwortlicheHinzufuegen(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button43.Click
         If MsgBox("Wollen Sie die Objekverantwortlichen hinzufügen", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
             ' The categories of the object with RKVID 'P00005-001' serve as the template that
             ' is copied to every object.
             Dim tblSource As DataTable = m_ds.RunQuery("SELECT Kategorie, Beschreibung FROM T_OBJEKT_VERANTWORTLICHE WHERE RKVID='P00005-001'")
 
-            Dim tblObjekte As DataTable = (m_ds.RunQuery("SELECT LIEGID, OBJID FROM T_OBJEKT"))
+            Dim tblObjekte As DataTable = m_ds.RunQuery("SELECT LIEGID, OBJID FROM T_OBJEKT")
             ' This table is read once before the loops, so it does not see rows inserted
             ' during this run. A category listed twice in the template would therefore be
             ' inserted twice per object.

@@ -4,9 +4,6 @@ Imports TORTERIO.PlugInLib
 Partial Public Class DMMain
     Inherits TORTERIO.PlugInLib.AbstractPlugInUC
 
-    Friend WithEvents tbLrooeImport As System.Windows.Forms.TextBox
-    Friend WithEvents tbImportPfadLROOE As System.Windows.Forms.TextBox
-
     ''' <summary>
     ''' Makes sure the person staging table exists, creating it with a fixed column layout when it
     ''' is missing. An existing table is left as it is, even if its columns differ.
@@ -154,7 +151,7 @@ Partial Public Class DMMain
     ''' per property of that type, and one per object of that property. INTEND holds the level (0,
     ''' 1, 2), and each level uses its own fixed TYPE_UID and REF_TEMPLATE_UID pair.
     ''' </summary>
-    Private Sub DOX_Import(sender As Object, e As EventArgs) Handles cmdImportDoxElemente.Click
+    Private Sub cmdImportDoxElemente_Click(sender As Object, e As EventArgs) Handles cmdImportDoxElemente.Click
         ' The loop stops at the first failing statement. Rows written by earlier statements are
         ' not removed here, so a partial index can remain after an error.
         Try
@@ -168,11 +165,9 @@ Partial Public Class DMMain
             ' below it. It only advances after the whole subtree of a type is written.
             Dim iIndex As Integer = 1
             For Each row As DataRow In rows.Rows
-                Dim strSQLINsert As String
-                strSQLINsert = ""
                 ' Nothing here checks for existing index rows, and UID comes from NEWID(), so
                 ' every run adds a complete new set of rows.
-                strSQLINsert = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID)" & vbNewLine
+                Dim strSQLINsert As String = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID)" & vbNewLine
                 ' The HID prefix is the counter padded to three digits. For example, 7 becomes
                 ' "007" and 42 becomes "042". Right keeps only the last three characters, so the
                 ' prefix is unique for at most 999 types.
@@ -187,9 +182,7 @@ Partial Public Class DMMain
                     ' The id is stored already escaped because it is used verbatim in the insert
                     ' below and in the object query.
                     Dim strLiegId As String = rowObj.Item("liegid").ToString().Replace("'", "''")
-                    Dim strSQLObjINsert As String
-                    strSQLObjINsert = ""
-                    strSQLObjINsert = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID,rkv_id)" & vbNewLine
+                    Dim strSQLObjINsert As String = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID,rkv_id)" & vbNewLine
                     ' The property row's HID extends the type prefix. For example, type 7 and
                     ' liegid 120 give "007-120". rkv_id links the row back to the property through
                     ' its liegid.
@@ -201,9 +194,7 @@ Partial Public Class DMMain
                     Dim strSQLielement = "select * from t_objekt where liegid='" & strLiegId & "'"
                     Dim rowsel As DataTable = m_ds.RunQuery(strSQLielement)
                     For Each rowelement As DataRow In rowsel.Rows
-                        Dim strSQLINsert2 As String
-                        strSQLINsert2 = ""
-                        strSQLINsert2 = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID,rkv_id)" & vbNewLine
+                        Dim strSQLINsert2 As String = "insert into ISH_DOX.PIDX (UID,HID,HID_TYPEID,STATE,CHILDS,INTEND,NAME,AMOUNT,CHUID,CHDAT,CRUID,CRDAT,TYPE_UID,REF_TEMPLATE_UID,rkv_id)" & vbNewLine
                         ' The object row's HID extends the property HID, for example "007-120-5".
                         ' Its rkv_id is "liegid-objid" without the type prefix, for example
                         ' "120-5".
@@ -227,7 +218,7 @@ Partial Public Class DMMain
     End Sub
 
 
-    Private Sub cmdImportMieterSelviVo_Click(sender As Object, e As EventArgs) Handles cmdImportMieterMagSalzburg.Click
+    Private Sub cmdImportMieterMagSalzburg_Click(sender As Object, e As EventArgs) Handles cmdImportMieterMagSalzburg.Click
         If MsgBox("Wollen Sie die Mieter importieren", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Mietflaechenmanagement.MieterImportMagMeldatia(m_ds)
         End If
@@ -391,13 +382,13 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdFSWDokumente_Click(sender As Object, e As EventArgs) Handles cmdJALLERIXDokumente.Click
+    Private Sub cmdJALLERIXDokumente_Click(sender As Object, e As EventArgs) Handles cmdJALLERIXDokumente.Click
         If MsgBox("Wollen Sie das Update FSW  starten", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Allgemein.UpdateJALLERIXDokumente(m_ds)
         End If
     End Sub
 
-    Private Sub cmdButton33_Click(sender As Object, e As EventArgs) Handles Button33.Click
+    Private Sub Button33_Click(sender As Object, e As EventArgs) Handles Button33.Click
         If MsgBox("Wollen Sie die Anlagen importieren RALNOFEN", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             DOX_Allgemein.InsertRALNOFENAnalgen(m_ds)
         End If
@@ -412,35 +403,27 @@ Partial Public Class DMMain
     Private Sub Button35_Click(sender As Object, e As EventArgs) Handles Button35.Click
         ' MsgBoxStyle flags are combined with Or, so the dialog shows both the information icon
         ' and the Yes/No buttons.
-        Dim result As MsgBoxResult = MsgBox("Wollen Sie die Daten einfügen/updaten", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Wollen Sie die Daten einfügen/updaten", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Both text box values are passed exactly as typed. Nothing here checks whether they
             ' are empty.
             Prozessdokumente.DRARALIO_ImportDokumente(m_ds, tbDraralioImport.Text, tbImportPfadDRARALIO.Text)
         End If
     End Sub
     Private Sub Button36_Click(sender As Object, e As EventArgs) Handles Button36.Click
-        Dim result As MsgBoxResult = MsgBox("Wollen Sie die Daten(Dokumente Kontrollieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Wollen Sie die Daten(Dokumente Kontrollieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Reads the same two text boxes as the import above, so the check runs against the
             ' same inputs.
             Prozessdokumente.DRARALIO_ImportDokumenteUeberpruefung(m_ds, tbDraralioImport.Text, tbImportPfadDRARALIO.Text)
         End If
     End Sub
     Private Sub Button37_Click(sender As Object, e As EventArgs) Handles Button37.Click
-        Dim result As MsgBoxResult = MsgBox("Wollen Sie die Schlagwörter aktualisieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Wollen Sie die Schlagwörter aktualisieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Prozessdokumente.DRARALIO_Schlagwoerter(m_ds)
         End If
     End Sub
 
     Private Sub Button38_Click(sender As Object, e As EventArgs) Handles Button38.Click
-        Dim result As MsgBoxResult = MsgBox("Wollen Sie die Dokumente importieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Wollen Sie die Dokumente importieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' This is the only routine here that also receives the plugin manager.
             Dokumentenmanagement.DokumenteGewerkid216PVA(m_ds, m_PluginManager)
         End If
@@ -460,9 +443,7 @@ Partial Public Class DMMain
     End Sub
 
     Private Sub Button41_Click(sender As Object, e As EventArgs) Handles Button41.Click
-        Dim result As MsgBoxResult = MsgBox("Wollen Sie die Vertragsdaten importieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo)
-
-        If result = MsgBoxResult.Yes Then
+        If MsgBox("Wollen Sie die Vertragsdaten importieren?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Prozessdokumente.VELDALIX_ImportDokumente(m_ds)
         End If
     End Sub

@@ -27,7 +27,7 @@ Partial Public Class DMMain
         m_ds = TORTERIO.XMLStructure.XMLProject.ActiveProject.GetDataSource(My.Settings.DataSource)
     End Sub
 
-    Private Sub FLMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub DMMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' m_PluginManager is set only on Load, so handlers that pass it on depend on the
         ' control having been loaded first.
         m_PluginManager = Me.PlugInManager
@@ -73,8 +73,8 @@ Partial Public Class DMMain
         Try
 
 
-            Dim SQLString As String = My.Settings.I96XVerbindungstest
-            Dim mysqlConnection As New SqlClient.SqlConnection(SQLString)
+            Dim connectionString As String = My.Settings.I96XVerbindungstest
+            Dim mysqlConnection As New SqlClient.SqlConnection(connectionString)
 
             Dim SQL As String = "select * from Outstations"
 
@@ -154,7 +154,7 @@ Partial Public Class DMMain
         End Try
     End Sub
 
-    Private Sub cmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMieter.Click
+    Private Sub cmdMieter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMieter.Click
         If MsgBox("Wollen Sie die Daten wirklich abgleichen (Mieter,Areal)", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             Mietflaechenmanagement.MieterZuw(m_ds)
         End If
@@ -287,7 +287,7 @@ Partial Public Class DMMain
         End Try
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportFirmenSparkasseEigentuemer.Click
+    Private Sub cmdImportFirmenSparkasseEigentuemer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportFirmenSparkasseEigentuemer.Click
         Try
             If MsgBox("Firmenverwaltung Import Sparkasse OÖ starten/Eigentuemer?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
                 Firmenverwaltung.FirmenimportEigentuemerSparkasse(m_ds)
@@ -328,7 +328,7 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdImportQuabeno_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportAnsfelden.Click
+    Private Sub cmdImportAnsfelden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportAnsfelden.Click
         Allgemein.ImmportGemDatDatenQuabeno(m_ds)
     End Sub
 
@@ -339,7 +339,7 @@ Partial Public Class DMMain
         End If
     End Sub
 
-    Private Sub cmdImportTelrelorLieg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportSteyrLieg.Click
+    Private Sub cmdImportSteyrLieg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImportSteyrLieg.Click
 
         Liegenschaftsmanagement.ImportLiegenschaftenTelrelorTeil3Grundstuecke(m_ds)
     End Sub
@@ -364,7 +364,7 @@ Partial Public Class DMMain
     ''' Loads the personnel file into DI.CSV_PersonenImport, replacing whatever that table held
     ''' before.
     ''' </summary>
-    Private Sub Button4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         BeginnFileToTable(m_ds)
     End Sub
 
@@ -390,7 +390,7 @@ Partial Public Class DMMain
                         ' Split breaks on every semicolon with no quote handling, so a
                         ' semicolon inside a value shifts all following fields one position to
                         ' the right.
-                        Dim tAufteilung = tZeile.ToString.Split(";"c)
+                        Dim tAufteilung = tZeile.Split(";"c)
                         If i = 1 Then
                             Dim tIndex = 1
                             For Each tElement In tAufteilung
@@ -490,7 +490,7 @@ Partial Public Class DMMain
                         MsgBox("Bitte kontrollieren Sie das Importfile.", MsgBoxStyle.Information)
                         Return Nothing
                     End If
-                    Dim tAufteilung As String() = tZeile.ToString.Split(";"c)
+                    Dim tAufteilung As String() = tZeile.Split(";"c)
                     For Each tHeaderbez In tAufteilung
                         tHeader.Add(tHeaderbez.ToLower, tIndex)
                         tIndex = tIndex + 1
@@ -508,7 +508,7 @@ Partial Public Class DMMain
                 If tID > 1 Then
                     With myDataTable
                         Dim tDataRow = .NewRow
-                        Dim tAufteilung As String() = tZeile.ToString.Split(";"c)
+                        Dim tAufteilung As String() = tZeile.Split(";"c)
                         ' PNR has its spaces removed and is left-padded with zeros to 7
                         ' characters. For example, "12 34" becomes "1234", then
                         ' "00000000001234" is cut to its last 7 characters, giving "0001234".
@@ -551,7 +551,7 @@ Partial Public Class DMMain
 
 
             Dim tIndex As Integer = 0
-            Dim tAufteilung As String() = tZeile.ToString.Split(";"c)
+            Dim tAufteilung As String() = tZeile.Split(";"c)
             For Each tHeaderbez In tAufteilung
                 If tHeaderbez.ToLower = "pnr" OrElse tHeaderbez.ToLower = "vnam" OrElse tHeaderbez.ToLower = "dstnrzk" OrElse tHeaderbez.ToLower = "fnam" Then
                     tIndex = tIndex + 1
