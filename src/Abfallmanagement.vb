@@ -23,16 +23,16 @@ Public Class Abfallmanagement
                     iue.AddDataParameter("beauftragter", row("beauftragter"))
                     iue.AddDataParameter("NameEinzelEingabe", "Summeneingabe")
                     iue.AddDataParameter("Unterscheidung", "Summe")
-                    Dim abfragammalti As String = "select * from t_abm_zuw where rkv_id='" & row("rkv_id").ToString().Replace("'", "''") & "' and jahr='" & row2("jahr").ToString().Replace("'", "''") & "'"
-                    Dim tabamalti As DataTable = ds.RunQuery(abfragammalti)
+                    Dim abfragezuw As String = "select * from t_abm_zuw where rkv_id='" & row("rkv_id").ToString().Replace("'", "''") & "' and jahr='" & row2("jahr").ToString().Replace("'", "''") & "'"
+                    Dim tabzuw As DataTable = ds.RunQuery(abfragezuw)
                     ' Only the first row of the rkv_id/year match is used. The year came from this
                     ' same table, so a row exists for it.
-                    iue.AddDataParameter("Abgeschlossen", tabamalti.Rows(0)("abgeschlossen"))
-                    iue.AddDataParameter("zurkvid", tabamalti.Rows(0)("zurkvid"))
+                    iue.AddDataParameter("Abgeschlossen", tabzuw.Rows(0)("abgeschlossen"))
+                    iue.AddDataParameter("zurkvid", tabzuw.Rows(0)("zurkvid"))
 
                     iue.PerformInsert()
                     ' Written after PerformInsert, so the log lists only inserts that ran.
-                    log = log & "RKV_ID " & row("rkv_id").ToString & " Jahr: " & row2("jahr") & " Beauftragter: " & row("beauftragter") & " Abgeschlossen: " & tabamalti.Rows(0)("abgeschlossen").ToString & " ZURKVID: " & tabamalti.Rows(0)("zurkvid").ToString & vbCrLf
+                    log = log & "RKV_ID " & row("rkv_id").ToString & " Jahr: " & row2("jahr") & " Beauftragter: " & row("beauftragter") & " Abgeschlossen: " & tabzuw.Rows(0)("abgeschlossen").ToString & " ZURKVID: " & tabzuw.Rows(0)("zurkvid").ToString & vbCrLf
                 Next
             Next
             Dim logdlg As New FInfoLog

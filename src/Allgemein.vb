@@ -127,7 +127,7 @@ Public Class Allgemein
     Public Shared Sub InsertGrundstueckeMagMeldatia(ds As TORTERIODataSource)
         Dim xlObject As Object
         Try
-            Dim blattzahl As Integer = 10
+            Dim zeilenzahl As Integer = 10
             Dim Pfad As String = "C:\Temp\LIEG_Liegenschaftsliste-Import-RW.xlsx"
             Dim log As String = ""
             xlObject = CreateObject("Excel.Application")
@@ -141,17 +141,16 @@ Public Class Allgemein
             ' scalar, and the assignment to Array then fails.
             Dim wa As Array = sheet.UsedRange.Value
             Dim Spalte As Integer
-            ' Despite the name, this is the number of rows in the used range: rows 1 to 250 give
-            ' 250.
-            blattzahl = UBound(wa, 1) - LBound(wa, 1) + 1
+            ' The number of rows in the used range: rows 1 to 250 give 250.
+            zeilenzahl = UBound(wa, 1) - LBound(wa, 1) + 1
             Spalte = UBound(wa, 2) - LBound(wa, 2) + 1
             log += "Beginn Import" + vbCrLf
-            log += "Importierte Zeilen: " + blattzahl.ToString + vbCrLf
-            Dim progress As New FProgressform(0, blattzahl)
+            log += "Importierte Zeilen: " + zeilenzahl.ToString + vbCrLf
+            Dim progress As New FProgressform(0, zeilenzahl)
             progress.Show()
             Dim tLiegID As String = ""
             ' Rows 1 and 2 are headers.
-            For i As Integer = 3 To blattzahl
+            For i As Integer = 3 To zeilenzahl
                 ' Rows with a value in column A are Liegenschaft rows. Rows with column A empty
                 ' (Nothing) are plot rows and belong to the last Liegenschaft row above them
                 ' through tLiegID. A plot row before the first Liegenschaft row gets an empty
@@ -265,20 +264,15 @@ Public Class Allgemein
     ''' error is passed on to the caller, which shows it and skips what depends on the plot.
     ''' </summary>
     Public Shared Function SaveGRST(ds As TORTERIODataSource, KGNummer As String, GSTNR As String, EZ As String, ADR As String, Anmerkung As String, gbnr As String) As Boolean
-        Try
-            InsertGST(ds, KGNummer, GSTNR, EZ, ADR, Anmerkung)
-            Return InsertEZ(ds, gbnr, EZ, "")
-        Catch ex As Exception
-            Throw
-        End Try
-
+        InsertGST(ds, KGNummer, GSTNR, EZ, ADR, Anmerkung)
+        Return InsertEZ(ds, gbnr, EZ, "")
     End Function
     Public Shared Function UpdateBezirke(ds As TORTERIODataSource)
 
         Dim xlObject As Object
         Try
 
-            Dim blattzahl As Integer = 10
+            Dim zeilenzahl As Integer = 10
             Dim Pfad As String = "C:\TEMP\Liste_Gemeinde-Bezirk_2017.xls"
             Dim log As String = ""
             xlObject = CreateObject("Excel.Application")
@@ -289,14 +283,14 @@ Public Class Allgemein
             Dim ws As Object = sheet.Range("A1")
             Dim wa As Array = sheet.UsedRange.Value
             Dim Spalte As Integer
-            blattzahl = UBound(wa, 1) - LBound(wa, 1) + 1
+            zeilenzahl = UBound(wa, 1) - LBound(wa, 1) + 1
             Spalte = UBound(wa, 2) - LBound(wa, 2) + 1
             log += "Beginn Import" + vbCrLf
-            log += "Update Zeilen: " + blattzahl.ToString + vbCrLf
-            Dim progress As New FProgressform(0, blattzahl)
+            log += "Update Zeilen: " + zeilenzahl.ToString + vbCrLf
+            Dim progress As New FProgressform(0, zeilenzahl)
             progress.Show()
             ' Row 1 is the header.
-            For i As Integer = 2 To blattzahl
+            For i As Integer = 2 To zeilenzahl
                 ' Rows are applied in sheet order. If a row's new code equals a later row's old
                 ' code, the later row also moves the records that were just renumbered by the
                 ' earlier one.
@@ -342,8 +336,7 @@ Public Class Allgemein
     Public Shared Sub UpdateJALLERIXDokumente(ds As TORTERIODataSource)
         Try
             Dim ausgabe As String = ""
-            Dim FilePath As String = ""
-            FilePath = "C:\tmp\JALLERIX\siemensstrasse dokumnte.xlsx"
+            Dim FilePath As String = "C:\tmp\JALLERIX\siemensstrasse dokumnte.xlsx"
             Using package = New ExcelPackage(New FileInfo(FilePath))
                 Dim Sheet = package.Workbook.Worksheets(1)
                 For i As Integer = 2 To Sheet.Dimension.End.Row
@@ -408,23 +401,18 @@ Public Class Allgemein
     End Function
     ' Einfügen der Einlageziffer
     Public Shared Function InsertEZ(ds As TORTERIODataSource, gbnr As String, ByVal eznr As String, ByVal bezeichnung As String) As Boolean
-        Try
-            Dim sqlstr As String = "Select * from ldb_tblez where gbnr='" & SqlText(gbnr) & "' and eznr='" & SqlText(eznr) & "' "
-            Dim dtCount As DataTable = ds.RunQuery(sqlstr)
-            If dtCount.Rows.Count = 0 Then
-                Dim upMan As New InsertUpateManager(ds, "LDB_TBLEZ")
-                upMan.AddDataParameter("GBNR", gbnr)
-                upMan.AddDataParameter("EZNR", eznr)
-                upMan.AddDataParameter("EZBEZ", bezeichnung)
-                upMan.PerformInsert()
-                Return True
-            Else
-                Return False
-            End If
-        Catch ex As Exception
-            Throw
-        End Try
-
+        Dim sqlstr As String = "Select * from ldb_tblez where gbnr='" & SqlText(gbnr) & "' and eznr='" & SqlText(eznr) & "' "
+        Dim dtCount As DataTable = ds.RunQuery(sqlstr)
+        If dtCount.Rows.Count = 0 Then
+            Dim upMan As New InsertUpateManager(ds, "LDB_TBLEZ")
+            upMan.AddDataParameter("GBNR", gbnr)
+            upMan.AddDataParameter("EZNR", eznr)
+            upMan.AddDataParameter("EZBEZ", bezeichnung)
+            upMan.PerformInsert()
+            Return True
+        Else
+            Return False
+        End If
     End Function
     ' Einfügen von Grundstücksabschnitten
     Public Shared Sub InsertGSTBenAbschn(ds As TORTERIODataSource, kgnr As String, gstnr As String, eznr As String, abschnNr As String, nunr As String, benArt As String, flaeche As Integer, g As String, vermessung As String, GBNR As String)
@@ -482,7 +470,7 @@ Public Class Allgemein
         Dim log As String = ""
         Try
             Dim xlObject As Object
-            Dim blattzahl As Integer = 10
+            Dim zeilenzahl As Integer = 10
             Dim Pfad As String = "D:\Firma\SOLBEFEN\ImportGrundstuecke.xlsx"
 
             xlObject = CreateObject("Excel.Application")
@@ -493,17 +481,17 @@ Public Class Allgemein
             Dim ws As Object = sheet.Range("A1")
             Dim wa As Array = sheet.UsedRange.Value
             Dim Spalte As Integer
-            blattzahl = UBound(wa, 1) - LBound(wa, 1) + 1
+            zeilenzahl = UBound(wa, 1) - LBound(wa, 1) + 1
             Spalte = UBound(wa, 2) - LBound(wa, 2) + 1
             ' The array is a .NET copy of the cell values, so it stays usable after Excel quits.
             xlObject.Quit()
 
             log += "Beginn Import" + vbCrLf
-            log += "Importierte Zeilen: " + blattzahl.ToString + vbCrLf
-            Dim progress As New FProgressform(0, blattzahl)
+            log += "Importierte Zeilen: " + zeilenzahl.ToString + vbCrLf
+            Dim progress As New FProgressform(0, zeilenzahl)
             progress.Show()
 
-            For i As Integer = 3 To blattzahl
+            For i As Integer = 3 To zeilenzahl
                 Dim KGNR As String = "3" & wa(i, 4)
                 Dim KGNAME As String = wa(i, 14)
 
@@ -540,7 +528,7 @@ Public Class Allgemein
         Dim log As String = ""
         Dim xlObject As Object = Nothing
         Try
-            Dim blattzahl As Integer = 10
+            Dim zeilenzahl As Integer = 10
             Dim Pfad As String = "C:\Temp\fehlende Liegenschaftsdaten.xlsx"
 
             xlObject = CreateObject("Excel.Application")
@@ -551,16 +539,16 @@ Public Class Allgemein
             Dim ws As Object = sheet.Range("A1")
             Dim wa As Array = sheet.UsedRange.Value
             Dim Spalte As Integer
-            blattzahl = UBound(wa, 1) - LBound(wa, 1) + 1
+            zeilenzahl = UBound(wa, 1) - LBound(wa, 1) + 1
             Spalte = UBound(wa, 2) - LBound(wa, 2) + 1
             xlObject.Quit()
 
             log += "Beginn Import" + vbCrLf
-            log += "Importierte Zeilen: " + blattzahl.ToString + vbCrLf
-            Dim progress As New FProgressform(0, blattzahl)
+            log += "Importierte Zeilen: " + zeilenzahl.ToString + vbCrLf
+            Dim progress As New FProgressform(0, zeilenzahl)
             progress.Show()
             Dim liegID As String = ""
-            For i As Integer = 3 To blattzahl
+            For i As Integer = 3 To zeilenzahl
                 ' The Liegenschaft ID is "3" followed by column D, e.g. "1234" gives "31234".
                 liegID = "3" & wa(i, 4)
 
@@ -924,10 +912,10 @@ Public Class Allgemein
                             Exit For
                         End If
                         Dim upMan As New InsertUpateManager(ds, "DI_GEMDAT.TableColNames")
-                        upMan.AddDataParameter("Tablename", val.ToString.Substring(header(0).Length + 1, header(1).Length).TrimEnd(" "))
-                        upMan.AddDataParameter("Columnname", val.ToString.Substring(header(0).Length + header(1).Length + 2, header(2).Length).TrimEnd(" "))
+                        upMan.AddDataParameter("Tablename", val.Substring(header(0).Length + 1, header(1).Length).TrimEnd(" "))
+                        upMan.AddDataParameter("Columnname", val.Substring(header(0).Length + header(1).Length + 2, header(2).Length).TrimEnd(" "))
                         Dim startDT As Integer = header(0).Length + header(1).Length + header(2).Length + 3
-                        upMan.AddDataParameter("DataType", val.ToString.Substring(startDT, val.Length - startDT).TrimEnd(" "))
+                        upMan.AddDataParameter("DataType", val.Substring(startDT, val.Length - startDT).TrimEnd(" "))
                         upMan.PerformInsert()
                 End Select
 
@@ -1051,7 +1039,7 @@ Public Class Allgemein
                                                 Dim i4 As Integer = 1
                                                 For Each spalte As String In table.SpalteLaenge.Keys
                                                     If val <> String.Empty Then
-                                                        sqlspalten += spalte.ToString.TrimStart(" ").TrimEnd(" ") & ","
+                                                        sqlspalten += spalte.TrimStart(" ").TrimEnd(" ") & ","
                                                         ' Fields are fixed-width. The first starts at
                                                         ' character 6, and each field is followed by one
                                                         ' separator character. With widths 4 and 10, the
@@ -1060,7 +1048,7 @@ Public Class Allgemein
                                                         ' rather than being doubled. A line shorter than the
                                                         ' expected layout makes Substring throw, which
                                                         ' aborts the whole import.
-                                                        sqlvalues += "'" & val.ToString.Substring(spaltenBegin, table.SpalteLaenge(spalte)).ToString.Replace("'", "_").TrimStart(" ").TrimEnd(" ") & "',"
+                                                        sqlvalues += "'" & val.Substring(spaltenBegin, table.SpalteLaenge(spalte)).Replace("'", "_").TrimStart(" ").TrimEnd(" ") & "',"
                                                         spaltenBegin = spaltenBegin + table.SpalteLaenge(spalte) + 1
                                                         ' A record can span two or three physical lines.
                                                         ' After the first line's column count the next line

@@ -12,7 +12,7 @@ Public Class Flaechenmanagement
             Dim strLiegenschaftsID As String = "000002"
             ' Every new entry gets version 10. The value 6 is passed to GetBelegID as the norm ID.
             Dim tVersID As Integer = 10
-            Dim tGewerkID As Integer = 6
+            Dim tNormID As Integer = 6
             strTextZulaenglicheRaeume &= "LIEGID=" & strLiegenschaftsID & vbCrLf
             strTextZulaenglicheRaeume &= "VersionsID=" & tVersID & vbCrLf
             Dim tQUery = ""
@@ -29,31 +29,31 @@ Public Class Flaechenmanagement
             For Each tRow As DataRow In TDTRKVID.Rows
                 Dim tBelegID As Integer = 0
                 If tRow("nutzung") = "ABSTR" Then
-                    tBelegID = GetBelegID(ds, "Abstellräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Abstellräume", tNormID)
                 ElseIf tRow("nutzung") = "ARCHIV" Then
-                    tBelegID = GetBelegID(ds, "Archive, Sammlungsräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Archive, Sammlungsräume", tNormID)
                 ElseIf tRow("nutzung") = "BERATUNG" Then
-                    tBelegID = GetBelegID(ds, "Besprechungsräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Besprechungsräume", tNormID)
                 ElseIf tRow("nutzung") = "LEITER" Then
-                    tBelegID = GetBelegID(ds, "Büroräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Büroräume", tNormID)
                 ElseIf tRow("nutzung") = "EDV" Then
-                    tBelegID = GetBelegID(ds, "Bürotechnikräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Bürotechnikräume", tNormID)
                 ElseIf tRow("nutzung") = "FOYER" OrElse tRow("nutzung") = "VORR" OrElse tRow("nutzung") = "WINDF" OrElse tRow("nutzung") = "WINDFANG" Then
-                    tBelegID = GetBelegID(ds, "Flure, Hallen", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Flure, Hallen", tNormID)
                 ElseIf tRow("nutzung") = "LAGER" OrElse tRow("nutzung") = "TRESOR" Then
-                    tBelegID = GetBelegID(ds, "Lagerräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Lagerräume", tNormID)
                 ElseIf tRow("nutzung") = "RAUCHER" OrElse tRow("nutzung") = "RUHERAUM" OrElse tRow("nutzung") = "SOZI" OrElse tRow("nutzung") = "SOZR" OrElse tRow("nutzung") = "TEEKÜ" OrElse tRow("nutzung") = "TEEKÜCHE" Then
-                    tBelegID = GetBelegID(ds, "Pausenräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Pausenräume", tNormID)
                 ElseIf tRow("nutzung") = "HTECH" Then
-                    tBelegID = GetBelegID(ds, "Räume für zentrale Technik", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Räume für zentrale Technik", tNormID)
                 ElseIf tRow("nutzung") = "WC/WR" Then
-                    tBelegID = GetBelegID(ds, "Sanitärräume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Sanitärräume", tNormID)
                 ElseIf tRow("nutzung") = "SCHACHT" Then
-                    tBelegID = GetBelegID(ds, "Schächte für Förderanlagen", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Schächte für Förderanlagen", tNormID)
                 ElseIf tRow("nutzung") = "SONST" Then
-                    tBelegID = GetBelegID(ds, "Sonstige Räume", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Sonstige Räume", tNormID)
                 ElseIf tRow("nutzung") = "WERKST" Then
-                    tBelegID = GetBelegID(ds, "Werkstätten", tGewerkID)
+                    tBelegID = GetBelegID(ds, "Werkstätten", tNormID)
                 End If
                 Dim tuim = New TORTERIO.BLL.InsertUpateManager(ds, "t_fm_belegflaeche")
 
@@ -91,19 +91,19 @@ Public Class Flaechenmanagement
     ''' the query fails, and the error is shown.
     ''' </summary>
     Public Shared Function GetBelegID(ds As TORTERIODataSource, flnutztext As String, NormID As Integer) As Object
-        Dim led As Object = Nothing
+        Dim flnutzID As Object = Nothing
         Try
             Dim Query = "select flnutz_id from t_flnutz where flnutz_text = '" & Replace(flnutztext, "'", "''") & "' and flnorm_id = " & NormID
 
             Dim tDTBelegbID As DataTable = ds.RunQuery(Query)
             If tDTBelegbID.Rows.Count > 0 Then
-                led = tDTBelegbID.Rows(0)("flnutz_id")
+                flnutzID = tDTBelegbID.Rows(0)("flnutz_id")
             End If
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Flaechenmanagement), "Fehler beim Auslesen aus der Flächennutzung  " & vbCrLf & ex.Message, ex)
         End Try
-        Return led
+        Return flnutzID
     End Function
 
 

@@ -101,7 +101,7 @@ Public Class Liegenschaftsmanagement
                     Else
                         'objekt existiert schon
                         Dim wtf As String = Reader("liegenschafts-id")
-                        wtf = "9" & wtf.ToString.Substring(1, 5)
+                        wtf = "9" & wtf.Substring(1, 5)
                     End If
                 End If
             End While
@@ -798,7 +798,7 @@ Public Class Liegenschaftsmanagement
         Try
             Dim ret = ""
             If Kuerzels <> "" Then
-                For Each s As String In Kuerzels.ToString.Split(",")
+                For Each s As String In Kuerzels.Split(",")
                     ret &= GetIPNRFromKuerzel(ds, s) & ";"
                 Next
             End If
@@ -829,7 +829,7 @@ Public Class Liegenschaftsmanagement
         Try
             Dim ret = ""
             If Ident <> "" Then
-                For Each s As String In Ident.ToString.Split(",")
+                For Each s As String In Ident.Split(",")
                     ret &= GetPNRFromIdent(ds, s) & ";"
                 Next
             End If
@@ -858,7 +858,7 @@ Public Class Liegenschaftsmanagement
         Try
             Dim ret = ""
             If Kuerzels <> "" Then
-                For Each s As String In Kuerzels.ToString.Split(",")
+                For Each s As String In Kuerzels.Split(",")
                     ret &= GetIdentFromKuerzel(ds, s) & ","
                 Next
             End If
@@ -897,8 +897,7 @@ Public Class Liegenschaftsmanagement
             For r = 2 To rl
                 ' Computed again for every row, so each insert takes the ID after the one inserted
                 ' for the previous row. A row that is skipped as a duplicate uses up no ID.
-                Dim liegidzv As String = GetNewLiegId(ds)
-                Dim liegid = liegidzv
+                Dim liegid = GetNewLiegId(ds)
                 Dim nummer_kg As String = arr(r, 1)
                 Dim gstnr As String = arr(r, 2)
                 Dim gstfl As String = arr(r, 3)
@@ -1061,8 +1060,7 @@ Public Class Liegenschaftsmanagement
                     uey.AddDataParameter("strasse_1", arr(r, 5))
                     uey.AddDataParameter("hausnr_1", arr(r, 6))
 
-                    Dim anmerking = ""
-                    anmerking = arr(r, 7) & vbNewLine
+                    Dim anmerking As String = arr(r, 7) & vbNewLine
                     ' Each record spans four sheet rows. Column 7 of all four rows is joined into
                     ' anmerkung, and r is advanced here by three. Together with the loop's own
                     ' step, each pass moves four rows. A sheet that ends in the middle of a block

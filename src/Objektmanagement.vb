@@ -80,8 +80,7 @@ Public Class Objektmanagement
                 MsgBox("Anlegen erfolgreich", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
-            ' Chr(13) & Chr(10) is a CR/LF pair, so the exception message starts on its own line.
-            LogHandler.ShowError(GetType(Objektmanagement), " " & Chr(13) & Chr(10) & ex.Message, ex)
+            LogHandler.ShowError(GetType(Objektmanagement), " " & vbCrLf & ex.Message, ex)
         End Try
     End Sub
 
@@ -92,7 +91,7 @@ Public Class Objektmanagement
     Public Shared Sub BrunnenImportMagMeldatiaObjekte(ByVal ds As TORTERIODataSource)
         Dim xls As Object
         Try
-            Dim schule As Object
+            Dim sheet As Object
             Dim row As Integer = 10
             Dim file As String = "C:\Temp\Import\OB-Liste-Brunnen-Import.xls"
             Dim nichtgefunden As String = ""
@@ -100,12 +99,12 @@ Public Class Objektmanagement
             xls.Visible = True
 
             xls.Workbooks.Open(file)
-            Dim xlssheet As Object = xls.Workbooks(1)
-            schule = xls.Worksheets(1)
-            Dim ogx As Object = schule.Range("A1")
+            Dim wb As Object = xls.Workbooks(1)
+            sheet = xls.Worksheets(1)
+            Dim ws As Object = sheet.Range("A1")
             ' UsedRange.Value copies all cell values into a two-dimensional array with 1-based
             ' bounds, so row and col are the row and column counts of the used area.
-            Dim xlsarray As Array = schule.UsedRange.Value
+            Dim xlsarray As Array = sheet.UsedRange.Value
             row = UBound(xlsarray, 1) - LBound(xlsarray, 1) + 1
             Dim col As Integer = UBound(xlsarray, 2) - LBound(xlsarray, 2) + 1
 
@@ -146,34 +145,34 @@ Public Class Objektmanagement
                     ' The last argument is a semicolon-terminated value chosen by the department
                     ' text. The same department gets the same value in every category, e.g.
                     ' "MA7/04" gives 9996747 for both cleaning categories.
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Anstrahlkontrolle", "T-Anstrahlkontrolle", "9996745;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Anstrahlkontrolle", "T-Anstrahlkontrolle", "9996745;")
                 End If
                 ' Because of If/ElseIf, each column adds at most one category per object.
                 If zimmerei = "MA 6/04 (Zimmerei)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Einhausung", "T-Einhausung", "9996753;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Einhausung", "T-Einhausung", "9996753;")
                 ElseIf zimmerei = "MA 6/02 (Kanalamt)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Einhausung", "T-Einhausung", "9996748;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Einhausung", "T-Einhausung", "9996748;")
                 ElseIf zimmerei = " Fremdvergabe" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Einhausung", "T-Einhausung", "9996752;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Einhausung", "T-Einhausung", "9996752;")
                 End If
                 If reinigung = "MA 6/04 (Straßenreinigung)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Reinigung", "T-Reinigung", "9996746;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Reinigung", "T-Reinigung", "9996746;")
                 ElseIf reinigung = "MA7/04" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Reinigung", "T-Reinigung", "9996747;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Reinigung", "T-Reinigung", "9996747;")
                 End If
 
                 If reinigungwasser = "MA 6/02 (Kanalamt)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996748;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996748;")
                 ElseIf reinigungwasser = "Privatvergabe" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996751;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996751;")
                 ElseIf reinigungwasser = "MA7/04" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996747;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Reinigung-Wasser", "T-Reinigung-Wasser", "9996747;")
                 End If
                 If trinkwasser = "MA 7/02 (Wihof)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Trinkwasserkontrolle", "T-Trinkwasserkontrolle", "9996749;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Trinkwasserkontrolle", "T-Trinkwasserkontrolle", "9996749;")
                 End If
                 If umwaelz = "MA 6/04 (Str+BA)" Then
-                    Liegenschaftsmanagement.InsertKategorieModul(ds, (liegid & "-" & objnr), "T-Umwälzkontrolle", "T-Umwälzkontrolle", "9996750;")
+                    Liegenschaftsmanagement.InsertKategorieModul(ds, liegid & "-" & objnr, "T-Umwälzkontrolle", "T-Umwälzkontrolle", "9996750;")
                 End If
             Next
             fpf.AusgabeText = nichtgefunden
@@ -182,7 +181,7 @@ Public Class Objektmanagement
             MsgBox("Import erfolgreich")
 
         Catch ex As Exception
-            LogHandler.ShowError(GetType(Mietflaechenmanagement), "Fehler beim Import der Areale und Mieter " & Chr(13) & Chr(10) & ex.Message, ex)
+            LogHandler.ShowError(GetType(Mietflaechenmanagement), "Fehler beim Import der Areale und Mieter " & vbCrLf & ex.Message, ex)
             ' Closes Excel when a failure happens after it has started, so no Excel process is
             ' left running. xls stays Nothing if CreateObject itself failed.
             If xls IsNot Nothing Then xls.Quit()
