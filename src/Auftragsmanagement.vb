@@ -46,10 +46,9 @@ Public Class Auftragsmanagement
                 Dim dt As DataTable = ds.RunQuery(sql)
                 If dt.Rows.Count = 0 Then
                     Dim im As New TORTERIO.BLL.InsertUpateManager(ds, "ATV_Auftrag")
-                    Dim astrBeginndatum As DateTime = New DateTime
                     ' A cell in column 1 that cannot convert to DateTime throws here. The outer
                     ' Catch then stops the whole loop and rolls the import back.
-                    astrBeginndatum = arrFromRangeValues(i, 1)
+                    Dim astrBeginndatum As DateTime = arrFromRangeValues(i, 1)
                     im.AddDataParameter("Beginndatum", arrFromRangeValues(i, 1))
                     ' The order number is the year of the column 1 date plus the worksheet row,
                     ' padded to six digits. For example, a 2019 date in row 7 gives "2019-000007".

@@ -25,8 +25,8 @@ Public Class Buechermanagement
 
             ' arr holds the sheet "Liste" and kategorienListe holds "Tabelle1". The loops below
             ' depend on this assignment.
-            arr = CType(oBook.Worksheets("Liste").UsedRange.Value, Array)
-            kategorienListe = CType(oSheet.UsedRange.Value, Array)
+            arr = oBook.Worksheets("Liste").UsedRange.Value
+            kategorienListe = oSheet.UsedRange.Value
             ' Quitting is safe here because both ranges were already copied into arrays.
             oApp.Quit()
 
@@ -41,7 +41,7 @@ Public Class Buechermanagement
                 If Not katList.ContainsKey(kategorienListe(i, 1)) Then
                     katList.Add(kategorienListe(i, 1).ToString, kategorienListe(i, 3))
                 Else
-                    katList.Add(kategorienListe(i, 1).ToString & "-" & kategorienListe(i, 2).ToString, CType(kategorienListe(i, 3), String))
+                    katList.Add(kategorienListe(i, 1).ToString & "-" & kategorienListe(i, 2).ToString, kategorienListe(i, 3))
                 End If
 
             Next
@@ -95,10 +95,7 @@ Public Class Buechermanagement
         Try
             Dim meldungen As String = ""
 
-            Dim pfad As String
-            pfad = ""
-
-            pfad = "c:\Temp\KategorieSKADradevio012015.xls"
+            Dim pfad As String = "c:\Temp\KategorieSKADradevio012015.xls"
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
@@ -109,7 +106,7 @@ Public Class Buechermanagement
 
             oSheet = oBook.Worksheets("Kategorie")
 
-            kategorienListe = CType(oSheet.UsedRange.Value, Array)
+            kategorienListe = oSheet.UsedRange.Value
             oApp.Quit()
 
             Dim katList As New Dictionary(Of String, String)
@@ -118,7 +115,7 @@ Public Class Buechermanagement
                 If Not katList.ContainsKey(kategorienListe(i, 1)) Then
                     katList.Add(kategorienListe(i, 1).ToString, kategorienListe(i, 2))
                 Else
-                    katList.Add(kategorienListe(i, 1).ToString & "-" & kategorienListe(i, 2).ToString, CType(kategorienListe(i, 2), String))
+                    katList.Add(kategorienListe(i, 1).ToString & "-" & kategorienListe(i, 2).ToString, kategorienListe(i, 2))
                 End If
 
             Next
@@ -130,12 +127,10 @@ Public Class Buechermanagement
                 Dim um As InsertUpateManager = New InsertUpateManager(ds, "t_bu_inventar")
 
                 Dim kat As String()
-                Dim katNr As String
                 ' invnr needs at least three parts separated by '-'. Example: "BRN-12-3" gives the
                 ' category key "12" and freienr "12-3". Fewer parts throw and stop the run, and
                 ' earlier updates are kept.
                 kat = row.Item("invnr").ToString.Split("-"c)
-                katNr = kat(1)
 
                 um.AddDataParameter("freienr", kat(1) & "-" & kat(2))
                 um.AddDataParameter("Kategorie", katList(kat(1)))
@@ -165,18 +160,16 @@ Public Class Buechermanagement
             Dim meldungen As String = ""
 
 
-            Dim pfad As String = PfadFile
-
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
 
-            Dim oBook As Object = oApp.Workbooks.Open(pfad)
+            Dim oBook As Object = oApp.Workbooks.Open(PfadFile)
             Dim oSheet As Object
             Dim arr As Array
 
             oSheet = oBook.Worksheets("Tabelle1")
 
-            arr = CType(oSheet.UsedRange.Value, Array)
+            arr = oSheet.UsedRange.Value
 
             ' Number of rows in the used range. Row 1 is the header, so the loop starts at 2 and
             ' treats the last row as count.

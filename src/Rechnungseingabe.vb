@@ -32,7 +32,7 @@ Public Class Rechnungseingabe
             Dim xlWorkSheet2014 = xlWorkBook.Worksheets("2014")
 
 
-            Dim ColumnCount As Integer
+            Dim RowCount As Integer
 
             Dim dataarr2013 As Array
             dataarr2013 = xlWorkSheet2013.UsedRange.Value
@@ -47,11 +47,11 @@ Public Class Rechnungseingabe
 
             ' The first dimension of the UsedRange array is the row count. Row 1 is skipped as a
             ' header.
-            ColumnCount = dataarr2013.GetLength(0)
+            RowCount = dataarr2013.GetLength(0)
 
             Dim i As Integer
 
-            For i = 2 To ColumnCount Step 1
+            For i = 2 To RowCount Step 1
 
                 Dim Rechnungsnr As String = dataarr2013(i, 1)
 
@@ -80,7 +80,7 @@ Public Class Rechnungseingabe
 
 
                 Dim datum As DateTime
-                datum = New DateTime("2013", "12", "31")
+                datum = New DateTime(2013, 12, 31)
                 Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
                 ' The stored id is the 6-character value plus "-001". For example, "000042-001".
@@ -104,9 +104,9 @@ Public Class Rechnungseingabe
 
             Next
 
-            ColumnCount = dataarr2014.GetLength(0)
+            RowCount = dataarr2014.GetLength(0)
             Dim Rechnungsnr2 As String
-            For i = 2 To ColumnCount Step 1
+            For i = 2 To RowCount Step 1
 
                 Rechnungsnr2 = dataarr2014(i, 1)
 
@@ -130,7 +130,7 @@ Public Class Rechnungseingabe
 
 
                 Dim datum2 As DateTime
-                datum2 = New DateTime("2014", "12", "31")
+                datum2 = New DateTime(2014, 12, 31)
                 Dim iau4 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau4.AddDataParameter("Rechnungstyp", 2)
                 iau4.AddDataParameter("LiegID", liegid & "-001")
@@ -183,14 +183,14 @@ Public Class Rechnungseingabe
             xlWorkBook = xlApp.Workbooks.Open(filepath)
 
 
-            Dim xlWorkSheet2013
-            xlWorkSheet2013 = xlWorkBook.Worksheets(1)
+            Dim xlWorkSheetRechnungen
+            xlWorkSheetRechnungen = xlWorkBook.Worksheets(1)
 
 
-            Dim xlWorkSheet2014 = xlWorkBook.Worksheets(2)
-            Dim dataarr2013 As Array = xlWorkSheet2013.UsedRange.Value
+            Dim xlWorkSheetZuordnung = xlWorkBook.Worksheets(2)
+            Dim dataarrRechnungen As Array = xlWorkSheetRechnungen.UsedRange.Value
 
-            Dim dataarr2014 As Array = xlWorkSheet2014.UsedRange.Value
+            Dim dataarrZuordnung As Array = xlWorkSheetZuordnung.UsedRange.Value
 
             xlApp.Quit()
 
@@ -205,38 +205,38 @@ Public Class Rechnungseingabe
 
             Dim kst_liegid_mapper As New Dictionary(Of String, String)
 
-            Dim ColumnCount As Integer = dataarr2014.GetLength(0)
-            For i = 2 To ColumnCount Step 1
+            Dim RowCount As Integer = dataarrZuordnung.GetLength(0)
+            For i = 2 To RowCount Step 1
 
 
                 ' Mapping rows whose third column is zero or empty are skipped. A repeated
                 ' first-column value makes Add throw and aborts the import.
-                If dataarr2014(i, 3) <> 0 Then
-                    kst_liegid_mapper.Add(dataarr2014(i, 1), Right("0000000" & dataarr2014(i, 3), 6))
+                If dataarrZuordnung(i, 3) <> 0 Then
+                    kst_liegid_mapper.Add(dataarrZuordnung(i, 1), Right("0000000" & dataarrZuordnung(i, 3), 6))
                 End If
             Next
 
 
-            ColumnCount = dataarr2013.GetLength(0)
+            RowCount = dataarrRechnungen.GetLength(0)
 
             ' Starts at row 4, so the first three sheet rows are never imported.
-            For i = 4 To ColumnCount Step 1
-                Dim Rechnungsnr As String = dataarr2013(i, 1)
-                Dim betreff As String = dataarr2013(i, 8)
+            For i = 4 To RowCount Step 1
+                Dim Rechnungsnr As String = dataarrRechnungen(i, 1)
+                Dim betreff As String = dataarrRechnungen(i, 8)
 
                 Dim Kstnr As String
 
-                If dataarr2013(i, 9) = "-2146826246" Then
+                If dataarrRechnungen(i, 9) = "-2146826246" Then
                     Kstnr = "-1"
                 Else
-                    Kstnr = Right("000" & dataarr2013(i, 9), 8)
+                    Kstnr = Right("000" & dataarrRechnungen(i, 9), 8)
                 End If
 
-                Dim nettobetrag As Double = dataarr2013(i, 7)
+                Dim nettobetrag As Double = dataarrRechnungen(i, 7)
 
                 ' The candidate id comes from the last three characters of the cost centre. For
                 ' example, "12345678" gives "678", then "000678".
-                Dim liegid As String = Right("0000000" & Right(dataarr2013(i, 9), 3), 6)
+                Dim liegid As String = Right("0000000" & Right(dataarrRechnungen(i, 9), 3), 6)
                 Dim sql2 = "select * from t_liegenschaft where liegid='" & liegid.Replace("'", "''") & "'"
                 Dim lird = ds.RunQuery(sql2)
                 ' Only when that candidate is not in t_liegenschaft is the mapping sheet used. The
@@ -244,18 +244,18 @@ Public Class Rechnungseingabe
                 ' must match exactly.
                 If lird.Rows.Count = 0 Then
 
-                    If kst_liegid_mapper.ContainsKey(Right(dataarr2013(i, 9), 4)) Then
-                        liegid = kst_liegid_mapper(Right(dataarr2013(i, 9), 4))
+                    If kst_liegid_mapper.ContainsKey(Right(dataarrRechnungen(i, 9), 4)) Then
+                        liegid = kst_liegid_mapper(Right(dataarrRechnungen(i, 9), 4))
                     Else
                         ' With no mapping either, the row is still inserted with the unverified
                         ' candidate id and listed in the log.
-                        texterr = texterr & "keine Liegid zu Zeile: " & i & "  Kostenstelle:" & dataarr2013(i, 9) & "  LIEGID:" & liegid & vbNewLine
+                        texterr = texterr & "keine Liegid zu Zeile: " & i & "  Kostenstelle:" & dataarrRechnungen(i, 9) & "  LIEGID:" & liegid & vbNewLine
                     End If
                 End If
 
                 ' Any exception here or later in the loop ends the import. Rows already passed to
                 ' PerformInsert are not undone by this method.
-                Dim datum As DateTime = CDate(dataarr2013(i, 4))
+                Dim datum As DateTime = CDate(dataarrRechnungen(i, 4))
 
                 Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
@@ -264,7 +264,7 @@ Public Class Rechnungseingabe
                 iau3.AddDataParameter("rechnungsnr", Rechnungsnr)
                 iau3.AddDataParameter("kostenart", Rechnungsnr)
                 iau3.AddDataParameter("rechnungsdatum", datum)
-                iau3.AddDataParameter("satzartid", dataarr2013(i, 6))
+                iau3.AddDataParameter("satzartid", dataarrRechnungen(i, 6))
                 iau3.AddDataParameter("vorbuchnr", 0)
                 iau3.AddDataParameter("rechnungstext", betreff)
                 iau3.AddDataParameter("valutadatum", datum)
@@ -274,12 +274,12 @@ Public Class Rechnungseingabe
                 iau3.AddDataParameter("vorbuchnrjahr", 2016)
                 ' An empty account cell leaves konto_uid unset. An unknown number is logged and
                 ' the row is inserted without it.
-                If dataarr2013(i, 10) IsNot Nothing AndAlso dataarr2013(i, 10).ToString() <> String.Empty Then
+                If dataarrRechnungen(i, 10) IsNot Nothing AndAlso dataarrRechnungen(i, 10).ToString() <> String.Empty Then
                     ' The cell text must equal the CStr form of konto_nr for a match.
-                    If kontosDict.ContainsKey(dataarr2013(i, 10)) Then
-                        iau3.AddDataParameter("konto_uid", kontosDict(dataarr2013(i, 10)))
+                    If kontosDict.ContainsKey(dataarrRechnungen(i, 10)) Then
+                        iau3.AddDataParameter("konto_uid", kontosDict(dataarrRechnungen(i, 10)))
                     Else
-                        texterr = texterr & "Kontonr. nicht vorhanden " & dataarr2013(i, 10) & vbNewLine
+                        texterr = texterr & "Kontonr. nicht vorhanden " & dataarrRechnungen(i, 10) & vbNewLine
                     End If
                 End If
                 iau3.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
@@ -318,17 +318,17 @@ Public Class Rechnungseingabe
             xlWorkBook = xlApp.Workbooks.Open(filepath)
 
 
-            Dim xlWorkSheet2013
-            xlWorkSheet2013 = xlWorkBook.Worksheets(1)
+            Dim xlWorkSheetRechnungen
+            xlWorkSheetRechnungen = xlWorkBook.Worksheets(1)
 
 
-            Dim xlWorkSheet2014 = xlWorkBook.Worksheets(2)
+            Dim xlWorkSheetZuordnung = xlWorkBook.Worksheets(2)
 
-            Dim dataarr2013 As Array
-            dataarr2013 = xlWorkSheet2013.UsedRange.Value
+            Dim dataarrRechnungen As Array
+            dataarrRechnungen = xlWorkSheetRechnungen.UsedRange.Value
 
-            Dim dataarr2014 As Array
-            dataarr2014 = xlWorkSheet2014.UsedRange.Value
+            Dim dataarrZuordnung As Array
+            dataarrZuordnung = xlWorkSheetZuordnung.UsedRange.Value
 
             xlApp.Quit()
 
@@ -342,53 +342,52 @@ Public Class Rechnungseingabe
             '' Liegid- Kst Mapper
             Dim kst_liegid_mapper As New Dictionary(Of String, String)
 
-            Dim ColumnCount As Integer = dataarr2014.GetLength(0)
-            For i = 2 To ColumnCount Step 1
+            Dim RowCount As Integer = dataarrZuordnung.GetLength(0)
+            For i = 2 To RowCount Step 1
 
                 ' Zero or empty third-column rows are skipped, and a duplicate first-column value
                 ' aborts the import.
-                If dataarr2014(i, 3) <> 0 Then
-                    kst_liegid_mapper.Add(dataarr2014(i, 1), Right("0000000" & dataarr2014(i, 3), 6))
+                If dataarrZuordnung(i, 3) <> 0 Then
+                    kst_liegid_mapper.Add(dataarrZuordnung(i, 1), Right("0000000" & dataarrZuordnung(i, 3), 6))
                 End If
             Next
 
 
-            ColumnCount = dataarr2013.GetLength(0)
+            RowCount = dataarrRechnungen.GetLength(0)
 
-            For i = 4 To ColumnCount Step 1
-                Dim Rechnungsnr As String = dataarr2013(i, 1)
-                Dim betreff As String = dataarr2013(i, 8)
+            For i = 4 To RowCount Step 1
+                Dim Rechnungsnr As String = dataarrRechnungen(i, 1)
+                Dim betreff As String = dataarrRechnungen(i, 8)
 
                 Dim Kstnr As String
 
-                If dataarr2013(i, 9) = "-2146826246" Then
+                If dataarrRechnungen(i, 9) = "-2146826246" Then
                     Kstnr = "-1"
                 Else
-                    Kstnr = Right("000" & dataarr2013(i, 9), 8)
+                    Kstnr = Right("000" & dataarrRechnungen(i, 9), 8)
 
 
                 End If
 
-                Dim nettobetrag As Double = dataarr2013(i, 7)
+                Dim nettobetrag As Double = dataarrRechnungen(i, 7)
                 ' Last three cost centre characters padded to six, as in the 2016 import, with the
                 ' same four-character mapping fallback.
-                Dim liegid As String = Right("0000000" & Right(dataarr2013(i, 9), 3), 6)
+                Dim liegid As String = Right("0000000" & Right(dataarrRechnungen(i, 9), 3), 6)
                 Dim sql2 = "select * from t_liegenschaft where liegid='" & liegid.Replace("'", "''") & "'"
                 Dim lird = ds.RunQuery(sql2)
                 If lird.Rows.Count = 0 Then
 
-                    If kst_liegid_mapper.ContainsKey(Right(dataarr2013(i, 9), 4)) Then
-                        liegid = kst_liegid_mapper(Right(dataarr2013(i, 9), 4))
+                    If kst_liegid_mapper.ContainsKey(Right(dataarrRechnungen(i, 9), 4)) Then
+                        liegid = kst_liegid_mapper(Right(dataarrRechnungen(i, 9), 4))
                     Else
-                        texterr = texterr & "keine Liegid zu Zeile: " & i & "  Kostenstelle:" & dataarr2013(i, 9) & "  LIEGID:" & liegid & vbNewLine
+                        texterr = texterr & "keine Liegid zu Zeile: " & i & "  Kostenstelle:" & dataarrRechnungen(i, 9) & "  LIEGID:" & liegid & vbNewLine
                     End If
                 End If
 
 
-                Dim datum = New DateTime
                 ' The cell value is converted to a date implicitly. A value that cannot be
                 ' converted throws and ends the import.
-                datum = dataarr2013(i, 4)
+                Dim datum As DateTime = dataarrRechnungen(i, 4)
                 Dim iau3 As New TORTERIO.BLL.InsertUpateManager(ds, "T_RV_RECHNUNGEN")
                 iau3.AddDataParameter("Rechnungstyp", 2)
                 iau3.AddDataParameter("LiegID", liegid & "-001")
@@ -396,7 +395,7 @@ Public Class Rechnungseingabe
                 iau3.AddDataParameter("rechnungsnr", Rechnungsnr)
                 iau3.AddDataParameter("kostenart", Rechnungsnr)
                 iau3.AddDataParameter("rechnungsdatum", datum)
-                iau3.AddDataParameter("satzartid", dataarr2013(i, 6))
+                iau3.AddDataParameter("satzartid", dataarrRechnungen(i, 6))
                 iau3.AddDataParameter("vorbuchnr", 0)
                 iau3.AddDataParameter("rechnungstext", betreff)
                 iau3.AddDataParameter("valutadatum", datum)
@@ -404,11 +403,11 @@ Public Class Rechnungseingabe
                 iau3.AddDataParameter("mwst", 0)
                 iau3.AddDataParameter("bruttobetrag", nettobetrag)
                 iau3.AddDataParameter("vorbuchnrjahr", 2017)
-                If dataarr2013(i, 10) IsNot Nothing AndAlso dataarr2013(i, 10).ToString() <> String.Empty Then
-                    If kontosDict.ContainsKey(dataarr2013(i, 10)) Then
-                        iau3.AddDataParameter("konto_uid", kontosDict(dataarr2013(i, 10)))
+                If dataarrRechnungen(i, 10) IsNot Nothing AndAlso dataarrRechnungen(i, 10).ToString() <> String.Empty Then
+                    If kontosDict.ContainsKey(dataarrRechnungen(i, 10)) Then
+                        iau3.AddDataParameter("konto_uid", kontosDict(dataarrRechnungen(i, 10)))
                     Else
-                        texterr = texterr & "Kontonr. nicht vorhanden " & dataarr2013(i, 10) & vbNewLine
+                        texterr = texterr & "Kontonr. nicht vorhanden " & dataarrRechnungen(i, 10) & vbNewLine
                     End If
                 End If
                 iau3.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
