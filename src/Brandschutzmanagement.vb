@@ -14,7 +14,6 @@ Public Class Brandschutzmanagement
     Public Sub New(ds As TORTERIODataSource)
         InitializeComponent()
         Me.m_ds = ds
-        Dim enc As Encoding = Encoding.GetEncoding(1252)
         ' Only the columns from LoadStruktur are shown. Their DataPropertyName values must match
         ' the column names of mDtOutput.
         dgDaten.AutoGenerateColumns = False
@@ -148,14 +147,11 @@ Public Class Brandschutzmanagement
                 Dim mAnzahlOffeneMangel As Integer
                 mAnzahlOffeneMangel = dtOffen.Rows.Count
 
-                Dim mAnzahlNeue As Integer = 0
-
                 Dim mSQLneueRundgangId As String
                 mSQLneueRundgangId = "select top 1 autoid from t_brandschutzbuch_rundgang where rkv_id='" & mLiegID & "' order by autoid desc"
-                ' This holds the autoid of the latest round, not a count, and feeds the
-                ' NachRundgangID column. Rows(0) has a row here because every property in mDic
-                ' came from at least one round.
-                mAnzahlNeue = m_ds.RunQuery(mSQLneueRundgangId).Rows(0).Item("autoid")
+                ' The autoid of the latest round feeds the NachRundgangID column. Rows(0) has a
+                ' row here because every property in mDic came from at least one round.
+                Dim mNeueRundgangID As Integer = m_ds.RunQuery(mSQLneueRundgangId).Rows(0).Item("autoid")
 
 
                 Dim mSQLAlleNeuen As String
@@ -197,7 +193,7 @@ Public Class Brandschutzmanagement
                 newMangel.Item("offene") = mAnzahlOffeneMangel
                 newMangel.Item("MangelletzterRundgang") = mAnzahlUenommeneMangel
                 newMangel.Item("FehlendeMangelids") = mliste
-                newMangel.Item("nachrundgangid") = mAnzahlNeue
+                newMangel.Item("nachrundgangid") = mNeueRundgangID
                 mDtOutput.Rows.Add(newMangel)
             Next
 

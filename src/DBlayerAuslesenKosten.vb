@@ -90,10 +90,7 @@ Public Class DBlayerAuslesenKosten
             SQL += "and verb.JAHR >='" & SqlWert(JahrVon) & "' and verb.jahr <='" & SqlWert(JahrBis) & "'" & vbCrLf
             SQL += "group by jahr" & vbCrLf
 
-            Dim dt As DataTable = ds.RunQuery(SQL)
-
-
-            Return dt
+            Return ds.RunQuery(SQL)
         Catch ex As Exception
             LogHandler.ShowError(GetType(DBLayer), "Fehler beim Auslesen der Daten(Energie)" & ex.Message, ex)
             Return Nothing
@@ -102,8 +99,7 @@ Public Class DBlayerAuslesenKosten
 
     Public Shared Function GetEnergiemanagementNachArt(ds As TORTERIODataSource, ShowSumme As Boolean, liegid As String, jahr As String) As DataTable
         Try
-            Dim SQL As String = ""
-            SQL = "select" & vbCrLf
+            Dim SQL As String = "select" & vbCrLf
             SQL += "en_art,energie.name,jahr" & vbCrLf
             SQL += ",sum(verb.GMKO) as SumKosten,sum(verb.GMEH) as SumMenge" & vbCrLf
             SQL += "from T_EM_VERBRAUCH verb" & vbCrLf
@@ -152,8 +148,7 @@ Public Class DBlayerAuslesenKosten
     ''' </summary>
     Public Shared Function GetAbfallmanagement(ds As TORTERIODataSource, ShowSumme As Boolean, liegid As String, jahr As String) As DataTable
         Try
-            Dim SQL As String = ""
-            SQL = "select " & vbCrLf
+            Dim SQL As String = "select " & vbCrLf
             SQL += "sum(gewicht) as gewicht,sum(einzelpreis) as einzelpreis,sum(erloes) as erloes,sum(nebenkosten) as nebenkosten,sum(kosten) as kosten," & vbCrLf
             SQL += "grp.Gruppenname,grp.Kurzzeichen" & vbCrLf
             SQL += " from T_ABM_Zuw azuw" & vbCrLf
@@ -212,10 +207,7 @@ Public Class DBlayerAuslesenKosten
             SQL += "and jahr>='" & SqlWert(JahrVon) & "' and jahr <='" & SqlWert(JahrBis) & "'" & vbCrLf
             SQL += "group by azuw.jahr" & vbCrLf
 
-            Dim dt As DataTable = ds.RunQuery(SQL)
-
-
-            Return dt
+            Return ds.RunQuery(SQL)
         Catch ex As Exception
             LogHandler.ShowError(GetType(DBLayer), "Fehler beim Auslesen der Daten(AbfallSumme)" & ex.Message, ex)
             Return Nothing
@@ -224,8 +216,7 @@ Public Class DBlayerAuslesenKosten
 
     Public Shared Function GetAbfallmanagementNachAbnehmer(ds As TORTERIODataSource, ShowSumme As Boolean, liegid As String, jahr As String) As DataTable
         Try
-            Dim SQL As String = ""
-            SQL = " select " & vbCrLf
+            Dim SQL As String = " select " & vbCrLf
             SQL += "			sum(gewicht) as gewicht,sum(erloes) as erloes,sum(nebenkosten) as nebenkosten,sum(kosten) as kosten," & vbCrLf
             ' Disposals without a buyer are grouped and shown under the label 'kein Abnehmer'.
             SQL += "			grp.Gruppenname,grp.Kurzzeichen,isnull(abn.Name,'kein Abnehmer') as Abnehmername" & vbCrLf
@@ -275,8 +266,7 @@ Public Class DBlayerAuslesenKosten
     ''' </summary>
     Public Shared Function GetProzessdokumente(ds As TORTERIODataSource, ShowSumme As Boolean) As DataTable
         Try
-            Dim SQL As String = ""
-            SQL = "select " & vbCrLf
+            Dim SQL As String = "select " & vbCrLf
             ' Without a group by, the aggregate always returns exactly one row, with a null
             ' value when no contract matches. The empty Anzeige column exists only to carry
             ' the label of the total row.
@@ -311,8 +301,7 @@ Public Class DBlayerAuslesenKosten
 
     Public Shared Function GetProzessdokumente(ds As TORTERIODataSource, ShowSumme As Boolean, LiegID As String) As DataTable
         Try
-            Dim SQL As String = ""
-            SQL = "select " & vbCrLf
+            Dim SQL As String = "select " & vbCrLf
             SQL += "'' as Anzeige, sum(Auftragswert) as auftragswert" & vbCrLf
             SQL += "from t_pm_doc pm" & vbCrLf
             SQL += "inner join T_PM_VERTRAG vert on vert.vertragsid = pm.AutoID " & vbCrLf
@@ -413,8 +402,7 @@ Public Class DBlayerAuslesenKosten
                 SQL += " and len(PSP_Element_Identifikation) = 10" & vbCrLf
                 SQL += " and jahr>='" & SqlWert(JahrVon) & "' and jahr <='" & SqlWert(JahrBis) & "'" & vbCrLf
                 SQL += " group by jahr" & vbCrLf
-                Dim dt2 As DataTable = ds.RunQuery(SQL)
-                Return dt2
+                Return ds.RunQuery(SQL)
 
             Else
                 Return Nothing
@@ -476,11 +464,7 @@ Public Class DBlayerAuslesenKosten
             SQL += "and vorbuchnrjahr>='" & SqlWert(JahrVon) & "' and VorbuchNrJahr <='" & SqlWert(JahrBis) & "'" & vbCrLf
             SQL += "group by VorbuchNrJahr" & vbCrLf
 
-            Dim dt As DataTable = ds.RunQuery(SQL)
-
-
-
-            Return dt
+            Return ds.RunQuery(SQL)
         Catch ex As Exception
             LogHandler.ShowError(GetType(DBLayer), "Fehler beim Auslesen der Daten(Rechnngsverwaltung)" & ex.Message, ex)
             Return Nothing
@@ -578,8 +562,7 @@ Public Class DBlayerAuslesenKosten
             SQL += ",zuw.DATE_FROM,zuw.DATE_TO,miettyp.NAME,pzuw.PREIS_ID,preise.NAME,preise.PREIS,areal.AREAL_ID,miettyp.typeid" & vbCrLf
             SQL += "order by areal.name" & vbCrLf
 
-            Dim dt As DataTable = ds.RunQuery(SQL)
-            Return dt
+            Return ds.RunQuery(SQL)
         Catch ex As Exception
             LogHandler.ShowError(GetType(DBLayer), "Fehler beim Auslesen der Daten(Miete)" & ex.Message, ex)
             Return Nothing

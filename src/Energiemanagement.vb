@@ -13,12 +13,12 @@ Public Class Energiemanagement
 #Region "Import DRARALIO CA-Tools"
     Public Shared Sub Datenimport(ByVal ds As TORTERIODataSource)
         Try
-            Dim strConext As String = My.Settings.I96XImport
-            Dim ConextHandler As New SqlClient.SqlConnection(strConext)
+            Dim connectionString As String = My.Settings.I96XImport
+            Dim connection As New SqlClient.SqlConnection(connectionString)
             Dim strQuery As String
 
             ' Only meters of these tariffs that have a non-empty site number are imported.
-            strQuery = "select * from t_em_zaehler where tarif_id in(283,51,413) and ANLAGEN_NR is not null and len(anlagen_nr) >0"
+            strQuery = "select * from t_em_zaehler where tarif_id in(" & tTarifID & ") and ANLAGEN_NR is not null and len(anlagen_nr) >0"
             Dim dt As DataTable = ds.RunQuery(strQuery)
             For Each dr As DataRow In dt.Rows
                 Dim strQueryMst As String = ""
@@ -41,7 +41,7 @@ Public Class Energiemanagement
                 Dim dtMst As New DataTable
                 ' Fill opens the closed connection for each meter's query and closes it again,
                 ' so no explicit Open is needed.
-                Dim cmdMst As New SqlClient.SqlCommand(strQueryMst, ConextHandler)
+                Dim cmdMst As New SqlClient.SqlCommand(strQueryMst, connection)
                 cmdMst.Parameters.AddWithValue("@anlagenNr", dr("ANLAGEN_NR").ToString)
                 Dim adptMst As New SqlClient.SqlDataAdapter(cmdMst)
                 adptMst.Fill(dtMst)
@@ -111,11 +111,11 @@ Public Class Energiemanagement
             ds.ExcecuteNonQuery(strQuery)
             Dim Excel As Object = CreateObject("Excel.Application")
             Excel.Visible = True
-            Dim wb As Object = Excel.Workbooks.Open("C:\Temp\Zaehlerstand.xls").Worksheets(1)
+            Dim sheet As Object = Excel.Workbooks.Open("C:\Temp\Zaehlerstand.xls").Worksheets(1)
 
             'Anzahl kann noch geändert werden, die max Anzahl der Zeilen
 
-            Dim MyValues As Array = wb.UsedRange.Value
+            Dim MyValues As Array = sheet.UsedRange.Value
 
             Excel.Quit()
             Dim zeile As Integer = 1
@@ -133,19 +133,19 @@ Public Class Energiemanagement
                 Dim zaehlerId As Integer = 0
                 ' Column 3 selects the site type by label; for example, 4 gives "Gebiet 4".
                 ' The same text is stored as both type name and group.
-                Dim VertragsID As String = "Gebiet " & MyValues(i, 3).ToString
+                Dim TypBezeichnung As String = "Gebiet " & MyValues(i, 3).ToString
                 zeile += 1
                 Dim sortnummer As String = MyValues(i, 2).ToString
                 Dim EbbID As Integer = 0
                 Dim TypID As Integer = 0
 
                 'EBB_Typ anlegen
-                Dim strSQL As String = "select * from t_em_ebbtyp where typbezeichnung='" & VertragsID.Replace("'", "''") & "' "
+                Dim strSQL As String = "select * from t_em_ebbtyp where typbezeichnung='" & TypBezeichnung.Replace("'", "''") & "' "
                 Dim dt As DataTable = ds.RunQuery(strSQL)
                 If (dt.Rows.Count = 0) Then
                     Dim InsertDS As New InsertUpateManager(ds, "t_em_ebbtyp")
-                    InsertDS.AddDataParameter("typbezeichnung", VertragsID)
-                    InsertDS.AddDataParameter("typgruppe", VertragsID)
+                    InsertDS.AddDataParameter("typbezeichnung", TypBezeichnung)
+                    InsertDS.AddDataParameter("typgruppe", TypBezeichnung)
                     InsertDS.PerformInsert()
                     ' The new ID is read as the highest typ_id right after the insert. Sites,
                     ' meters and consumption headers follow the same pattern.
@@ -362,34 +362,33 @@ Public Class Energiemanagement
 
 #Region "DRARALIO__Datenimport RSE"
     Public Shared Sub DatenRSEMagValdeTo(ByVal ds As TORTERIODataSource)
-        Dim E As Object = Nothing
+        Dim Excel As Object = Nothing
         Try
             Dim strProtokoll As String = ""
-            Dim filename As String = ""
+            Dim filename As String = "C:\Temp\Zaehlerstand.xls"
             Dim dt As DataTable
 
-            filename = "C:\Temp\Zaehlerstand.xls"
-            E = CreateObject("Excel.Application")
-            E.Visible = True
-            Dim wb As Object = E.Workbooks.Open(filename)
+            Excel = CreateObject("Excel.Application")
+            Excel.Visible = True
+            Dim wb As Object = Excel.Workbooks.Open(filename)
 
             ' UsedRange.Value copies the cells into a 1-based two-dimensional array, so Excel
             ' can be closed before the rows are processed. A sheet with a single used cell
             ' returns a scalar instead, and the cast to Array fails.
             Dim MyValues As Array = wb.Worksheets("Haupt").UsedRange.Value
 
-            E.Quit()
+            Excel.Quit()
             ' Row 1 is the header; the loop reads every row after it up to the last used row.
             For i = 2 To MyValues.GetUpperBound(0)
                 'Daten prüfen
                 If MyValues(i, 11) IsNot Nothing Then
                     If MyValues(i, 7) IsNot Nothing Then
-                        Dim ZaehlerNr As String = ""
+                        Dim strQueryZaehler As String = ""
                         Dim RSE As String = MyValues(i, 11).ToString
                         Dim ZaehlerText As String = MyValues(i, 7).ToString
                         If Not (RSE.TrimEnd(" ") = String.Empty) Then
-                            ZaehlerNr = "select * from t_em_zaehler where zaehler_nr='" & ZaehlerText.Replace("'", "''") & "'" & vbCrLf
-                            dt = ds.RunQuery(ZaehlerNr)
+                            strQueryZaehler = "select * from t_em_zaehler where zaehler_nr='" & ZaehlerText.Replace("'", "''") & "'" & vbCrLf
+                            dt = ds.RunQuery(strQueryZaehler)
                             ' Only a single match is updated. No match and several matches
                             ' both end in the else branch with the same message.
                             If dt.Rows.Count = 1 Then
@@ -417,7 +416,7 @@ Public Class Energiemanagement
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(Energiemanagement), "Fehler " & vbCrLf & ex.Message, ex)
-            If E IsNot Nothing Then E.Quit()
+            If Excel IsNot Nothing Then Excel.Quit()
             Exit Sub
         End Try
     End Sub
@@ -433,33 +432,30 @@ Public Class Energiemanagement
         Try
             Dim strProtokoll As String = ""
             Dim strQuery As String = ""
-            strQuery = ""
             strQuery += "select zae.ZAEHLER_ID,ZAEHLER_NAME,*" & vbCrLf
             strQuery += " from t_em_zaehler zae" & vbCrLf
             strQuery += " where zae.DATUM_BEGINN is null or len(zae.DATUM_BEGINN) = 0" & vbCrLf
 
             Dim dt As DataTable = ds.RunQuery(strQuery)
             For Each dr As DataRow In dt.Rows
-                Dim StrAbfrageVerbindung = ""
-                StrAbfrageVerbindung = "select * from T_EM_VERBRAUCH " & vbCrLf
-                StrAbfrageVerbindung += "where ZAEHLER_ID=" & dr("zaehler_id") & vbCrLf
-                StrAbfrageVerbindung += "order by ZEIT_VON"
+                Dim StrAbfrageVerbrauch As String = "select * from T_EM_VERBRAUCH " & vbCrLf
+                StrAbfrageVerbrauch += "where ZAEHLER_ID=" & dr("zaehler_id") & vbCrLf
+                StrAbfrageVerbrauch += "order by ZEIT_VON"
 
-                Dim vbDT As DataTable = ds.RunQuery(StrAbfrageVerbindung)
+                Dim vbDT As DataTable = ds.RunQuery(StrAbfrageVerbrauch)
                 ' Meters without any consumption keep an empty start date and are listed in
                 ' the messages.
                 If vbDT.Rows.Count = 0 Then
                     strProtokoll += ("Zum Zähler (EBB_ID:" & dr("ebb_id") & " // Zaehlername:" & dr("zaehler_name") & " // Zählerid:" & dr("zaehler_id") & ") gibt es keinen Verbrauch") & vbCrLf
 
                 Else
-                    Dim lekade As DataRow = vbDT.Rows(0)
+                    Dim ersterVerbrauch As DataRow = vbDT.Rows(0)
 
                     Dim updateDs As New InsertUpateManager(ds, "t_em_zaehler")
                     updateDs.AddDataParameter("AutoDatumBeginn", 1)
-                    updateDs.AddDataParameter("datum_beginn", lekade("zeit_von"))
-                    updateDs.AddWhereParameter("zaehler_id", lekade("zaehler_id"))
+                    updateDs.AddDataParameter("datum_beginn", ersterVerbrauch("zeit_von"))
+                    updateDs.AddWhereParameter("zaehler_id", ersterVerbrauch("zaehler_id"))
                     updateDs.PerformUpdate()
-                    strProtokoll += ""
 
                 End If
             Next
@@ -574,8 +570,7 @@ Public Class Energiemanagement
 
             ds.BeginTransaction()
             Dim strProtokoll As String = ""
-            Dim strquery As String = ""
-            strquery = "select * from __HGT_Stationsliste"
+            Dim strquery As String = "select * from __HGT_Stationsliste"
 
             Dim stationslistedt As DataTable = ds.RunQuery(strquery)
             Dim StationSuchliste As New Dictionary(Of Integer, String)
@@ -606,7 +601,6 @@ Public Class Energiemanagement
                                 Dim neueStationBeschreibung As String = StationSuchliste(ADRHG(1))
                                 neueStationBeschreibung = neueStationBeschreibung & "-" & ADRHG(1)
                                 neueStationBeschreibung = neueStationBeschreibung & " (bis 2017 " & ADRHG(0) & ")"
-                                Dim updateds As New InsertUpateManager(ds, "t_em_hgt")
                                 ' HGT rows and sites are renamed from the same old key, so
                                 ' each site keeps pointing at its HGT rows.
                                 Dim strupdate As String = "update t_em_hgt set adrhg='" & neueStationBeschreibung.Replace("'", "''") & "' where adrhg='" & dr("adrhg").ToString.Replace("'", "''") & "'"
@@ -637,14 +631,13 @@ Public Class Energiemanagement
                             'ADRHG ergänzen
                             Dim neuadrhgstationString As String = dr("adrhg") & "-" & hgtstationstring
                             strProtokoll += "Neuer Code " & neuadrhgstationString & vbCrLf
-                            ADRHG = neuadrhgstationString.ToString.Split("-")
+                            ADRHG = neuadrhgstationString.Split("-")
                             ' This code is not checked with IsNumeric, so a non-numeric
                             ' HGT_Station fails the key conversion and rolls back the run.
                             If StationSuchliste.ContainsKey(ADRHG(1)) Then
                                 Dim neueStationBeschreibung As String = StationSuchliste(ADRHG(1))
                                 neueStationBeschreibung = neueStationBeschreibung & "-" & ADRHG(1)
                                 neueStationBeschreibung = neueStationBeschreibung & " (bis 2017 " & ADRHG(0) & ")"
-                                Dim updateds As New InsertUpateManager(ds, "t_em_hgt")
                                 ' The plain address stays the where key here, so HGT and site
                                 ' rows stored without a station get the new label directly.
                                 Dim strupdate As String = "update t_em_hgt set adrhg='" & neueStationBeschreibung.Replace("'", "''") & "' where adrhg='" & dr("adrhg").ToString.Replace("'", "''") & "'"

@@ -1,3 +1,5 @@
+Imports TORTERIO
+
 Partial Class ucKostenanzeige
     Inherits System.Windows.Forms.UserControl
 
@@ -1629,4 +1631,76 @@ Partial Class ucKostenanzeige
 
     End Sub
 
+    Friend WithEvents Label1 As Label
+    Friend WithEvents cbLiegenschaft As ComboBox
+    Friend WithEvents cmdReload As Button
+    Friend WithEvents cmdClose As Button
+    Friend WithEvents tbjahrVon As NumericUpDown
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents FlowLayoutPanel1 As FlowLayoutPanel
+    Friend WithEvents FlowLayoutPanel2 As FlowLayoutPanel
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents tbJahrBIs As NumericUpDown
+    Friend WithEvents TabUebersicht As TabPage
+    Friend WithEvents TableLayoutPanel2 As TableLayoutPanel
+    Friend WithEvents dgSummeEnergie As TORTERIO_DataGridView
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents dgSummeAbfall As TORTERIO_DataGridView
+    Friend WithEvents dgSummeProzess As TORTERIO_DataGridView
+    Friend WithEvents dgSummeProjekt As TORTERIO_DataGridView
+    Friend WithEvents dgSummeRechnung As TORTERIO_DataGridView
+    Friend WithEvents TabEnergie As TabPage
+    Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents dgEnergieanzeige As TORTERIO_DataGridView
+    Friend WithEvents ChartEnergie As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents dgEnergieAnzeigeENART As TORTERIO_DataGridView
+    Friend WithEvents ChartEnergieArt As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents tabAbfall As TabPage
+    Friend WithEvents TableLayoutPanel5 As TableLayoutPanel
+    Friend WithEvents Label4 As Label
+    Friend WithEvents dgAbfallmanagement As TORTERIO_DataGridView
+    Friend WithEvents Label7 As Label
+    Friend WithEvents dgAbfallmanagementAbnehmer As TORTERIO_DataGridView
+    Friend WithEvents tabProzess As TabPage
+    Friend WithEvents TableLayoutPanel6 As TableLayoutPanel
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents dgprozessdokumente As TORTERIO_DataGridView
+    Friend WithEvents dgprozesseLieg As TORTERIO_DataGridView
+    Friend WithEvents tabProjektmanagement As TabPage
+    Friend WithEvents TableLayoutPanel7 As TableLayoutPanel
+    Friend WithEvents dgProjekt As TORTERIO_DataGridView
+    Friend WithEvents Label6 As Label
+    Friend WithEvents tabRechnung As TabPage
+    Friend WithEvents TableLayoutPanel8 As TableLayoutPanel
+    Friend WithEvents dgRechnungen As TORTERIO_DataGridView
+    Friend WithEvents Label9 As Label
+    Friend WithEvents dgEnerigeKostenProM2 As TORTERIO_DataGridView
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label18 As Label
+    Friend WithEvents dgEnergiekostenjem2ENart As TORTERIO_DataGridView
+    Friend WithEvents Label19 As Label
+    Friend WithEvents tbKostenAuftragSumme As Label
+    Friend WithEvents TabMiete As TabPage
+    Friend WithEvents TableLayoutPanel1 As TableLayoutPanel
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label24 As Label
+    Friend WithEvents lbM2Ges As Label
+    Friend WithEvents lbM2Vermietet As Label
+    Friend WithEvents lbM2VermietetKosten As Label
+    Friend WithEvents lbM2NichtVermietet As Label
+    Friend WithEvents lbM2NichtVermietetKosten As Label
+    Friend WithEvents dgMieteAreal As TORTERIO_DataGridView
+    Friend WithEvents Label25 As Label
 End Class
