@@ -45,7 +45,7 @@ Public Class Dokumentenmanagement
 
                 Dim doc As New BLL.Documents.Document()
                 doc.Category = 2070
-                doc.Word = 1
+                doc.Word = GarlaRenWord.Standard
                 ' The file name without extension becomes the document key and is also passed to
                 ' PNRs2Names for the label.
                 doc.Key = bez
@@ -95,7 +95,7 @@ Public Class Dokumentenmanagement
 
                     Dim doc As New BLL.Documents.Document()
                     doc.Category = 2075
-                    doc.Word = 1
+                    doc.Word = GarlaRenWord.Standard
                     doc.Key = bez
                     doc.KeyType = BLL.Documents.DocumentHelper.DocumentKeyType.Undefiniert
                     doc.SourceFile = datei
@@ -157,7 +157,7 @@ Public Class Dokumentenmanagement
             Dim doc As New BLL.Documents.Document()
             doc.Category = CInt(dr("categoryid"))
             doc.Word = CInt(dr("wid"))
-            doc.Key = CStr((dr("RKV_ID")))
+            doc.Key = CStr(dr("RKV_ID"))
             doc.KeyType = BLL.Documents.DocumentHelper.DocumentKeyType.Undefiniert
             doc.SourceFile = IO.Path.Combine(dr("path"), dr("name") & "." & dr("ext"))
             doc.Bezeichnung = dr("bezeichnung")
@@ -274,11 +274,11 @@ Public Class Anlagenmanagement
 
             ' Both lists are read with the same index, so they must have the same number of
             ' entries in the same order.
-            Dim ListeID = TreeListe.ToString.Split(";")
-            Dim ListeText = TreeListeText.ToString.Split(";")
+            Dim ListeID = TreeListe.Split(";")
+            Dim ListeText = TreeListeText.Split(";")
 
             Dim Mandant As Integer = 510
-            Dim resu = "c1fb5eb7-2c7d-4c57-8171-9e9bbe01359a"
+            Dim typeUID = "c1fb5eb7-2c7d-4c57-8171-9e9bbe01359a"
             Dim sql As String = ""
             Dim cnt As Integer = 0
             Dim puid As String = ""
@@ -308,7 +308,7 @@ Public Class Anlagenmanagement
                         sql = "insert into TORTERIO_dox.PIDX (uid,hid,hid_typeid,STATE,CHILDS,INTEND,NAME,cruid,crdat,chuid,chdat,TYPE_UID)" & vbNewLine
                         ' Single quotes are doubled because the values are put into the SQL text
                         ' as literals.
-                        sql &= "values  ('" & puid & "','" & Replace(phid, "'", "''") & "',1,10,1," & ind & ",'" & Replace(dr(ListeText(element)).ToString, "'", "''") & "'," & Mandant & ",getdate()," & Mandant & ",getdate(),'" & resu & "')" & vbNewLine
+                        sql &= "values  ('" & puid & "','" & Replace(phid, "'", "''") & "',1,10,1," & ind & ",'" & Replace(dr(ListeText(element)).ToString, "'", "''") & "'," & Mandant & ",getdate()," & Mandant & ",getdate(),'" & typeUID & "')" & vbNewLine
                         ds.ExcecuteNonQuery(sql)
                         ' Every newly created level gets a property row copied from the staging
                         ' row that created it. Parent levels therefore carry that first row's

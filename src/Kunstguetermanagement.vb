@@ -49,7 +49,7 @@ Public Class Kunstguetermanagement
         Return New AlsarenKunstgut(path) With {.Attachments = attachments}
     End Function
 
-    Private Sub backgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgroundworker.DoWork
+    Private Sub backgroundworker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgroundworker.DoWork
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
 
         Dim currcount = 0
@@ -66,11 +66,11 @@ Public Class Kunstguetermanagement
         Next
     End Sub
 
-    Private Sub backgroundWorker1_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles backgroundworker.ProgressChanged
+    Private Sub backgroundworker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles backgroundworker.ProgressChanged
         ProgressBar.Value = e.ProgressPercentage
     End Sub
 
-    Private Sub backgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles backgroundworker.RunWorkerCompleted
+    Private Sub backgroundworker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles backgroundworker.RunWorkerCompleted
         ' An exception in WriteToDB ends the loop. Records written before it stay in the database,
         ' and "Fertig" is shown in either case.
         If e.Error IsNot Nothing Then

@@ -11,7 +11,7 @@ Public Class Mietflaechenmanagement
             Dim idx_keine As Integer
             Dim idx_mehrfach As Integer
             Dim idx_1 As Integer
-            Dim temp As String
+            Dim sqlMieter As String
 
 
             ausgabetext = ""
@@ -19,16 +19,16 @@ Public Class Mietflaechenmanagement
             idx_keine = 0
             idx_mehrfach = 0
 
-            temp = ""
-            temp &= "select *" & vbCrLf
-            temp &= " from T_MIET_PREIS_ZUW mzuw" & vbCrLf
-            temp &= "left join T_MIET_MIETER miet on mzuw.id1 = miet.MIETER_ID" & vbCrLf
-            temp &= " where mzuw.TYP=1" & vbCrLf
-            temp &= "and areal_id is null" & vbCrLf
+            sqlMieter = ""
+            sqlMieter &= "select *" & vbCrLf
+            sqlMieter &= " from T_MIET_PREIS_ZUW mzuw" & vbCrLf
+            sqlMieter &= "left join T_MIET_MIETER miet on mzuw.id1 = miet.MIETER_ID" & vbCrLf
+            sqlMieter &= " where mzuw.TYP=1" & vbCrLf
+            sqlMieter &= "and areal_id is null" & vbCrLf
 
             ' The left join supplies the tenant name for the report, so a missing tenant row still
             ' yields a line.
-            Dim dt_MieterMitArealNull = ds.RunQuery(temp)
+            Dim dt_MieterMitArealNull = ds.RunQuery(sqlMieter)
             Dim Progressform As New TORTERIO.BLL.FProgressform(0, dt_MieterMitArealNull.Rows.Count)
             Progressform.Show()
 
@@ -48,12 +48,12 @@ Public Class Mietflaechenmanagement
 
                     ' Checks whether a typ 1 row for this tenant and price already carries that
                     ' area, so the link is not prepared twice.
-                    Dim temp2 = "select * from t_miet_preis_zuw where typ=1 and preis_id=" & row_preis("preis_id") & " and id1=" & row_preis("id1") & " and areal_id=" & dt_preis.Rows(0)("id1")
+                    Dim sqlZuw = "select * from t_miet_preis_zuw where typ=1 and preis_id=" & row_preis("preis_id") & " and id1=" & row_preis("id1") & " and areal_id=" & dt_preis.Rows(0)("id1")
 
 
                     Dim dt_zuw As DataTable
 
-                    dt_zuw = ds.RunQuery(temp2)
+                    dt_zuw = ds.RunQuery(sqlZuw)
 
                     If dt_zuw.Rows.Count = 0 Then
                         Dim upi As New BLL.InsertUpateManager(ds, "t_miet_preis_zuw")

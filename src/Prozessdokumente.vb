@@ -90,8 +90,7 @@ Public Class Prozessdokumente
             ds.ExcecuteNonQuery(sql)
 
             ResultLog &= "Verträge gelöscht" & vbNewLine
-            Dim pfad As String = ""
-            pfad = "C:\temp\Vertragsdaten.xlsx"
+            Dim pfad As String = "C:\temp\Vertragsdaten.xlsx"
             Dim xlApp As Object
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
@@ -238,7 +237,6 @@ Public Class Prozessdokumente
 
             ResultLog &= "Beginn Import" & vbNewLine
 
-            sql = ""
             sql &= "select *" & vbNewLine
             sql &= "from ixdoc ix" & vbNewLine
             sql &= "left join t_doc_ext ext on ix.id = ext.DocID" & vbNewLine
@@ -299,7 +297,7 @@ Public Class Prozessdokumente
                         ResultLog &= "Dokument nicht vorhanden Docid:" & dr("docid") & " Pfad: " & tmppath & vbNewLine
                     End If
                 Else
-                    Utilites.Clipboard.SetText(" <RKVView.ProzessDokumente.PfadAllgemeineVertraege value=""D:\Temp\PM_PfadVertrag"" />")
+                    Clipboard.SetText(" <RKVView.ProzessDokumente.PfadAllgemeineVertraege value=""D:\Temp\PM_PfadVertrag"" />")
                     MsgBox("Kein Pfad für die Dokumente im config File eingestellt")
                 End If
             Next
@@ -324,7 +322,6 @@ Public Class Prozessdokumente
             Dim ResultLog As String = ""
             Dim sql As String = ""
 
-            sql = ""
             sql &= "select doc.autoid as VertragsID,doc.Bezeichnung,doc.RKVID,doc.Bezeichnung,miet.BKAkonto,miet.VertragsID as MieteVertragsID,lieg.LIEGID,lieg.LFNR as aks,miet.autoid as autoidMiete" & vbNewLine
             sql &= "from T_PM_DOC doc" & vbNewLine
             sql &= "left join T_PM_DOC_MIETE miet on miet.VertragsID = doc.AutoID" & vbNewLine
@@ -389,8 +386,7 @@ Public Class Prozessdokumente
             Dim ResultLog As String = ""
             Dim sql As String = ""
 
-            Dim pfad As String = ""
-            pfad = "C:\temp\Vertraege_VELDATEC.xlsx"
+            Dim pfad As String = "C:\temp\Vertraege_VELDATEC.xlsx"
             Dim xlApp As Object
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
@@ -409,11 +405,9 @@ Public Class Prozessdokumente
             For Row = 3 To xl.GetUpperBound(0)
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "T_PM_DOC")
 
-                Dim LiegID As String = ""
-
                 ' The property id is "3" followed by column 4, so "12345" becomes "312345". It
                 ' must match liegid exactly.
-                LiegID = "3" & xl(Row, 4)
+                Dim LiegID As String = "3" & xl(Row, 4)
 
                 sql = "Select liegid from t_liegenschaft where liegid='" & SqlText(LiegID) & "'"
                 Dim dt As DataTable
@@ -494,7 +488,6 @@ Public Class Prozessdokumente
             Dim ResultLog As String = ""
             Dim sql As String = ""
 
-            sql = ""
             sql &= "select doc.* ,zus.*" & vbNewLine
             sql &= "from t_pm_doc doc" & vbNewLine
             sql &= "left join T_PM_DOC_ZUSATZ zus on doc.AutoID = zus.VertragsID" & vbNewLine
@@ -502,7 +495,7 @@ Public Class Prozessdokumente
             Dim dt As DataTable
             dt = ds.RunQuery(sql)
             For Each row As DataRow In dt.Rows
-                If Not IsDBNull(row("steigerung")) AndAlso Not IsDBNull(row("steigerung")) AndAlso Not IsDBNull(row("SchwellenwertPlus")) AndAlso row("SchwellenwertPlus") <> String.Empty Then
+                If Not IsDBNull(row("steigerung")) AndAlso Not IsDBNull(row("SchwellenwertPlus")) AndAlso row("SchwellenwertPlus") <> String.Empty Then
                     Dim wertvonbasis As Double = 0
                     ' base = SchwellenwertPlus / (100 + Steigerung) * 100. For example, 107.1 /
                     ' (100 + 2) * 100 = 105.0. Both fields are text; dots become commas before the
@@ -522,8 +515,7 @@ Public Class Prozessdokumente
                     Dim dtindex As DataTable
                     dtindex = ds.RunQuery(sql)
                     If dtindex.Rows.Count > 0 Then
-                        Dim sqlCmd As String = ""
-                        sqlCmd = "update t_pm_doc_zusatz set Anpassungsjahr='" & SqlText(dtindex.Rows(0)("Index_jahr")) & "', AnpassungsMonat='" & SqlText(dtindex.Rows(0)("Index_Monat")) & "'" & vbNewLine
+                        Dim sqlCmd As String = "update t_pm_doc_zusatz set Anpassungsjahr='" & SqlText(dtindex.Rows(0)("Index_jahr")) & "', AnpassungsMonat='" & SqlText(dtindex.Rows(0)("Index_Monat")) & "'" & vbNewLine
                         sqlCmd &= "where vertragsid=" & row("autoid")
                         ds.ExcecuteNonQuery(sqlCmd)
                     Else
@@ -573,8 +565,7 @@ Public Class Prozessdokumente
             ds.ExcecuteNonQuery(sql)
             ResultLog &= "Verträge gelöscht" & vbNewLine
 
-            Dim pfad As String = ""
-            pfad = "C:\temp\Polizzenerhebung_VE_alle_Abt.xlsx"
+            Dim pfad As String = "C:\temp\Polizzenerhebung_VE_alle_Abt.xlsx"
             Dim xlApp As Object
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
@@ -591,16 +582,16 @@ Public Class Prozessdokumente
 
             For Row = 2 To xl.GetUpperBound(0)
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "T_PM_DOC")
-                Dim aNax As Integer = 0
+                Dim firmenID As Integer = 0
                 ' The company is matched by exact name and the first match's autoid is used. An
                 ' empty cell goes to the insert branch, so each such row creates a company row
                 ' without a name.
                 Dim firma As String = xl(Row, 1)
                 If firma IsNot Nothing AndAlso FMFirmen.xxFirmaVorhanden__nicht_benutzen__fuer_imports(ds, firma) Then
                     sql = "select * from t_firmenverwaltung where firma='" & SqlText(firma) & "'"
-                    Dim dt111 As DataTable
-                    dt111 = ds.RunQuery(sql)
-                    aNax = dt111.Rows(0)("autoid")
+                    Dim dtFirma As DataTable
+                    dtFirma = ds.RunQuery(sql)
+                    firmenID = dtFirma.Rows(0)("autoid")
                 Else
                     Dim imFir As New TORTERIO.BLL.InsertUpateManager(ds, "t_firmenverwaltung")
                     imFir.AddDataParameter("firma", firma)
@@ -610,7 +601,7 @@ Public Class Prozessdokumente
                     imFir.PerformInsert()
                     ' The new company's id is taken as the highest autoid, which assumes no
                     ' concurrent inserts into that table.
-                    aNax = FMCommon.GetMaxAutoIDFromTable(ds, "T_firmenverwaltung", "autoid")
+                    firmenID = FMCommon.GetMaxAutoIDFromTable(ds, "T_firmenverwaltung", "autoid")
                 End If
                 imdoc.AddDataParameter("typ", "Versicherungsevidenz")
                 imdoc.AddDataParameter("Status", "G")
@@ -628,7 +619,7 @@ Public Class Prozessdokumente
                 imdoc.AddDataParameter("Bemerkung", xl(Row, 29))
                 imdoc.AddDataParameter("Bearbeiter", xl(Row, 31))
 
-                imdoc.AddDataParameter("AuftragnehmerID", aNax)
+                imdoc.AddDataParameter("AuftragnehmerID", firmenID)
 
                 imdoc.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
                 imdoc.AddDataParameter("crdat", Now)
@@ -711,7 +702,7 @@ Public Class Prozessdokumente
                         imdoc.AddDataParameter("VertragRefID", maxvertrag)
                         ' Leading spaces and line breaks inside a cell are removed; trailing
                         ' spaces are kept.
-                        imdoc.AddDataParameter("Kategorie", kat.ToString.TrimStart(" "c).Replace(vbNewLine, "").Replace(vbLf, ""))
+                        imdoc.AddDataParameter("Kategorie", kat.TrimStart(" "c).Replace(vbNewLine, "").Replace(vbLf, ""))
                         imdoc.AddDataParameter("cruid", PlugInManager.Instance.SecurityProvider.CurrentUser.ID)
                         imdoc.AddDataParameter("crdat", Now)
                         imdoc.PerformInsert()
@@ -850,8 +841,7 @@ Public Class Prozessdokumente
 
             ResultLog &= "Personen gelöscht" & vbNewLine
 
-            Dim pfad As String = ""
-            pfad = "D:\Firma\SOLBEFEN\Dienstwhg-Stand-30-06-2018.xlsx"
+            Dim pfad As String = "D:\Firma\SOLBEFEN\Dienstwhg-Stand-30-06-2018.xlsx"
             Dim xlApp As Object
             xlApp = CreateObject("Excel.Application")
             xlApp.Visible = True
@@ -891,7 +881,7 @@ Public Class Prozessdokumente
                 If Not xl(Row, 50) Is Nothing AndAlso xl(Row, 50).ToString.Length > 0 Then
                     DateFrom = FMCommon.ToX14Date(xl(Row, 50))
                 Else
-                    DateFrom = 19900101000000
+                    DateFrom = "19900101000000"
                 End If
 
                 ' "f r e i" or an empty name cell marks an empty flat. Such rows get an area and an
@@ -905,20 +895,20 @@ Public Class Prozessdokumente
                     Dim Name As String = arr(1)
                     ' The personnel number is padded to seven digits, so 1234 becomes "0001234".
                     ' Longer numbers lose their leading digits, so 12345678 becomes "2345678".
-                    Dim PNR8 As String = Right("000000" & xl(Row, 12), 7)
+                    Dim Personalnummer As String = Right("000000" & xl(Row, 12), 7)
                     ' A person is created only once per run. Later rows with the same number are
                     ' logged and create no second person or tenant.
-                    If Not mieterIds.ContainsKey(PNR8) Then
+                    If Not mieterIds.ContainsKey(Personalnummer) Then
                         '' Insert person
-                        FMPerson.InsertPerson(ds, PNR8, Name, Vorname, 1, True, 55)
+                        FMPerson.InsertPerson(ds, Personalnummer, Name, Vorname, 1, True, 55)
 
-                        ResultLog &= "Person erfolgreich angelegt " & PNR8 & vbNewLine
+                        ResultLog &= "Person erfolgreich angelegt " & Personalnummer & vbNewLine
                         If Not xl(Row, 11) Is Nothing AndAlso xl(Row, 11).ToString <> String.Empty Then
                             Dim imPerson As New TORTERIO.BLL.InsertUpateManager(ds, "t_fms_person")
                             imPerson.AddDataParameter("dstnrz", xl(Row, 11))
                             imPerson.AddDataParameter("orgbez", xl(Row, 11))
                             imPerson.AddDataParameter("dstnrzk", xl(Row, 11))
-                            imPerson.AddWhereParameter("pnr", PNR8)
+                            imPerson.AddWhereParameter("pnr", Personalnummer)
                             imPerson.PerformUpdate()
                         End If
 
@@ -926,13 +916,13 @@ Public Class Prozessdokumente
                         '' insert Mieter 
                         Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "t_miet_mieter")
                         imdoc.AddDataParameter("Name", Name & " " & Vorname)
-                        imdoc.AddDataParameter("pnr", PNR8)
+                        imdoc.AddDataParameter("pnr", Personalnummer)
                         imdoc.PerformInsert()
 
                         ' The tenant id is the highest Mieter_ID after the insert and is kept for
                         ' the allocation below.
                         MieterId = TORTERIO.BLL.FMCommon.GetMaxAutoIDFromTable(ds, "t_miet_mieter", "Mieter_ID")
-                        ResultLog &= "Mieter angelegt " & PNR8 & vbNewLine
+                        ResultLog &= "Mieter angelegt " & Personalnummer & vbNewLine
 
                         '' inert vertrag
                         imdoc = New TORTERIO.BLL.InsertUpateManager(ds, "T_MIET_VERTRAG")
@@ -946,11 +936,11 @@ Public Class Prozessdokumente
                             ResultLog &= "Zusatzspeicherung erfolgreich" & vbNewLine
                         End If
 
-                        mieterIds.Add(PNR8, MieterId)
+                        mieterIds.Add(Personalnummer, MieterId)
                     Else
                         ' The flat goes to the tenant made for this number on its first row.
-                        MieterId = mieterIds(PNR8)
-                        ResultLog &= "Person NICHT angelegt. PNR bereits vorhanden /idx:" & Row & " " & PNR8 & vbNewLine
+                        MieterId = mieterIds(Personalnummer)
+                        ResultLog &= "Person NICHT angelegt. PNR bereits vorhanden /idx:" & Row & " " & Personalnummer & vbNewLine
                     End If
                 End If
 
@@ -1018,12 +1008,11 @@ Public Class Prozessdokumente
         Dim resultlog As String = ""
         Dim resultlogerror As String = ""
         Try
-            Dim strImpotFile As String = ImportFile
             ds.BeginTransaction()
 
-            If System.IO.File.Exists(strImpotFile) Then
+            If System.IO.File.Exists(ImportFile) Then
                 Dim importFileInfo As FileInfo
-                importFileInfo = New FileInfo(strImpotFile)
+                importFileInfo = New FileInfo(ImportFile)
                 Using p As ExcelPackage = New ExcelPackage(importFileInfo)
                     Dim w As ExcelWorksheet = p.Workbook.Worksheets(1)
                     Dim endrow As Integer = w.Dimension.[End].Row
@@ -1042,25 +1031,23 @@ Public Class Prozessdokumente
                             Dim datumverteag As String = w.Cells(i, 10).Value
                             Dim laufzeitvon As String = w.Cells(i, 11).Value
                             Dim laufzeitbis As String = w.Cells(i, 12).Value
-                            ' Column 13 (limited or not) and column 2 (status) are read with
-                            ' ToString. An empty cell in either throws and rolls back the whole
-                            ' import.
+                            ' Column 13 (limited or not) is read with ToString and column 2
+                            ' (status) is lowered below. An empty cell in either throws and rolls
+                            ' back the whole import.
                             Dim befristet As String = w.Cells(i, 13).Value.ToString.ToLower
                             Dim kuendigung As String = w.Cells(i, 14).Value
                             Dim filename As String = w.Cells(i, 25).Value
                             Dim docid As String = w.Cells(i, 16).Value
                             Dim bemerkung As String = w.Cells(i, 27).Value
 
-                            Dim aNax As Integer = 0
+                            Dim geberID As Integer = 0
                             Dim nehmerID As Integer = 0
                             Dim maxvertrag As Integer = 0
-                            Dim tmp As String
-                            tmp = "Vertrag"
 
                             ' Column 3 may list several properties separated by ';'. The first one
                             ' becomes the contract's key and the rest go to t_pm_doc_liegzuw.
                             ' "A;B;C" gives key A plus links to B and C.
-                            Dim arrLieg() As String = rkvid.ToString.Split(";"c)
+                            Dim arrLieg() As String = rkvid.Split(";"c)
                             If arrLieg.Length > 0 Then
                                 Dim idx As Integer = 0
                                 For Each kons As String In arrLieg
@@ -1082,10 +1069,10 @@ Public Class Prozessdokumente
                                 dt11 = ds.RunQuery(sql22)
                                 If dt11.Rows.Count = 0 Then
 
-                                    aNax = TORTERIO.BLL.FMFirmen.UpdateInsertFirma(ds, 0, 0, -1, "", geber, "", "", "", "", "", "", "", "autom. Anlagen von Prozessdokumenten", "")
+                                    geberID = TORTERIO.BLL.FMFirmen.UpdateInsertFirma(ds, 0, 0, -1, "", geber, "", "", "", "", "", "", "", "autom. Anlagen von Prozessdokumenten", "")
                                     resultlog &= "Geber wurde angelegt(" & geber & ")" & vbNewLine
                                 Else
-                                    aNax = CInt(dt11.Rows(0)("autoid"))
+                                    geberID = CInt(dt11.Rows(0)("autoid"))
                                 End If
                             End If
 
@@ -1117,7 +1104,7 @@ Public Class Prozessdokumente
                             End If
                             Dim imAkten As New TORTERIO.BLL.InsertUpateManager(ds, "t_pm_doc")
 
-                            imAkten.AddDataParameter("Typ", tmp)
+                            imAkten.AddDataParameter("Typ", "Vertrag")
                             imAkten.AddDataParameter("Bezeichnung", bezeichnung)
                             If laufzeitvon IsNot Nothing Then
                                 imAkten.AddDataParameter("laufzeitvon", FMCommon.FromX8Date(laufzeitvon))
@@ -1129,7 +1116,7 @@ Public Class Prozessdokumente
 
                             imAkten.AddDataParameter("rkvid", rkvid)
                             imAkten.AddDataParameter("auftragnehmerID", nehmerID)
-                            imAkten.AddDataParameter("auftraggeberID", aNax)
+                            imAkten.AddDataParameter("auftraggeberID", geberID)
                             imAkten.AddDataParameter("bemerkung", bemerkung)
 
 
@@ -1150,17 +1137,17 @@ Public Class Prozessdokumente
                             ' Only the exact words "befristet" and "unbefristet", in any case, set
                             ' the field. Other text leaves it unset. The status column is handled
                             ' the same way.
-                            If befristet.ToString.ToLower = "befristet" Then
+                            If befristet = "befristet" Then
                                 imAkten.AddDataParameter("vertragBefristet", 1)
-                            ElseIf befristet.ToString.ToLower = "unbefristet" Then
+                            ElseIf befristet = "unbefristet" Then
                                 imAkten.AddDataParameter("vertragBefristet", 0)
                             End If
                             If Not datumverteag Is Nothing Then
                                 imAkten.AddDataParameter("DatumVertrag", FMCommon.FromX8Date(datumverteag))
                             End If
-                            If vertragsstatus.ToString.ToLower = "gekündigt" Then
+                            If vertragsstatus.ToLower = "gekündigt" Then
                                 imAkten.AddDataParameter("vertraggekuendigt", 1)
-                            ElseIf vertragsstatus.ToString.ToLower = "gültig" Then
+                            ElseIf vertragsstatus.ToLower = "gültig" Then
                                 imAkten.AddDataParameter("vertraggekuendigt", 0)
                             End If
 
@@ -1347,11 +1334,10 @@ Public Class Prozessdokumente
         Try
             Dim resultlog As String = ""
             Dim resultlogerror As String = ""
-            Dim strImpotFile As String = ImportFile
 
-            If System.IO.File.Exists(strImpotFile) Then
+            If System.IO.File.Exists(ImportFile) Then
                 Dim importFileInfo As FileInfo
-                importFileInfo = New FileInfo(strImpotFile)
+                importFileInfo = New FileInfo(ImportFile)
                 Using p As ExcelPackage = New ExcelPackage(importFileInfo)
                     Dim w As ExcelWorksheet = p.Workbook.Worksheets(1)
                     Dim endrow As Integer = w.Dimension.[End].Row
@@ -1523,8 +1509,6 @@ Public Class Prozessdokumente
                 Dim NehmerID As Integer = 0
                 Dim MaxUser As Integer = UpdateBenutzerID
 
-                Dim tmp As String
-                tmp = "Vertrag"
 
                 If auftraggeber IsNot Nothing Then
                     Dim sql22 As String = "select * from t_firmenverwaltung where uidnummer='" & SqlText(auftraggeber) & "'"
@@ -1550,7 +1534,7 @@ Public Class Prozessdokumente
 
                 Dim imdoc As New TORTERIO.BLL.InsertUpateManager(ds, "t_pm_doc")
 
-                imdoc.AddDataParameter("Typ", tmp)
+                imdoc.AddDataParameter("Typ", "Vertrag")
                 imdoc.AddDataParameter("Bezeichnung", betreff)
                 imdoc.AddDataParameter("NrExtern", vertragsnummer)
                 imdoc.AddDataParameter("Bemerkung", zustaendigeperson)
