@@ -9,7 +9,7 @@ Public Class Belegungsmanagement
             Dim tMitarbeiterCheck As New List(Of String)
             Dim tMessage As String = ""
 
-            Dim tsql As String = "select * from " & "_DetailOBSARIA"
+            Dim tsql As String = "select * from _DetailOBSARIA"
             Dim tDTMitarbeiter As DataTable = ds.RunQuery(tsql)
             ' Only persons of type 45 are replaced. Dependent rows go first because their
             ' subqueries need the type 45 rows in t_fms_person to still exist. The whole
@@ -27,7 +27,7 @@ Public Class Belegungsmanagement
                 Dim pName As String = CStr(tRow("Mitarbeiter"))
                 ' The name is split on single spaces. The first part is stored as FNAM and the
                 ' second as VNAM. A name with no space is skipped with no message.
-                Dim FNAM_VNAM As String() = pName.ToString().Split(" "c)
+                Dim FNAM_VNAM As String() = pName.Split(" "c)
                 ' The number is left-padded to seven characters, so 4711 becomes "0004711". Longer
                 ' values keep their last seven characters.
                 Dim strPnr As String = Right("0000000" & tRow("pnr"), 7)
@@ -59,7 +59,7 @@ Public Class Belegungsmanagement
 
                         ' The result is day and month padded to two digits, then the year, e.g.
                         ' day 3 and month 7 give "03.07." followed by the year.
-                        Dim tdateString As String = (Right("00" & eintritt.Day, 2) & "." & Right("00" & eintritt.Month, 2) & "." & eintritt.Year)
+                        Dim tdateString As String = Right("00" & eintritt.Day, 2) & "." & Right("00" & eintritt.Month, 2) & "." & eintritt.Year
 
                         tuim.AddDataParameter("eindat", tdateString)
                     End If
@@ -67,7 +67,7 @@ Public Class Belegungsmanagement
                     If IsDBNull(tRow("austrittsdatum")) = False Then
                         Dim tDat As Date = CDate(tRow("austrittsdatum"))
 
-                        Dim tdateString As String = (Right("00" & tDat.Day, 2) & "." & Right("00" & tDat.Month, 2) & "." & tDat.Year)
+                        Dim tdateString As String = Right("00" & tDat.Day, 2) & "." & Right("00" & tDat.Month, 2) & "." & tDat.Year
 
                         tuim.AddDataParameter("ausdat", tdateString)
                     End If
@@ -141,8 +141,7 @@ Public Class Belegungsmanagement
                 Dim tnewRKVID As String = tRow("rkv_id").ToString.Substring(0, 10)
                 Dim tVersID As Integer = 0
                 Dim OkStart As Boolean = True
-                Dim tExtQuery = ""
-                tExtQuery = "select * from T_FM_BELEGPERS_AP" & vbCrLf
+                Dim tExtQuery As String = "select * from T_FM_BELEGPERS_AP" & vbCrLf
                 ' Spaces are removed from the door number before the lookup. Only the first
                 ' matching row is used.
                 tExtQuery &= "where tuersnr = '" & tRow("tuersnr").ToString.Replace(" ", "").Replace("'", "''") & "'"
@@ -157,8 +156,7 @@ Public Class Belegungsmanagement
                 Else
                     OkStart = False
                 End If
-                Dim tQueryAbtID = ""
-                tQueryAbtID = "select * from t_fm_abteilung where rkv_id ='" & tnewRKVID.Replace("'", "''") & "'"
+                Dim tQueryAbtID As String = "select * from t_fm_abteilung where rkv_id ='" & tnewRKVID.Replace("'", "''") & "'"
                 Dim tDTTest As DataTable = ds.RunQuery(tQueryAbtID)
                 If tDTTest.Rows.Count > 0 Then
                     tabtID = tDTTest.Rows(0)("id")
@@ -198,13 +196,12 @@ Public Class Belegungsmanagement
         ds.GetNewParameter("@rkv_id", RKVId),
         ds.GetNewParameter("@uid", UID)}
 
-        Dim sql As String = ""
-        sql = "INSERT INTO T_FM_BELEGPERS (VERSION_ID,ABT_ID,PNR,DVERNR,IDENT,APFREI,RAUMNR,DESK,FNAM,VNAM,"
+        Dim sql As String = "INSERT INTO T_FM_BELEGPERS (VERSION_ID,ABT_ID,PNR,DVERNR,IDENT,APFREI,RAUMNR,DESK,FNAM,VNAM,"
         sql = sql & "RKV_ID,RKV_LEN,CRUID,CRDAT,CHUID,CHDAT) VALUES (@versionid,@abtid,@pnr,'1',@ident,@apfrei,@raumnr,"
         ' RKV_LEN is computed by the database from the same value. The create and change user and
         ' time are set alike.
         sql = sql & "@desk,@fnam,@vnam,@rkv_id,Len(@rkv_id),@uid,GetDate(),@uid, GetDate() )"
-        Dim ErrCode As Integer = ds.ExcecuteNonQuery(sql, NewArbeitsplatzParameters)
+        ds.ExcecuteNonQuery(sql, NewArbeitsplatzParameters)
         Catch ex As Exception
             LogHandler.ShowError(GetType(Belegungsmanagement), "Fehler beim Anlegen des leeren AP " & vbCrLf & ex.Message, ex)
             Return False

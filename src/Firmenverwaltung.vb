@@ -19,7 +19,7 @@ Public Class Firmenverwaltung
     ''' becomes O''Brien. Nothing becomes an empty string through the concatenation.
     ''' </summary>
     Private Shared Function SqlText(value As Object) As String
-        Dim text As String = CStr("" & value)
+        Dim text As String = "" & value
         Return text.Replace("'", "''")
     End Function
 
@@ -44,21 +44,20 @@ Public Class Firmenverwaltung
             ds.ExcecuteNonQuery(SQL)
             result = result & "Ansprechperson gelöscht" & vbNewLine
 
-            Dim fileNameComplete As String = ""
-            fileNameComplete = "C:\temp\Firmenliste.xlsx"
+            Dim fileNameComplete As String = "C:\temp\Firmenliste.xlsx"
 
-            Dim oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheet As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
             oBook = oApp.Workbooks.Open(fileNameComplete)
 
-            oSheets = oBook.Worksheets("Hausverwalter")
+            oSheet = oBook.Worksheets("Hausverwalter")
 
             Dim i As Integer = 0
             ' UsedRange.Value gives a 1-based two-dimensional array of rows and columns. Row 1
             ' holds the headers, and the loop reads every row after it.
-            Dim vArray As Array = oSheets.UsedRange.Value
+            Dim vArray As Array = oSheet.UsedRange.Value
 
             ' The values are already held in vArray, so Excel can be closed before the loop.
             oApp.Quit()
@@ -174,19 +173,18 @@ Public Class Firmenverwaltung
             Dim result = ""
             Dim SQL As String = ""
 
-            Dim fileNameComplete As String = ""
-            fileNameComplete = "C:\temp\FirmenlisteEigentuemer.xlsx"
+            Dim fileNameComplete As String = "C:\temp\FirmenlisteEigentuemer.xlsx"
 
-            Dim oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheet As Object
 
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
             oBook = oApp.Workbooks.Open(fileNameComplete)
 
-            oSheets = oBook.Worksheets("Hausverwalter")
+            oSheet = oBook.Worksheets("Hausverwalter")
 
             Dim i As Integer = 0
-            Dim vArray As Array = oSheets.UsedRange.Value
+            Dim vArray As Array = oSheet.UsedRange.Value
 
             oApp.Quit()
 
@@ -325,10 +323,9 @@ Public Class Firmenverwaltung
         Try
             Dim result = "Beginn Import" & vbNewLine
 
-            Dim SQL As String = ""
             ' Extended rows go first because the subquery finds them through t_fms_person; once
             ' those person rows are deleted, the old extended rows could no longer be matched.
-            SQL = "Delete from T_telvz_vwMitarbeiterErw where id in (select pnr from t_fms_person where perstype=" & perstypeFirmaToPers & " or perstype=" & perstypeAnsprechpersonToPers & ")"
+            Dim SQL As String = "Delete from T_telvz_vwMitarbeiterErw where id in (select pnr from t_fms_person where perstype=" & perstypeFirmaToPers & " or perstype=" & perstypeAnsprechpersonToPers & ")"
             ds.ExcecuteNonQuery(SQL)
 
             SQL = "delete from t_fms_person where perstype=" & perstypeFirmaToPers & " or perstype=" & perstypeAnsprechpersonToPers
@@ -456,7 +453,6 @@ Public Class Firmenverwaltung
             Dim result = "Beginn Import" & vbNewLine
 
             Dim SQL As String = ""
-            SQL = ""
             SQL = SQL & "select ext.*" & vbNewLine
             SQL = SQL & ",firma.Firma as firmenname,firma.LiegID as firmenliegid" & vbNewLine
             SQL = SQL & " from t_doc_ext ext" & vbNewLine
@@ -549,15 +545,15 @@ Public Class Firmenverwaltung
             Dim result = ""
 
             Dim fileNameComplete As String = "M:\CAFM\Downloads\Muster\01 Firmenliste_20160914_Kunden.xlsx"
-            Dim oBook As Object, oSheets As Object
+            Dim oBook As Object, oSheet As Object
             oApp = CreateObject("Excel.Application")
             oApp.Visible = True
             oBook = oApp.Workbooks.Open(fileNameComplete)
-            oSheets = oBook.Worksheets("Firmendaten CAFM")
+            oSheet = oBook.Worksheets("Firmendaten CAFM")
 
             Dim count As Integer = 0
-            Dim count2 As Integer = 0
-            Dim vArray As Array = oSheets.UsedRange.Value
+            Dim countBetreuerNichtGefunden As Integer = 0
+            Dim vArray As Array = oSheet.UsedRange.Value
             oApp.Quit()
 
             For x = 2 To vArray.GetUpperBound(0)
@@ -590,7 +586,7 @@ Public Class Firmenverwaltung
                             binsupd.AddDataParameter("betreuer", dtP.Rows(0).Item("PNR") & ";")
                         Else
                             result = result & "Betreuer wurde nicht gefunden " & betreuerkurzname & vbNewLine
-                            count2 = count2 + 1
+                            countBetreuerNichtGefunden = countBetreuerNichtGefunden + 1
                         End If
                     Else
                         result = result & "Firma hat keinen Betreuer: " & vArray(x, 3) & vbNewLine
@@ -617,9 +613,9 @@ Public Class Firmenverwaltung
 
 
             result = result & count & " Firma geändert" & vbNewLine
-            ' count2 counts rows whose short name matched no person; rows with no short name at
-            ' all are not counted.
-            result = result & count2 & " wurde kein Kurzname gefunden" & vbNewLine
+            ' Rows whose short name matched no person; rows with no short name at all are not
+            ' counted.
+            result = result & countBetreuerNichtGefunden & " wurde kein Kurzname gefunden" & vbNewLine
 
             If result <> String.Empty Then
                 TORTERIO.BLL.FMCommon.ShowMeldungsFenster(result, 800, 600, "Information Import Firmen")

@@ -21,7 +21,7 @@ Public Class Personalmanagement
                 txt &= "update t_fms_person set ausdat='" & dr("ausdat") & "' where pnr='" & dr("pnr") & "' and dvernr='" & dr("dvernr") & "'" & vbNewLine
             Next
 
-            Utilites.Clipboard.SetText(txt)
+            Clipboard.SetText(txt)
             MsgBox("durch")
 
         Catch ex As Exception
@@ -40,8 +40,8 @@ Public Class Personalmanagement
             objApp.Visible = True
 
             Dim oBooks As Object = objApp.Workbooks
-            Dim ows As Object = oBooks.Open(fileName)
-            Dim oSheet As Object = ows.Worksheets("Tabelle1")
+            Dim oBook As Object = oBooks.Open(fileName)
+            Dim oSheet As Object = oBook.Worksheets("Tabelle1")
 
 
             Dim iSuccess As Integer = 0
@@ -98,9 +98,7 @@ Public Class Personalmanagement
                     Else
                         pnr = Right(curVals(i, dic("PNR")), 7)
 
-                        If BLL.FMPerson.SaveUpdateFMSPerson(ds, pnr, curVals(i, dic("Vorname")), curVals(i, dic("Nachname")), curVals(i, dic("Titel")), curVals(i, dic("Titel")), curVals(i, dic("Dort")), curVals(i, dic("OE")), curVals(i, dic("OE_Lang")), curVals(i, dic("Zimmernr")), curVals(i, dic("Telnr")), curVals(i, dic("Email")), meldung, iSuccess, iError) = True Then
-
-                        End If
+                        BLL.FMPerson.SaveUpdateFMSPerson(ds, pnr, curVals(i, dic("Vorname")), curVals(i, dic("Nachname")), curVals(i, dic("Titel")), curVals(i, dic("Titel")), curVals(i, dic("Dort")), curVals(i, dic("OE")), curVals(i, dic("OE_Lang")), curVals(i, dic("Zimmernr")), curVals(i, dic("Telnr")), curVals(i, dic("Email")), meldung, iSuccess, iError)
                     End If
                 Else
                     meldung = meldung & "Person hat keine PNR(" & curVals(i, dic("Vorname")) & " " & curVals(i, dic("Nachname")) & ")" & vbNewLine
@@ -136,8 +134,8 @@ Public Class Personalmanagement
             objApp.Visible = True
 
             Dim oBooks As Object = objApp.Workbooks
-            Dim ows As Object = oBooks.Open(fileName)
-            Dim oSheet As Object = ows.Worksheets("Tabelle1")
+            Dim oBook As Object = oBooks.Open(fileName)
+            Dim oSheet As Object = oBook.Worksheets("Tabelle1")
 
             Dim iSuccess As Integer = 0
             Dim iError As Integer = 0
@@ -199,7 +197,7 @@ Public Class Personalmanagement
                             ' The last space-separated word becomes fnam and the rest becomes vnam
                             ' with a trailing space, so "Anna Maria Muster" gives "Anna Maria "
                             ' and "Muster".
-                            Dim asIdent As String() = sCeTitel.ToString.Split(" ")
+                            Dim asIdent As String() = sCeTitel.Split(" ")
                             Dim sVN As String = ""
                             Dim sFN As String = ""
 
@@ -225,20 +223,20 @@ Public Class Personalmanagement
                                 ' "01.08.2016 00:00:00", is parsed and written as "01.08.16".
                                 ' Shorter text keeps its first 8 characters, so it must be at
                                 ' least 8 long or Substring throws.
-                                If sVF.ToString.Length >= 10 Then
+                                If sVF.Length >= 10 Then
                                     Dim dtVF As Date = CDate(sVF)
                                     ubm.AddDataParameter("eindat", dtVF.ToString("dd.MM.yy"))
                                 Else
-                                    ubm.AddDataParameter("eindat", sVF.ToString.Substring(0, 8))
+                                    ubm.AddDataParameter("eindat", sVF.Substring(0, 8))
                                 End If
                             End If
 
                             If sBF <> String.Empty Then
-                                If sBF.ToString.Length >= 10 Then
+                                If sBF.Length >= 10 Then
                                     Dim dtBF As Date = CDate(sBF)
                                     ubm.AddDataParameter("ausdat", dtBF.ToString("dd.MM.yy"))
                                 Else
-                                    ubm.AddDataParameter("ausdat", sBF.ToString.Substring(0, 8))
+                                    ubm.AddDataParameter("ausdat", sBF.Substring(0, 8))
                                 End If
                             End If
 
@@ -287,8 +285,8 @@ Public Class Personalmanagement
             objApp.Visible = True
 
             Dim oBooks As Object = objApp.Workbooks
-            Dim ows As Object = oBooks.Open(fileName)
-            Dim oSheet As Object = ows.Worksheets("Tabelle1")
+            Dim oBook As Object = oBooks.Open(fileName)
+            Dim oSheet As Object = oBook.Worksheets("Tabelle1")
 
             Dim iSuccess As Integer = 0
             Dim iError As Integer = 0

@@ -31,12 +31,12 @@ Public Class Schluesselmanagement
 
     Public Shared Sub SchluesselpersonenIKGImport(ByVal ds As TORTERIODataSource)
         Try
-            Dim llaid As Integer = 22
-            Dim laidAereg As Integer = 2
+            Dim quellAnlagenID As Integer = 22
+            Dim zielAnlagenID As Integer = 2
             Dim strSql As String = ""
             strSql = strSql & "select schlei.idschlei,schl.schlnr as schluessel_nr,schl.SchlFunk from IKG_TabSchlei schlei" & vbNewLine
             strSql = strSql & "left join  IKG_TabSchl schl on schlei.SchlID = schl.IDSchl" & vbNewLine
-            strSql = strSql & "where schl.AnlID = " & llaid & vbNewLine
+            strSql = strSql & "where schl.AnlID = " & quellAnlagenID & vbNewLine
             Dim dtSchlei As DataTable = ds.RunQuery(strSql)
 
             For Each row As DataRow In dtSchlei.Rows
@@ -54,9 +54,9 @@ Public Class Schluesselmanagement
                     xUpManager.AddDataParameter("schluessel_nr", row("schluessel_nr"))
                     xUpManager.AddDataParameter("personal_id", row2("pnr"))
                     xUpManager.AddDataParameter("datum", row2("ausdat"))
-                    ' Assignments are stored under laidAereg, not the source installation
-                    ' llaid.
-                    xUpManager.AddDataParameter("anlagen_id", laidAereg)
+                    ' Assignments are stored under zielAnlagenID, not the source installation
+                    ' quellAnlagenID.
+                    xUpManager.AddDataParameter("anlagen_id", zielAnlagenID)
                     xUpManager.PerformInsert()
                 End If
             Next
@@ -96,7 +96,7 @@ Public Class Schluesselmanagement
                     Dim schlName As String = row("schlfunk").ToString()
                     ' DBNull.ToString gives an empty string, so a null function text also
                     ' falls back to schlbem.
-                    If schlName.ToString() = String.Empty Then
+                    If schlName = String.Empty Then
                         schlName = row("schlbem").ToString()
                     End If
                     Dim xInsManager As New TORTERIO.BLL.InsertUpateManager(ds, "t_schlm_schluessel")

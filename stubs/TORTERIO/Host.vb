@@ -1,5 +1,5 @@
 ' Stand-in for the host library's general part (namespace TORTERIO): error log and window, the themed grid,
-' the host's property store, its energy data layer, its clipboard helper and its colour theme.
+' the host's property store, its energy data layer and its colour theme.
 Imports System.IO
 Imports TORTERIO.XMLStructure
 
@@ -62,14 +62,6 @@ Namespace TORTERIO
         End Sub
     End Class
 
-End Namespace
-
-Namespace TORTERIO.Utilites
-    Public Class Clipboard
-        Public Shared Sub SetText(text As String)
-            System.Windows.Forms.Clipboard.SetText(text)
-        End Sub
-    End Class
 End Namespace
 
 Namespace TORTERIO.TORTERIO_Theming
