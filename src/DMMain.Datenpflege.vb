@@ -76,8 +76,7 @@ Partial Public Class DMMain
     Private Sub btBezugsgroesseDatumBis_Click(sender As Object, e As EventArgs) Handles btBezugsgroesseDatumBis.Click
         If MsgBox("Wollen Sie das DatumBis Feld anpassen?", MsgBoxStyle.Information Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-            Dim sql As String = ""
-            sql = " select BEZGR_ID from T_EM_BEZGR"
+            Dim sql As String = " select BEZGR_ID from T_EM_BEZGR"
             Dim tblPer As DataTable = m_ds.RunQuery(sql)
 
             If Not tblPer Is Nothing AndAlso tblPer.Rows.Count > 0 Then

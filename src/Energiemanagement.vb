@@ -479,11 +479,10 @@ Public Class Energiemanagement
             ' it back. The reset, the deletes and the copies are therefore kept only together.
             ds.BeginTransaction()
             Dim strProtokoll As String = ""
-            Dim strQuery As String = ""
 
             ' Rows from earlier runs carry automAnlage=1, which is set below. Deleting them
             ' first lets the copy step rebuild them without duplicates.
-            strQuery = "delete from t_em_hgt where automAnlage=1"
+            Dim strQuery As String = "delete from t_em_hgt where automAnlage=1"
             ds.ExcecuteNonQuery(strQuery)
 
             ' Resetting adrhg from ADRHG_Original before the station is appended keeps reruns

@@ -543,10 +543,9 @@ Public Class Prozessdokumente
     Public Shared Sub ImportVertragsmangementVELDATECVersicherungsevidenz(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Try
             Dim ResultLog As String = ""
-            Dim sql As String = ""
 
             '' delete 
-            sql = "delete from T_FM_KONTO"
+            Dim sql As String = "delete from T_FM_KONTO"
             ds.ExcecuteNonQuery(sql)
 
             sql = "delete from T_PM_DOC_VERSICHERUNG"
@@ -731,8 +730,7 @@ Public Class Prozessdokumente
     ''' </summary>
     Public Shared Sub ImportLANSAFEN_Rechnungen(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Try
-            Dim sql As String = ""
-            sql = "select * from [lansafen_keylogic].[dbo].[Q_LANSAFENTree]" & vbNewLine
+            Dim sql As String = "select * from [lansafen_keylogic].[dbo].[Q_LANSAFENTree]" & vbNewLine
             sql &= "where tag Like '%erhöh%'" & vbNewLine
             sql &= "order by txtid"
             Dim dt As DataTable
@@ -766,8 +764,7 @@ Public Class Prozessdokumente
                 ' is no transaction.
                 Dim vertragid As Integer = dtVertrag.Rows(0)("autoid")
 
-                Dim sqlnext As String = ""
-                sqlnext = "select * from [lansafen_keylogic].[dbo].[Q_LANSAFENTree]" & vbNewLine
+                Dim sqlnext As String = "select * from [lansafen_keylogic].[dbo].[Q_LANSAFENTree]" & vbNewLine
                 sqlnext &= "where tag Like '%erhöh%'" & vbNewLine
                 sqlnext &= "and  objid = " & row("objid")
                 ' The following increase is the entry with sequence number n+1.
@@ -816,7 +813,6 @@ Public Class Prozessdokumente
     Public Shared Sub ImportVELDATEC_Dienstwohnungen(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Try
             Dim ResultLog As String = ""
-            Dim sql As String = ""
 
 
             'lösche 
@@ -828,7 +824,7 @@ Public Class Prozessdokumente
 
 
             '' delete 
-            sql = "delete from T_FMs_person where perstype=55"
+            Dim sql As String = "delete from T_FMs_person where perstype=55"
             ds.ExcecuteNonQuery(sql)
             sql = "delete from t_miet_mieter"
             ds.ExcecuteNonQuery(sql)
@@ -1596,10 +1592,9 @@ Public Class Prozessdokumente
     Public Shared Sub ImportDRARALIOWohnugszuweisungen(ds As TORTERIO.XMLStructure.TORTERIODataSource)
         Dim ResultLog As String = ""
         Try
-            Dim sql As String = ""
 
 
-            sql = "select * from __wohndat"
+            Dim sql As String = "select * from __wohndat"
             Dim dt As DataTable
             dt = ds.RunQuery(sql)
             ds.BeginTransaction()
